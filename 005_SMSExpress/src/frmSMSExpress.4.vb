@@ -1,0 +1,5 @@
+Partial Public Class frmSMSExpress
+    Inherits System.Windows.Forms.Form
+
+
+End Class
