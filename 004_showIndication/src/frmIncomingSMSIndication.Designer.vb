@@ -59,6 +59,7 @@ Partial Class frmIncomingSMSIndication
         '
         'Timer1
         '
+        Me.Timer1.Enabled = True
         Me.Timer1.Interval = 1000
         '
         'lblClose
