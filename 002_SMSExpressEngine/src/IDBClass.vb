@@ -12,4 +12,10 @@ Interface IDBClass
     Function MoveTo(ByVal vRow As Integer) As Boolean
     Function IsEndOfRecord() As Boolean
     Function getTotalRecordsFound() As Integer
+    Property ds() As DataSet
+    Property ErrorLogFile() As String
+    Property dbConn() As OleDb.OleDbConnection
+    Property SqlTrn() As OleDb.OleDbTransaction
+    Property ErrMessage() As String
+    ReadOnly Property dsIndex() As Integer
 End Interface

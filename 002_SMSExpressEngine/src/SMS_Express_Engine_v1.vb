@@ -305,7 +305,7 @@ Public Class tableContentType
         sw.Close()
         Return True
     End Function
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             Return m_ErrorLogFile
         End Get
@@ -313,7 +313,7 @@ Public Class tableContentType
             m_ErrorLogFile = Value
         End Set
     End Property
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -322,7 +322,7 @@ Public Class tableContentType
 
         End Set
     End Property
-    Public Property dbConn() As OleDb.OleDbConnection
+    Public Property dbConn() As OleDb.OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -331,7 +331,7 @@ Public Class tableContentType
 
         End Set
     End Property
-    Public Property sqlTrn() As OleDb.OleDbTransaction
+    Public Property sqlTrn() As OleDb.OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_sqlTrn
         End Get
@@ -340,7 +340,7 @@ Public Class tableContentType
 
         End Set
     End Property
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             Return m_ErrMessage
         End Get
@@ -394,7 +394,7 @@ Public Class tableContentType
 
         End Set
     End Property
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

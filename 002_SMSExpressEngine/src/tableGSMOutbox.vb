@@ -463,7 +463,7 @@ Public Class tableGSMOutbox
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, Nothing)
     End Function
 
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             Return m_ErrorLogFile
         End Get
@@ -471,7 +471,7 @@ Public Class tableGSMOutbox
             m_ErrorLogFile = Value
         End Set
     End Property
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -479,7 +479,7 @@ Public Class tableGSMOutbox
             m_ds = Value
         End Set
     End Property
-    Public Property dbConn() As System.Data.OleDb.OleDbConnection
+    Public Property dbConn() As System.Data.OleDb.OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -487,7 +487,7 @@ Public Class tableGSMOutbox
             m_dbConn = Value
         End Set
     End Property
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             Return m_ErrMessage
         End Get
@@ -495,7 +495,7 @@ Public Class tableGSMOutbox
             m_ErrMessage = Value
         End Set
     End Property
-    Public Property SqlTrn() As System.Data.OleDb.OleDbTransaction
+    Public Property SqlTrn() As System.Data.OleDb.OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -683,7 +683,7 @@ Public Class tableGSMOutbox
 #End Region
 
 #Region "Application Functions"
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

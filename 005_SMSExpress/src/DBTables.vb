@@ -77,13 +77,13 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
 
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) = True Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -92,7 +92,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Return False
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) = True Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -101,13 +101,13 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Return False
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
 
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         Else
@@ -115,7 +115,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End If
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -190,7 +190,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
     End Function
 
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
         Try
@@ -199,7 +199,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End Try
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
@@ -243,7 +243,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Return True
     End Function
     
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim strSQL As String = getAddNewStatement()
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
@@ -286,7 +286,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim strSQL As String = getDeleteStatement()
         Return ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn)
     End Function
@@ -308,7 +308,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Return True
     End Function
 
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -317,7 +317,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -330,7 +330,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -339,7 +339,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property SqlTrn() As OleDbTransaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -349,7 +349,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -419,7 +419,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get
@@ -489,13 +489,13 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
 
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) = True Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -504,7 +504,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return False
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) = True Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -513,13 +513,13 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return False
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
 
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         Else
@@ -527,7 +527,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End If
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -571,7 +571,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
         Try
@@ -580,7 +580,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End Try
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
@@ -620,7 +620,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return True
     End Function
     
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim strSQL As String = getAddNewStatement()
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
@@ -654,7 +654,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim strSQL As String = getDeleteStatement()
         Return ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn)
     End Function
@@ -676,7 +676,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Return True
     End Function
 
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -685,7 +685,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -698,7 +698,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -707,7 +707,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property SqlTrn() As OleDbTransaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -717,7 +717,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -761,7 +761,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         End Set
     End Property
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

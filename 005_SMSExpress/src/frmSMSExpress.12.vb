@@ -18,10 +18,6 @@ Partial Public Class frmSMSExpress
         DeletedItems = 4
     End Enum
 
-    ''' <summary>
-    ''' Windows message id sent to ask whether the session may end.
-    ''' </summary>
-    Private Const WM_QUERYENDSESSION As Integer = 17
 
 #End Region
 

@@ -67,12 +67,12 @@ Public Class tableAbbreviation
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -81,7 +81,7 @@ Public Class tableAbbreviation
         End If
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -90,12 +90,12 @@ Public Class tableAbbreviation
         End If
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         Else
@@ -103,7 +103,7 @@ Public Class tableAbbreviation
         End If
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -156,7 +156,7 @@ Public Class tableAbbreviation
         Return getDataSetBySQL(strSQLSelect, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQLSelect As String = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
         Try
@@ -170,7 +170,7 @@ Public Class tableAbbreviation
 
 
     'update the current record
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim SQLstmt As String = getUpdateStatement()
         If ExecSQL(SQLstmt, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             Dim rec_row As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
@@ -203,7 +203,7 @@ Public Class tableAbbreviation
         Return True
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim SQLstmt As String = getAddNewStatement()
         If ExecSQL(SQLstmt, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             Return getSingleValueBySQL("SELECT MAX(Id) as MaxId FROM " & strTableName, strTableName, "MaxId", m_Id, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -231,7 +231,7 @@ Public Class tableAbbreviation
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim SQLstmt As String = getDeleteStatement()
 
         If ExecSQL(SQLstmt, m_dbConn, m_ErrMessage, m_SqlTrn) Then
@@ -259,7 +259,7 @@ Public Class tableAbbreviation
     End Function
 
 
-    Public Property ds() As DataSet 'Data set
+    Public Property ds() As DataSet Implements IDBClass.ds 'Data set
         Get
             Return m_ds
         End Get
@@ -270,7 +270,7 @@ Public Class tableAbbreviation
 
 
 
-    Public Property ErrorLogFile() As String 'update error log
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile 'update error log
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -283,7 +283,7 @@ Public Class tableAbbreviation
     End Property
 
 
-    Public Property dbConn() As OleDbConnection 'db connection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn 'db connection
         Get
             Return m_dbConn
         End Get
@@ -291,7 +291,7 @@ Public Class tableAbbreviation
             m_dbConn = Value
         End Set
     End Property
-    Public Property SqlTrn() As OleDbTransaction 'Transaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn 'Transaction
         Get
             Return m_SqlTrn
         End Get
@@ -301,7 +301,7 @@ Public Class tableAbbreviation
     End Property
 
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -349,7 +349,7 @@ Public Class tableAbbreviation
     End Property
 
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

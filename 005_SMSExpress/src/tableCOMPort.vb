@@ -192,13 +192,13 @@ Public Class tableCOMPort
     End Function
 
     ' Move to first record
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return (LoadSearchedResult(m_dsIndex))
     End Function
 
     ' Move To Next Record
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         ' The cursor moves only after the row loads, so a failed move leaves the index and the
         ' fields on the last good record.
         If LoadSearchedResult(m_dsIndex + 1) Then
@@ -209,7 +209,7 @@ Public Class tableCOMPort
     End Function
 
     ' Move To previous record
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex = m_dsIndex - 1
             Return (True)
@@ -218,7 +218,7 @@ Public Class tableCOMPort
     End Function
 
     ' Move to specific record
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         ' The index is set before loading, unlike MoveNext and MovePrevious, so after a failed
         ' move m_dsIndex stays at vRow while the fields still hold the previous record.
         m_dsIndex = vRow
@@ -226,7 +226,7 @@ Public Class tableCOMPort
 
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         ' This is True once the index reaches the row count. For example, with 3 rows, index 3 is
         ' the end. A negative index does not count as the end.
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then Return True
@@ -235,7 +235,7 @@ Public Class tableCOMPort
     End Function
 
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -400,7 +400,7 @@ Public Class tableCOMPort
 
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         ' Searching for all records
         Dim strSQL As String = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
@@ -415,7 +415,7 @@ Public Class tableCOMPort
 
 
     ' function to update a record
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim SQL As String = getUpdateStatement()
 
         If ExecSQL(SQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
@@ -473,7 +473,7 @@ SQL = "UPDATE [" & strTableName & "] SET [timestamp] = '" & VB.Replace(CStr(m_ti
         Return True
     End Function
     ' function to Add record to database...
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim SQL As String = getAddNewStatement()
         If ExecSQL(SQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             ' The new record's key is read back as the largest Id in the table, inside the same
@@ -503,7 +503,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
     End Function
 
     'Delete a record from the database
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim SQL As String = getDeleteStatement()
         Return ExecSQL(SQL, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
@@ -524,7 +524,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
         Return True
     End Function
     ' Dataset property
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -534,7 +534,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
             m_ds = Value
         End Set
     End Property
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             ' Unset text values read as "" rather than Nothing.
             If m_ErrorLogFile Is Nothing Then Return ""
@@ -544,7 +544,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
             m_ErrorLogFile = Value
         End Set
     End Property
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -553,7 +553,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
         End Set
     End Property
 
-    Public Property SqlTrn() As OleDbTransaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -564,7 +564,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
         End Set
     End Property
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then Return ""
             Return m_ErrMessage
@@ -685,7 +685,7 @@ SQL = "INSERT INTO [" & strTableName & "]([name],[COM],[Service_Id],[SimCardNo],
         End Set
     End Property
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             ' This is 1-based for display: internal index 0 is reported as 1.
             Return (m_dsIndex + 1)

@@ -83,12 +83,12 @@ Private m_reserve As String
 
     Return True
   End Function
-  Public Function MoveFirst() As Boolean
+  Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
     m_dsIndex = 0
 
     Return LoadSearchedResult(m_dsIndex)
   End Function
-  Public Function MoveNext() As Boolean
+  Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
     If LoadSearchedResult(m_dsIndex + 1) = True Then
       m_dsIndex = m_dsIndex + 1
       Return True
@@ -96,7 +96,7 @@ Private m_reserve As String
       Return False
     End If
   End Function
-  Public Function MovePrevious() As Boolean
+  Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
     If LoadSearchedResult(m_dsIndex - 1) = True Then
       m_dsIndex = m_dsIndex - 1
       Return True
@@ -104,19 +104,19 @@ Private m_reserve As String
       Return False
     End If
   End Function
-  Public Function MoveTo(ByVal vRow As Integer) As Boolean
+  Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
     m_dsIndex = vRow
 
     Return LoadSearchedResult(m_dsIndex)
   End Function
-  Public Function IsEndOfRecord() As Boolean
+  Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
     If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
       Return True
     Else
       Return False
     End If
   End Function
-  Public Function getTotalRecordsFound() As Integer
+  Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
     Return m_ds.Tables(strTableName).Rows.Count
   End Function
 
@@ -218,7 +218,7 @@ Private m_reserve As String
     Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
   End Function
 
-  Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+  Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
     Dim strSQL As String
     strSQL = "SELECT * FROM [" & strTableName & "] " & WhereExpression
 
@@ -230,7 +230,7 @@ Private m_reserve As String
 
     Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
   End Function
-  Public Function Update() As Boolean
+  Public Function Update() As Boolean Implements IDBClass.Update
     Dim strSQLUpdate As String
     strSQLUpdate = getUpdateStatement()
 
@@ -274,7 +274,7 @@ Private m_reserve As String
     Return True
   End Function
 
-  Public Function AddNew() As Boolean
+  Public Function AddNew() As Boolean Implements IDBClass.AddNew
     Dim strSQLInsert As String
 
     strSQLInsert = getAddNewStatement()
@@ -322,7 +322,7 @@ Private m_reserve As String
   End Function
 
   
-  Public Function Delete() As Boolean
+  Public Function Delete() As Boolean Implements IDBClass.Delete
     Dim strSQLDelete As String
     strSQLDelete = getDeleteStatement()
 
@@ -351,7 +351,7 @@ Private m_reserve As String
     Return True
   End Function
   
-  Public Property ds() As DataSet
+  Public Property ds() As DataSet Implements IDBClass.ds
     Get
       Return m_ds
     End Get
@@ -360,7 +360,7 @@ Private m_reserve As String
     End Set
   End Property
   
-  Public Property ErrorLogFile() As String
+  Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
     Get
       If IsNothing(m_ErrorLogFile) Then
         Return ""
@@ -373,7 +373,7 @@ Private m_reserve As String
     End Set
   End Property
   
-  Public Property dbConn() As OleDbConnection
+  Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
     Get
       Return m_dbConn
     End Get
@@ -382,7 +382,7 @@ Private m_reserve As String
     End Set
   End Property
   
-  Public Property SqlTrn() As OleDbTransaction
+  Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
     Get
       Return m_SqlTrn
     End Get
@@ -390,7 +390,7 @@ Private m_reserve As String
       m_SqlTrn = Value
     End Set
   End Property
-  Public Property ErrMessage() As String
+  Public Property ErrMessage() As String Implements IDBClass.ErrMessage
     Get
       If IsNothing(m_ErrMessage) Then
         Return ""
@@ -477,7 +477,7 @@ Private m_reserve As String
       m_reserve = Value
     End Set
   End Property
-  Public ReadOnly Property dsIndex() As Integer
+  Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
     Get
       Return m_dsIndex + 1
     End Get

@@ -91,7 +91,7 @@ Public Class tableContentType
     End Function
 
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         ' Move record pointer to the first record
 
         m_dsIndex = 0
@@ -100,7 +100,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         ' Move record pointer to the next record
 
         If LoadSearchedResult(m_dsIndex + 1) Then
@@ -110,7 +110,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         ' Move record pointer to the previous record
 
         If LoadSearchedResult(m_dsIndex - 1) Then
@@ -120,7 +120,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         ' move record pointer to a particular row
 
         m_dsIndex = vRow
@@ -128,7 +128,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         ' Check whether the record pointer is at the end of the dataset
 
         If m_ds.Tables(strTableName).Rows().Count() <= m_dsIndex Then
@@ -139,7 +139,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         'Return the total number of records found in the query
 
         Return m_ds.Tables(strTableName).Rows().Count()
@@ -252,7 +252,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
 
 
         Dim strSQL As String
@@ -271,7 +271,7 @@ Public Class tableContentType
     End Function
 
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
 
         Dim strSQL As String
 
@@ -326,7 +326,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
 
         Dim strSQL As String
 
@@ -375,7 +375,7 @@ Public Class tableContentType
 
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
 
         Dim strSQL As String
 
@@ -415,7 +415,7 @@ Public Class tableContentType
 
     End Function
 
-    Property ErrorLogFile() As String
+    Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 ErrorLogFile = ""
@@ -430,7 +430,7 @@ Public Class tableContentType
     End Property
 
 
-    Property ds() As DataSet
+    Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -438,7 +438,7 @@ Public Class tableContentType
             m_ds = value
         End Set
     End Property
-    Property dbConn() As OleDbConnection
+    Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -446,7 +446,7 @@ Public Class tableContentType
             m_dbConn = value
         End Set
     End Property
-    Property sqlTrn() As OleDbTransaction
+    Property sqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_sqlTrn
         End Get
@@ -456,7 +456,7 @@ Public Class tableContentType
     End Property
 
 
-    Property ErrMessage() As String
+    Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -522,7 +522,7 @@ Public Class tableContentType
 
 
     ' 返回当前数据集的记录index号，第一个记录是1
-    ReadOnly Property dsIndex() As Integer
+    ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

@@ -103,12 +103,12 @@ Public Class tableGSMInbox
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) Then
             m_dsIndex += 1
             Return True
@@ -117,7 +117,7 @@ Public Class tableGSMInbox
         End If
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex -= 1
             Return True
@@ -126,12 +126,12 @@ Public Class tableGSMInbox
         End If
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         Else
@@ -139,7 +139,7 @@ Public Class tableGSMInbox
         End If
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -240,7 +240,7 @@ Public Class tableGSMInbox
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
         Try
@@ -250,7 +250,7 @@ Public Class tableGSMInbox
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             Dim objRow As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
@@ -291,7 +291,7 @@ Public Class tableGSMInbox
         Return True
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim strSQL As String = getAddNewStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             Dim strSQL2 As String = "SELECT MAX(Id) as MaxId FROM " & strTableName
@@ -325,7 +325,7 @@ Public Class tableGSMInbox
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim strSQL As String = getDeleteStatement()
 
         Return ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -350,7 +350,7 @@ Public Class tableGSMInbox
         Return True
     End Function
 
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -359,7 +359,7 @@ Public Class tableGSMInbox
         End Set
     End Property
 
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then Return ""
             Return m_ErrorLogFile
@@ -369,7 +369,7 @@ Public Class tableGSMInbox
         End Set
     End Property
 
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -378,7 +378,7 @@ Public Class tableGSMInbox
         End Set
     End Property
 
-    Public Property SqlTrn() As OleDbTransaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -387,7 +387,7 @@ Public Class tableGSMInbox
         End Set
     End Property
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then Return ""
             Return m_ErrMessage
@@ -469,7 +469,7 @@ Public Class tableGSMInbox
         End Set
     End Property
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

@@ -286,7 +286,7 @@ Public Class tableGSMOutbox
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
 
         ' Data tracking pointer will be moved to first record and
         ' values will be loaded. Will return a False if no
@@ -299,7 +299,7 @@ Public Class tableGSMOutbox
 
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
 
         ' Data tracking pointer will be moved to next record and
         ' values will be loaded. Will return 
@@ -315,7 +315,7 @@ Public Class tableGSMOutbox
 
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
 
         ' Data tracking pointer will be moved to previous record and
         ' values will be loaded. Will return 
@@ -331,7 +331,7 @@ Public Class tableGSMOutbox
 
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
 
         m_dsIndex = vRow
 
@@ -339,14 +339,14 @@ Public Class tableGSMOutbox
         Return LoadSearchedResult(m_dsIndex)
 
     End Function
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         ' Check for the end of record.
         ' If end of record. Returns True, otherwise, False.
 
         Return (m_ds.Tables(strTableName).Rows.Count <= m_dsIndex)
 
     End Function
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         ' Returns the total number of records found based on the 
         ' search query given earlier.
 
@@ -704,7 +704,7 @@ Public Class tableGSMOutbox
     ' Get the whole tables based on the WhereExpression given
     ' If no WhereExpression given, the whole table will be returned as DataSet
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
 
         ' Search for the records based on the searching criteria given and
         ' return a DataSet as a result of query
@@ -724,7 +724,7 @@ Public Class tableGSMOutbox
 
     End Function
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         ' Write the data into database
         ' Set the ErrMsg property in case of any error. Return False
         ' Return True if succesful.
@@ -845,7 +845,7 @@ Public Class tableGSMOutbox
 
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
 
         ' Write the data into database
         ' Set the ErrMsg property in case of any error. Return False
@@ -927,7 +927,7 @@ Public Class tableGSMOutbox
 
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
 
         ' Return True if delete successful
         ' Return False if this record is not successfully deleted and
@@ -1008,7 +1008,7 @@ Public Class tableGSMOutbox
         ' Run the query based on the search criteria given
         Return getDataSetBySQL(SQLStr, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -1022,7 +1022,7 @@ Public Class tableGSMOutbox
     End Property
 
 
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -1031,7 +1031,7 @@ Public Class tableGSMOutbox
         End Set
     End Property
 
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -1041,7 +1041,7 @@ Public Class tableGSMOutbox
     End Property
 
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -1054,7 +1054,7 @@ Public Class tableGSMOutbox
         End Set
     End Property
 
-    Public Property SqlTrn() As OleDbTransaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
 
         Get
             SqlTrn = Me.m_SqlTrn
@@ -1219,7 +1219,7 @@ Public Class tableGSMOutbox
     End Property
 
     ' The index of m_ds that is currently pointed to
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

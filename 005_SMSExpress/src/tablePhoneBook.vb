@@ -222,12 +222,12 @@ Public Class tablePhoneBook
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return Me.LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If Me.LoadSearchedResult(m_dsIndex + 1) Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -236,7 +236,7 @@ Public Class tablePhoneBook
         End If
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If Me.LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -245,19 +245,19 @@ Public Class tablePhoneBook
         End If
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return Me.LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         End If
         Return False
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -673,7 +673,7 @@ Public Class tablePhoneBook
     End Function
 
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String = "SELECT * FROM [" & Me.strTableName & "] " & WhereExpression
         m_dsIndex = 0
         Try
@@ -683,7 +683,7 @@ Public Class tablePhoneBook
         Return getDataSetBySQL(strSQL, Me.strTableName, Me.m_ds, Me.m_dbConn, m_ErrMessage, Me.m_SqlTrn)
     End Function
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim sql As String = Me.getUpdateStatement()
         If ExecSQL(sql, Me.m_dbConn, Me.m_ErrMessage, Me.m_SqlTrn) Then
             Dim dr As DataRow
@@ -760,7 +760,7 @@ Public Class tablePhoneBook
         Return True
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim sql As String = getAddNewStatement()
         If ExecSQL(sql, Me.m_dbConn, Me.m_ErrMessage, Me.m_SqlTrn) Then
             Return getSingleValueBySQL("SELECT MAX(Id) as MaxId FROM " & Me.strTableName, Me.strTableName, "MaxId", m_Id, Me.m_dbConn, m_ErrMessage, Me.m_SqlTrn)
@@ -810,7 +810,7 @@ Public Class tablePhoneBook
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim sql As String
         sql = getDeleteStatement()
         Return ExecSQL(sql, Me.m_dbConn, Me.m_ErrMessage, Me.m_SqlTrn)
@@ -835,7 +835,7 @@ Public Class tablePhoneBook
         Return True
     End Function
 
-	Public Property ds() As DataSet
+	Public Property ds() As DataSet Implements IDBClass.ds
 		Get
 			Return Me.m_ds
 		End Get
@@ -844,7 +844,7 @@ Public Class tablePhoneBook
 		End Set
 	End Property
 
-	Public Property ErrorLogFile() As String
+	Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
 		Get
 			If Me.m_ErrorLogFile Is Nothing Then
 				Return ""
@@ -857,7 +857,7 @@ Public Class tablePhoneBook
 		End Set
 	End Property
 
-	Public Property dbConn() As OleDbConnection
+	Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
 		Get
 			Return Me.m_dbConn
 		End Get
@@ -866,7 +866,7 @@ Public Class tablePhoneBook
 		End Set
 	End Property
 
-	Public Property SqlTrn() As OleDbTransaction
+	Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
 		Get
 			Return Me.m_SqlTrn
 		End Get
@@ -875,7 +875,7 @@ Public Class tablePhoneBook
 		End Set
 	End Property
 
-	Public Property ErrMessage() As String
+	Public Property ErrMessage() As String Implements IDBClass.ErrMessage
 		Get
 			If Me.m_ErrMessage Is Nothing Then
 				Return ""
@@ -1194,7 +1194,7 @@ Public Class tablePhoneBook
 	End Property
 
 
-	Public ReadOnly Property dsIndex() As Integer
+	Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
 		Get
 			Return m_dsIndex + 1
 		End Get

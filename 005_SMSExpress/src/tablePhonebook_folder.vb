@@ -73,12 +73,12 @@ Public Class tablePhonebook_folder
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) = True Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -86,7 +86,7 @@ Public Class tablePhonebook_folder
         Return False
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) = True Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -94,16 +94,16 @@ Public Class tablePhonebook_folder
         Return False
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then Return True Else Return False
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -171,7 +171,7 @@ Public Class tablePhonebook_folder
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String
 
         strSQL = "SELECT * FROM [" & strTableName & "] " & WhereExpression
@@ -185,7 +185,7 @@ Public Class tablePhonebook_folder
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim SQLStatement As String = getUpdateStatement()
         Dim row As DataRow
 
@@ -227,7 +227,7 @@ Public Class tablePhonebook_folder
         Return True
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim SQLStatement As String = getAddNewStatement()
 
         If ExecSQL(SQLStatement, m_dbConn, m_ErrMessage, m_SqlTrn) = False Then Exit Function
@@ -265,7 +265,7 @@ Public Class tablePhonebook_folder
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim SQLStatement As String = getDeleteStatement()
 
         Return ExecSQL(SQLStatement, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -379,7 +379,7 @@ Public Class tablePhonebook_folder
         End Set
     End Property
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

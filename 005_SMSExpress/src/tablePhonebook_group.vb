@@ -78,12 +78,12 @@ Public Class tablePhonebook_group : Implements IDisposable
         LoadSearchedResult = True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         MoveFirst = LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -92,7 +92,7 @@ Public Class tablePhonebook_group : Implements IDisposable
         End If
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -101,12 +101,12 @@ Public Class tablePhonebook_group : Implements IDisposable
         End If
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         MoveTo = LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         Else
@@ -114,7 +114,7 @@ Public Class tablePhonebook_group : Implements IDisposable
         End If
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         getTotalRecordsFound = m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -199,7 +199,7 @@ Public Class tablePhonebook_group : Implements IDisposable
     End Function
 
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
         Try
@@ -215,7 +215,7 @@ Public Class tablePhonebook_group : Implements IDisposable
     ' ----------------------------------
     ' -- Update Function..
     ' ----------------------------------
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String
         strSQL = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
@@ -257,7 +257,7 @@ Public Class tablePhonebook_group : Implements IDisposable
     ' -- AddNew methodc
     ' ----------------------------------
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim strSQL As String
         Dim strSQL2 As String
 
@@ -296,7 +296,7 @@ Public Class tablePhonebook_group : Implements IDisposable
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim strSQL As String
         strSQL = getDeleteStatement()
         Delete = ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -326,7 +326,7 @@ Public Class tablePhonebook_group : Implements IDisposable
     End Function
 
     ' -- Result and Error Properties
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             ds = m_ds
         End Get

@@ -73,12 +73,12 @@ Public Class tablePointsLog
 		Return True
 	End Function
 	
-	Public Function MoveFirst() As Boolean
+	Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
 		m_dsIndex = 0
 		MoveFirst = LoadSearchedResult(m_dsIndex)
 	End Function
 	
-	Public Function MoveNext() As Boolean
+	Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
 		If LoadSearchedResult(m_dsIndex + 1) Then
 			m_dsIndex = m_dsIndex + 1
 			MoveNext = True
@@ -87,7 +87,7 @@ Public Class tablePointsLog
 		MoveNext = False
 	End Function
 	
-	Public Function MovePrevious() As Boolean
+	Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
 		If LoadSearchedResult(m_dsIndex - 1) Then
 			m_dsIndex = m_dsIndex - 1
 			MovePrevious = True
@@ -96,12 +96,12 @@ Public Class tablePointsLog
 		MovePrevious = False
 	End Function
 	
-	Public Function MoveTo(ByVal vRow As Integer) As Boolean
+	Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
 		m_dsIndex = vRow
 		MoveTo = LoadSearchedResult(m_dsIndex)
 	End Function
 	
-	Public Function IsEndOfRecord() As Boolean
+	Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
 		If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
 			IsEndOfRecord = True
 			Exit Function
@@ -109,7 +109,7 @@ Public Class tablePointsLog
 		IsEndOfRecord = False
 	End Function
 	
-	Public Function getTotalRecordsFound() As Integer
+	Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
 		getTotalRecordsFound = m_ds.Tables(strTableName).Rows.Count
 	End Function
 	
@@ -175,7 +175,7 @@ Public Class tablePointsLog
 		End Try
 		Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
 	End Function
-	Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+	Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
 		Dim strSQL As String
 		strSQL = "SELECT * FROM [" & strTableName & "] " & WhereExpression
 		m_dsIndex = 0
@@ -187,7 +187,7 @@ Public Class tablePointsLog
 	End Function
 	
 	
-	Public Function Update() As Boolean
+	Public Function Update() As Boolean Implements IDBClass.Update
 		Dim strSQL As String = getUpdateStatement()
 		Dim DR As DataRow
 		If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
@@ -221,7 +221,7 @@ Public Class tablePointsLog
 		Return True
 	End Function
 
-	Public Function AddNew() As Boolean
+	Public Function AddNew() As Boolean Implements IDBClass.AddNew
 		Dim strSQL As String = getAddNewStatement()
 		If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
 			strSQL = "SELECT MAX(Id) as MaxId FROM " & strTableName
@@ -258,7 +258,7 @@ Public Class tablePointsLog
 		Return True
 	End Function
 
-	Public Function Delete() As Boolean
+	Public Function Delete() As Boolean Implements IDBClass.Delete
 		Dim strSQL As String = getDeleteStatement()
 		Return ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)
 	End Function
@@ -282,7 +282,7 @@ Public Class tablePointsLog
 		Return True
 	End Function
 	
-	Public Property ds() As DataSet
+	Public Property ds() As DataSet Implements IDBClass.ds
 		Get
 			ds = m_ds
 		End Get
@@ -290,7 +290,7 @@ Public Class tablePointsLog
 			m_ds = Value
 		End Set
 	End Property
-	Public Property ErrorLogFile() As String
+	Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
 		Get
 			If m_ErrorLogFile Is Nothing Then Return ""
 			ErrorLogFile = m_ErrorLogFile
@@ -299,7 +299,7 @@ Public Class tablePointsLog
 			m_ErrorLogFile = Value
 		End Set
 	End Property
-	Public Property dbConn() As OleDbConnection
+	Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
 		Get
 			dbConn = m_dbConn
 		End Get
@@ -307,7 +307,7 @@ Public Class tablePointsLog
 			m_dbConn = Value
 		End Set
 	End Property
-	Public Property SqlTrn() As OleDbTransaction
+	Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
 		Get
 			SqlTrn = m_SqlTrn
 		End Get
@@ -315,7 +315,7 @@ Public Class tablePointsLog
 			m_SqlTrn = Value
 		End Set
 	End Property
-	Public Property ErrMessage() As String
+	Public Property ErrMessage() As String Implements IDBClass.ErrMessage
 		Get
 			If m_ErrMessage Is Nothing Then Return ""
 			ErrMessage = m_ErrMessage
@@ -367,7 +367,7 @@ Public Class tablePointsLog
 		End Set
 	End Property
 	
-	Public ReadOnly Property dsIndex() As Integer
+	Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
 		Get
 			dsIndex = m_dsIndex + 1
 		End Get

@@ -129,12 +129,12 @@ Public Class tableSMSLog
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) = True Then
             m_dsIndex += 1
             Return True
@@ -142,7 +142,7 @@ Public Class tableSMSLog
         Return False
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) = True Then
             m_dsIndex -= 1
             Return True
@@ -150,19 +150,19 @@ Public Class tableSMSLog
         Return False
     End Function
     
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
         End If
         Return False
     End Function
     
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -302,7 +302,7 @@ Public Class tableSMSLog
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String
         strSQL = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
@@ -314,7 +314,7 @@ Public Class tableSMSLog
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String
         strSQL = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
@@ -364,7 +364,7 @@ Public Class tableSMSLog
         Return True
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim strSQL As String
         strSQL = getAddNewStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
@@ -403,7 +403,7 @@ Public Class tableSMSLog
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim strSQL As String
         strSQL = getDeleteStatement()
         Return ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -428,7 +428,7 @@ Public Class tableSMSLog
         Return True
     End Function
 
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -437,7 +437,7 @@ Public Class tableSMSLog
         End Set
     End Property
 
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -450,7 +450,7 @@ Public Class tableSMSLog
         End Set
     End Property
 
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -459,7 +459,7 @@ Public Class tableSMSLog
         End Set
     End Property
 
-	Public Property SqlTrn() As OleDbTransaction
+	Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -468,7 +468,7 @@ Public Class tableSMSLog
         End Set
     End Property
 
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -587,7 +587,7 @@ Public Class tableSMSLog
         End Set
     End Property
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

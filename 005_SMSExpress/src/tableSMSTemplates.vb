@@ -21,7 +21,7 @@ Public Class tableSMSTemplates
     End Sub
 
     Dim m_ds As DataSet
-    Public Property ds() As DataSet
+    Public Property ds() As DataSet Implements IDBClass.ds
         Get
             ds = m_ds
         End Get
@@ -32,7 +32,7 @@ Public Class tableSMSTemplates
     Dim m_dsIndex As Integer = 0
 
     Dim m_ErrorLogFile As String
-    Public Property ErrorLogFile() As String
+    Public Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -46,7 +46,7 @@ Public Class tableSMSTemplates
     End Property
 
     Dim m_dbConn As OleDbConnection
-    Public Property dbConn() As OleDbConnection
+    Public Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -56,7 +56,7 @@ Public Class tableSMSTemplates
     End Property
 
     Dim m_SqlTrn As OleDbTransaction = Nothing
-    Public Property SqlTrn() As OleDbTransaction
+    Public Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -66,7 +66,7 @@ Public Class tableSMSTemplates
     End Property
 
     Dim m_ErrMessage As String
-    Public Property ErrMessage() As String
+    Public Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -112,12 +112,12 @@ Public Class tableSMSTemplates
         Return True
     End Function
 
-    Public Function MoveFirst() As Boolean
+    Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function MoveNext() As Boolean
+    Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) = True Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -126,7 +126,7 @@ Public Class tableSMSTemplates
         End If
     End Function
 
-    Public Function MovePrevious() As Boolean
+    Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -135,17 +135,17 @@ Public Class tableSMSTemplates
         End If
     End Function
 
-    Public Function MoveTo(ByVal vRow As Integer) As Boolean
+    Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Public Function IsEndOfRecord() As Boolean
+    Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then Return True
         Return False
     End Function
 
-    Public Function getTotalRecordsFound() As Integer
+    Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -224,7 +224,7 @@ Public Class tableSMSTemplates
         Return getDataSetBySQL(strCriteria, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim strSQL As String
         strSQL = "SELECT * FROM [" & strTableName & "] " & WhereExpression
         m_dsIndex = 0
@@ -235,7 +235,7 @@ Public Class tableSMSTemplates
         Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
-    Public Function Update() As Boolean
+    Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
@@ -268,7 +268,7 @@ Public Class tableSMSTemplates
         Return True
     End Function
 
-    Public Function AddNew() As Boolean
+    Public Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim strSQL As String = getAddNewStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             Return getSingleValueBySQL("SELECT MAX(Id) as MaxId FROM " & strTableName, strTableName, "MaxId", m_Id, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -296,7 +296,7 @@ Public Class tableSMSTemplates
         Return True
     End Function
 
-    Public Function Delete() As Boolean
+    Public Function Delete() As Boolean Implements IDBClass.Delete
         Dim strSQL As String = getDeleteStatement()
         Return ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
@@ -319,7 +319,7 @@ Public Class tableSMSTemplates
         Return True
     End Function
 
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             Return m_dsIndex + 1
         End Get

@@ -110,7 +110,7 @@ Public Class tableTempo
         Return True
     End Function
 
-    Function MoveFirst() As Boolean
+    Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
         m_dsIndex = 0
         Return LoadSearchedResult(m_dsIndex)
     End Function
@@ -119,7 +119,7 @@ Public Class tableTempo
     ''' The index moves only when the load succeeds. With 3 rows and the cursor at index 2, MoveNext
     ''' returns False and the cursor stays at 2.
     ''' </summary>
-    Function MoveNext() As Boolean
+    Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) Then
             m_dsIndex = m_dsIndex + 1
             Return True
@@ -127,7 +127,7 @@ Public Class tableTempo
         Return False
     End Function
 
-    Function MovePrevious() As Boolean
+    Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
         If LoadSearchedResult(m_dsIndex - 1) Then
             m_dsIndex = m_dsIndex - 1
             Return True
@@ -138,12 +138,12 @@ Public Class tableTempo
     ''' The index is stored even when the load fails. With 3 rows, MoveTo(5) returns False, leaves
     ''' index 5, and IsEndOfRecord then returns True.
     ''' </summary>
-    Function MoveTo(ByVal vRow As Integer) As Boolean
+    Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
         m_dsIndex = vRow
         Return LoadSearchedResult(m_dsIndex)
     End Function
 
-    Function IsEndOfRecord() As Boolean
+    Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
         ' With no rows and the index at 0, this is True.
         If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
             Return True
@@ -153,7 +153,7 @@ Public Class tableTempo
     End Function
 
     'Function to get total rows found on current working record
-    Function getTotalRecordsFound() As Integer
+    Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
         Return m_ds.Tables(strTableName).Rows.Count
     End Function
 
@@ -253,7 +253,7 @@ Public Class tableTempo
     End Function
 
     'Search all record meant user will get the complete table.
-    Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+    Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
         Dim Sql As String
 
         ' WhereExpression is appended verbatim and must carry its own keyword, for example "WHERE
@@ -271,7 +271,7 @@ Public Class tableTempo
     '-- Update Methods
 
     'Update the current working record
-    Function Update() As Boolean
+    Function Update() As Boolean Implements IDBClass.Update
         Dim Sql As String = getUpdateStatement()
         ' The database is written first. The cached row is changed only after success, and it must
         ' exist at m_dsIndex, so a search must have loaded one. On failure the function returns
@@ -324,7 +324,7 @@ Public Class tableTempo
     '-- AddNew Method
 
     'To add new record to the Database and the current working record
-    Function AddNew() As Boolean
+    Function AddNew() As Boolean Implements IDBClass.AddNew
         Dim Sql As String = getAddNewStatement()
         If ExecSQL(Sql, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             'read back the Id of the inserted record
@@ -365,7 +365,7 @@ Public Class tableTempo
     '--- Delete Methods
 
     'Delete the current working record
-    Function Delete() As Boolean
+    Function Delete() As Boolean Implements IDBClass.Delete
         ' Neither the DataSet nor the current field values are changed by a delete.
         Dim Sql As String = getDeleteStatement()
         Return ExecSQL(Sql, m_dbConn, m_ErrMessage, m_SqlTrn)
@@ -400,7 +400,7 @@ Public Class tableTempo
     '-- Property Procedure Approach
 
     'to access the current search/read dataset
-    Property ds() As DataSet
+    Property ds() As DataSet Implements IDBClass.ds
         Get
             Return m_ds
         End Get
@@ -413,7 +413,7 @@ Public Class tableTempo
 
     'The file to keep log of Add New/Update/Delete statement
     'So that you can write your own documentation generation
-    Property ErrorLogFile() As String
+    Property ErrorLogFile() As String Implements IDBClass.ErrorLogFile
         Get
             If m_ErrorLogFile Is Nothing Then
                 Return ""
@@ -425,7 +425,7 @@ Public Class tableTempo
         End Set
     End Property
 
-    Property dbConn() As OleDbConnection
+    Property dbConn() As OleDbConnection Implements IDBClass.dbConn
         Get
             Return m_dbConn
         End Get
@@ -434,7 +434,7 @@ Public Class tableTempo
         End Set
     End Property
 
-    Property SqlTrn() As OleDbTransaction
+    Property SqlTrn() As OleDbTransaction Implements IDBClass.SqlTrn
         Get
             Return m_SqlTrn
         End Get
@@ -445,7 +445,7 @@ Public Class tableTempo
     End Property
 
     'Any error message shown in searchxxxx() or Add New/Update/Delete 
-    Property ErrMessage() As String
+    Property ErrMessage() As String Implements IDBClass.ErrMessage
         Get
             If m_ErrMessage Is Nothing Then
                 Return ""
@@ -523,7 +523,7 @@ Public Class tableTempo
 
         End Set
     End Property
-    Public ReadOnly Property dsIndex() As Integer
+    Public ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
         Get
             ' Reports a one-based position. Internal index 0 reads as 1, and after one successful
             ' MoveNext it reads as 2.

@@ -154,7 +154,7 @@ Public Class tablesmsFolder
     Return getDataSetBySQL(SQLstr, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
   End Function
 
-  Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean
+  Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
     'User can enter their own WhereExpression Ex SelectAll("Order by columnName ASC")
     Dim SQLstr As String
     SQLstr = "SELECT * FROM [" & strTableName & "] " & WhereExpression
@@ -167,7 +167,7 @@ Public Class tablesmsFolder
     Return getDataSetBySQL(SQLstr, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
   End Function
 
-  Public Function Update() As Boolean
+  Public Function Update() As Boolean Implements IDBClass.Update
     Dim SQLstr As String = getUpdateStatement()
     If ExecSQL(SQLstr, m_dbConn, m_ErrMessage, m_SqlTrn) Then
       Dim row As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
@@ -203,7 +203,7 @@ Public Class tablesmsFolder
     Return True
   End Function
 
-  Public Function AddNew() As Boolean
+  Public Function AddNew() As Boolean Implements IDBClass.AddNew
     Dim SQLstr As String = getAddNewStatement()
     If ExecSQL(SQLstr, m_dbConn, m_ErrMessage, m_SqlTrn) Then
       Dim wSQLstr As String = "SELECT MAX(Id) as MaxId FROM " & strTableName
@@ -235,7 +235,7 @@ Public Class tablesmsFolder
     Return True
   End Function
 
-  Public Function Delete() As Boolean
+  Public Function Delete() As Boolean Implements IDBClass.Delete
     Dim SQLstr As String = getDeleteStatement()
     Return ExecSQL(SQLstr, m_dbConn, m_ErrMessage, m_SqlTrn)
   End Function
@@ -257,12 +257,12 @@ Public Class tablesmsFolder
     Return True
   End Function
 
-  Public Function MoveFirst() As Boolean
+  Public Function MoveFirst() As Boolean Implements IDBClass.MoveFirst
     m_dsIndex = 0
     Return LoadSearchedResult(m_dsIndex)
   End Function
 
-  Public Function MoveNext() As Boolean
+  Public Function MoveNext() As Boolean Implements IDBClass.MoveNext
     If LoadSearchedResult(m_dsIndex + 1) Then
       m_dsIndex += 1
       Return True
@@ -271,7 +271,7 @@ Public Class tablesmsFolder
     End If
   End Function
 
-  Public Function MovePrevious() As Boolean
+  Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
     If LoadSearchedResult(m_dsIndex - 1) Then
       m_dsIndex -= 1
       Return True
@@ -280,12 +280,12 @@ Public Class tablesmsFolder
     End If
   End Function
 
-  Public Function MoveTo(ByVal vRow As Integer) As Boolean
+  Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
     m_dsIndex = vRow
     Return LoadSearchedResult(m_dsIndex)
   End Function
 
-  Public Function IsEndOfRecord() As Boolean
+  Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
     If m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then
       Return True
     Else
@@ -293,7 +293,7 @@ Public Class tablesmsFolder
     End If
   End Function
 
-  Public Function getTotalRecordsFound() As Integer
+  Public Function getTotalRecordsFound() As Integer Implements IDBClass.getTotalRecordsFound
     Return m_ds.Tables(strTableName).Rows.Count
   End Function
 
@@ -404,7 +404,7 @@ Public Class tablesmsFolder
   End Property
 
   'Make dsIndex read only
-  ReadOnly Property dsIndex() As Integer
+  ReadOnly Property dsIndex() As Integer Implements IDBClass.dsIndex
     Get
       Return m_dsIndex + 1
     End Get
