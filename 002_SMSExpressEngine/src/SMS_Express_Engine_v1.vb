@@ -472,7 +472,12 @@ Public Class SMS_Express_Engine_v1
     End Function
 
     Private Function send(ByVal UserData As String, ByVal Receiver As String, ByVal Sender As String, ByVal ContentType As tableGSMOutbox.enum_content_type) As Boolean
-        openDatabase()
+        Try
+            openDatabase()
+        Catch ex As Exception
+            strErrMessage = ex.Message
+            Return False
+        End Try
         Dim tblGSMOutbox As New tableGSMOutbox(m_dbConn)
         With tblGSMOutbox
             .content_id = ContentType

@@ -669,6 +669,10 @@ Public Class tableGSMOutbox
 
     End Property
 
+    Public Enum enum_flag
+        No = 0
+    End Enum
+
     Private m_deleted As Integer
     Public Property deleted() As Integer
         Get

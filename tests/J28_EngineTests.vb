@@ -1,0 +1,57 @@
+Imports Mono.Data.Sqlite
+
+Public Class J28_EngineTests
+    Implements IDisposable
+    ' Each test points the engine (HKCU\Software\SMS Express\StartupPath) at a folder of its own.
+    Private ReadOnly m_Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "J28_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly m_Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\SMS Express")
+    Private ReadOnly m_OldPath As Object = m_Key.GetValue("StartupPath")
+
+    Public Sub New()
+        IO.Directory.CreateDirectory(m_Dir)
+        m_Key.SetValue("StartupPath", m_Dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_OldPath Is Nothing Then m_Key.DeleteValue("StartupPath", False) Else m_Key.SetValue("StartupPath", m_OldPath)
+        m_Key.Close()
+        IO.Directory.Delete(m_Dir, True)
+    End Sub
+
+    ' J28: another program queues SMS through the engine's COM name; each call leaves its Outbox row in a fresh database.
+    <Fact>
+    Public Sub J28_QueueFromAnotherProgram()
+        Dim db As String = IO.Path.Combine(m_Dir, "smsExpress.dat")
+        Using conn As New SqliteConnection("Data Source=" & db), cmd As New SqliteCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../005_SMSExpress/src/smsExpress.sql")), conn)
+            conn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim engine As Object = CreateObject("SMS_Express_Engine.SMS_Express_Engine_v1")
+        Assert.True(engine.sendMessage("it's plain", "60121111111", "Shop", False))
+        Assert.True(engine.sendMessage("flash", "60122222222", "Shop", True))
+        Assert.True(engine.SendUnicode("4F60597D", "60123333333", "Shop", False))
+        Assert.True(engine.SendUnicode("4F60", "60124444444", "Shop", True))
+        Assert.True(engine.Send8BitsData("0A0B", "60125555555", "Shop", False))
+        Assert.True(engine.Send8BitsData("0605040B8423F0", "60126666666", "Shop", True))
+
+        Dim rows As New List(Of String)
+        Using conn As New SqliteConnection("Data Source=" & db), cmd As New SqliteCommand("SELECT content_id, folder, Status_id, receiverno, sender, userdata, deleted FROM GSMOutbox ORDER BY Id", conn)
+            conn.Open()
+            Using r As SqliteDataReader = cmd.ExecuteReader()
+                While r.Read()
+                    rows.Add(String.Join("|", Enumerable.Range(0, 7).Select(Function(i) r(i).ToString())))
+                End While
+            End Using
+        End Using
+        Assert.Equal({"1|2|3|60121111111|Shop|it's plain|0", "2|2|3|60122222222|Shop|flash|0", "5|2|3|60123333333|Shop|4F60597D|0",
+                      "6|2|3|60124444444|Shop|4F60|0", "4|2|3|60125555555|Shop|0A0B|0", "3|2|3|60126666666|Shop|0605040B8423F0|0"}, rows)
+    End Sub
+
+    ' No database where StartupPath points: the call says so instead of queuing.
+    <Fact>
+    Public Sub J28_NoDatabase()
+        Dim engine As New SMS_Express_Engine.SMS_Express_Engine_v1
+        Assert.False(engine.sendMessage("hello", "60121111111", "Shop", False))
+        Assert.Contains("smsExpress.dat", engine.ErrMessage)
+    End Sub
+End Class
