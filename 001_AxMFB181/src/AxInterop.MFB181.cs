@@ -20,6 +20,31 @@ namespace AxMFB181
 		/// </summary>
 		public AxMFB181Control():base("5bc20b37-f379-46b2-98d8-f9aff6c0f52e")
 		{
+			// There is no COM here: the control object is the class of this assembly that carries the control's
+			// CLSID (stubs/MFB181), bound late like a COM object; its Advise takes the event sink (Mono's ConnectionPointCookie
+			// throws, from its finalizer too).
+			object o = Activator.CreateInstance(Array.Find(typeof(AxMFB181Control).Assembly.GetTypes(), t => !t.IsImport && t.GUID == new Guid("5bc20b37-f379-46b2-98d8-f9aff6c0f52e")));
+			ocx = (MFB181._MFB181Control) new LateBound(o).GetTransparentProxy();
+			eventMulticaster = new AxMFB181ControlEventMulticaster(this);
+			o.GetType().InvokeMember("Advise", System.Reflection.BindingFlags.InvokeMethod, null, o, new object[] { eventMulticaster });
+		}
+
+		/// <summary>
+		/// Mono's AxHost throws from these; the control has no window of its own here.
+		/// </summary>
+		public new System.Windows.Forms.ContainerControl ContainingControl { get; set; }
+		protected override void SetVisibleCore(bool value) { }
+		protected override void CreateHandle() { }
+
+		private sealed class LateBound : System.Runtime.Remoting.Proxies.RealProxy
+		{
+			private readonly object o;
+			public LateBound(object o) : base(typeof(MFB181._MFB181Control)) { this.o = o; }
+			public override System.Runtime.Remoting.Messaging.IMessage Invoke(System.Runtime.Remoting.Messaging.IMessage msg)
+			{
+				System.Runtime.Remoting.Messaging.IMethodCallMessage c = (System.Runtime.Remoting.Messaging.IMethodCallMessage) msg;
+				return new System.Runtime.Remoting.Messaging.ReturnMessage(o.GetType().InvokeMember(c.MethodName, System.Reflection.BindingFlags.InvokeMethod, null, o, c.Args), null, 0, c.LogicalCallContext, c);
+			}
 		}
 
 		/// <summary>

@@ -10,7 +10,7 @@ namespace MFB181
 /// DispId 0x6003000D with the interface.
 /// </summary>
 [ComImport, Guid("D0EAA7A7-AC68-4C33-8097-53933D7F2838"), ClassInterface((short)0)]
-    public class FBSmsMessageClass : _FBSmsMessage, FBSmsMessage
+    public partial class FBSmsMessageClass : _FBSmsMessage, FBSmsMessage
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x6003000D)]
         public virtual extern void Delete();

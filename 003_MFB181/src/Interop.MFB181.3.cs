@@ -124,7 +124,7 @@ namespace MFB181
     /// control.
     /// </summary>
     [ComImport, ComSourceInterfaces("MFB181.__MFB181Control\0\0"), Guid("5BC20B37-F379-46B2-98D8-F9AFF6C0F52E"), ClassInterface(ClassInterfaceType.None), TypeLibType((short) 0x20)]
-    public class MFB181ControlClass : _MFB181Control, MFB181Control, __MFB181Control_Event
+    public partial class MFB181ControlClass : _MFB181Control, MFB181Control, __MFB181Control_Event
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x6003002a)]
         public virtual extern bool SendSMSMessage([In, MarshalAs(UnmanagedType.BStr)] string sDest, [In, MarshalAs(UnmanagedType.BStr)] string sMessage);
