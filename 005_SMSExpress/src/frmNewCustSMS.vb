@@ -334,7 +334,7 @@ Public Class frmNewCustSMS
                         Exit Sub
                     End If
                 Next
-                endTrans(.SqlTrn)
+                endTrans(.SqlTrn, False)
                 .Dispose()
             End With
             ' Sending starts only after the commit, and DialogResult OK closes the dialog.
@@ -393,7 +393,7 @@ Public Class frmNewCustSMS
                         Exit Sub
                     End If
                 Next
-                endTrans(.SqlTrn)
+                endTrans(.SqlTrn, False)
                 .Dispose()
             End With
             frmMain.StartSendSMS()

@@ -462,7 +462,7 @@ Partial Public Class frmSMSExpress
                         With objRequest
                             .Headers.Add("sender", sender)
                             .Headers.Add("userdata", userdata)
-                            .Headers.Add("contentid", content_Id)
+                            .Headers.Add("contentid", CStr(content_Id))
                             .Headers.Add("smstime", smsTime)
                             .Headers.Add("receiver", receiver)
                             .Headers.Add("clientname", tableClientMap.ClientName)

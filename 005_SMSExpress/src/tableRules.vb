@@ -40,6 +40,14 @@ Public Class tableRules
         Unicode = 1
         PDU8BitsData = 2
     End Enum
+    Public Enum enum_appStyle
+        Hide
+        NormalFocus
+        MinimizedFocus
+        MaximizedFocus
+        NormalNoFocus
+        MinimizedNoFocus
+    End Enum
 
     Public Sub New(ByRef dbConn As System.Data.OleDb.OleDbConnection)
         m_ds = New DataSet(strTableName)
