@@ -26,6 +26,11 @@ Module modSMSExpress
 
     Sub Main()
         Application.EnableVisualStyles()
+        Application.Run(StartUp())
+    End Sub
+
+    ' Builds the main window behind the splash screen and starts its database, device and listener.
+    Public Function StartUp() As frmSMSExpress
         Dim frmMain As New frmSMSExpress
         Dim frmSplash As New frmStartUpScreen
 
@@ -46,9 +51,8 @@ Module modSMSExpress
         End With
         frmSplash.Close()
         frmSplash.Dispose()
-
-        Application.Run(frmMain)
-    End Sub
+        Return frmMain
+    End Function
 
     Private Sub showProgress(ByVal frm As frmStartUpScreen, ByVal text As String)
         frm.lblProgress.Text = text
