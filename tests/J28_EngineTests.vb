@@ -1,5 +1,3 @@
-Imports Mono.Data.Sqlite
-
 Public Class J28_EngineTests
     Implements IDisposable
     ' Each test points the engine (HKCU\Software\SMS Express\StartupPath) at a folder of its own.
@@ -22,10 +20,7 @@ Public Class J28_EngineTests
     <Fact>
     Public Sub J28_QueueFromAnotherProgram()
         Dim db As String = IO.Path.Combine(m_Dir, "smsExpress.dat")
-        Using conn As New SqliteConnection("Data Source=" & db), cmd As New SqliteCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../005_SMSExpress/src/smsExpress.sql")), conn)
-            conn.Open()
-            cmd.ExecuteNonQuery()
-        End Using
+        TestApp.NewDatabase(db)
         Dim engine As Object = CreateObject("SMS_Express_Engine.SMS_Express_Engine_v1")
         Assert.True(engine.sendMessage("it's plain", "60121111111", "Shop", False))
         Assert.True(engine.sendMessage("flash", "60122222222", "Shop", True))
@@ -34,15 +29,7 @@ Public Class J28_EngineTests
         Assert.True(engine.Send8BitsData("0A0B", "60125555555", "Shop", False))
         Assert.True(engine.Send8BitsData("0605040B8423F0", "60126666666", "Shop", True))
 
-        Dim rows As New List(Of String)
-        Using conn As New SqliteConnection("Data Source=" & db), cmd As New SqliteCommand("SELECT content_id, folder, Status_id, receiverno, sender, userdata, deleted FROM GSMOutbox ORDER BY Id", conn)
-            conn.Open()
-            Using r As SqliteDataReader = cmd.ExecuteReader()
-                While r.Read()
-                    rows.Add(String.Join("|", Enumerable.Range(0, 7).Select(Function(i) r(i).ToString())))
-                End While
-            End Using
-        End Using
+        Dim rows As List(Of String) = TestApp.Query("SELECT content_id, folder, Status_id, receiverno, sender, userdata, deleted FROM GSMOutbox ORDER BY Id", db)
         Assert.Equal({"1|2|3|60121111111|Shop|it's plain|0", "2|2|3|60122222222|Shop|flash|0", "5|2|3|60123333333|Shop|4F60597D|0",
                       "6|2|3|60124444444|Shop|4F60|0", "4|2|3|60125555555|Shop|0A0B|0", "3|2|3|60126666666|Shop|0605040B8423F0|0"}, rows)
     End Sub

@@ -250,7 +250,7 @@ Partial Public Class frmSMSExpress
     End Sub
 
     Private Sub cmnuTrayIcon_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmnuTrayIcon.Popup
-        Select Case WindowState
+        Select Case If(Visible, WindowState, FormWindowState.Minimized)
             Case FormWindowState.Minimized
                 ' Restore is offered only when the window is minimized.
                 cmnuRestore.Visible = True
@@ -571,6 +571,7 @@ Partial Public Class frmSMSExpress
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         '' close current form
+        m_CanClosed = True
         Me.Close()
     End Sub
 

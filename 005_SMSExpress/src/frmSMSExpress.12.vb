@@ -548,7 +548,7 @@ Partial Public Class frmSMSExpress
     ''' </summary>
     Private Sub ntfIcon_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ntfIcon.DoubleClick
         Try
-            Select Case Me.WindowState
+            Select Case If(Me.Visible, Me.WindowState, FormWindowState.Minimized)
                 Case FormWindowState.Minimized
                     Me.Show()
                     Me.WindowState = FormWindowState.Maximized
@@ -564,7 +564,7 @@ Partial Public Class frmSMSExpress
         Try
             Call hideFailedNotifyIcon()
 
-            Select Case Me.WindowState
+            Select Case If(Me.Visible, Me.WindowState, FormWindowState.Minimized)
                 Case FormWindowState.Minimized
                     Me.Show()
                     Me.WindowState = FormWindowState.Maximized
