@@ -54,6 +54,15 @@ Public Module TestApp
         Main().BeginInvoke(action)
     End Sub
 
+    ''' <summary>Clicks the main window's toolbar button with this caption (without waiting: it may open a modal window).</summary>
+    Public Sub ClickToolBar(ByVal caption As String)
+        Start(Sub()
+                  Dim bar As ToolBar = Main().ToolBar1
+                  Dim button As ToolBarButton = bar.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = caption)
+                  GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ToolBarButtonClickEventArgs(button)})
+              End Sub)
+    End Sub
+
     ''' <summary>Waits for an open window of type T (a message box is a Form named "MessageBoxForm" under Mono).</summary>
     Public Function WaitForm(Of T As Form)(Optional ByVal typeName As String = Nothing) As T
         Dim limit As Date = Now.AddSeconds(20)

@@ -68,7 +68,7 @@ ErrHandler:
 		' ignored.
 		On Error GoTo ErrHandler
 		
-		Shell(System.Windows.Forms.Application.StartupPath & "\showIndication.exe", AppWinStyle.MinimizedFocus)
+		Shell(System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "showIndication.exe"), AppWinStyle.MinimizedFocus)
 ErrHandler: 
 	End Sub
 	
