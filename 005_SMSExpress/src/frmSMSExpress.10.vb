@@ -268,7 +268,7 @@ Partial Public Class frmSMSExpress
                     Application.StartupPath & "\Outbox")
                 If Dir(app_path) = "" Then System.IO.Directory.CreateDirectory(app_path)
                 With fsw
-                    .Path = app_path
+                    .Path = Replace(app_path, "\", IO.Path.DirectorySeparatorChar)
                     .EnableRaisingEvents = True
                 End With
             Else

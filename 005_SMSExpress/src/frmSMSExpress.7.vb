@@ -210,7 +210,7 @@ Partial Public Class frmSMSExpress
 
         With tablePhonebook
             .SqlTrn = sqlTrn
-            If .SelectAll("WHERE phonebook_folder = " & autoSaveFolderId & " AND (phoneMobile LIKE ""*" & senderSql & "*"" OR phoneMobile = """ & senderSql & """ OR '" & sender & "' LIKE ""*"" + phoneMobile + ""*"")") = True Then
+            If .SelectAll("WHERE phonebook_folder = " & autoSaveFolderId & " AND (phoneMobile LIKE ""%" & senderSql & "%"" OR phoneMobile = """ & senderSql & """ OR '" & sender & "' LIKE ""%"" + phoneMobile + ""%"")") = True Then
                 If .MoveFirst() = False Then
 
                     If Strings.Left(senderRuleFolder, 1) = "[" And LCase(Trim(senderRuleFolder)) <> "[all]" Then
@@ -218,7 +218,7 @@ Partial Public Class frmSMSExpress
                         senderRuleFolder = Replace(senderRuleFolder, "]", "")
 
                         ruleFolderId = getPhoneBookFolderId(senderRuleFolder, sqlTrn)
-                        If .SelectAll("WHERE phonebook_folder = " & ruleFolderId & " AND (phoneMobile LIKE ""*" & senderSql & "*"" OR phoneMobile = """ & senderSql & """ OR '" & sender & "' LIKE ""*"" + phoneMobile + ""*"")") = True And .MoveFirst Then
+                        If .SelectAll("WHERE phonebook_folder = " & ruleFolderId & " AND (phoneMobile LIKE ""%" & senderSql & "%"" OR phoneMobile = """ & senderSql & """ OR '" & sender & "' LIKE ""%"" + phoneMobile + ""%"")") = True And .MoveFirst Then
                             .phonebook_folder = autoSaveFolderId
                             If .Update() = False Then
                                 MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -269,7 +269,7 @@ Partial Public Class frmSMSExpress
 
         With tablePhoneBook
             .SqlTrn = sqlTrn
-            If .SelectAll("WHERE phonebook_folder = " & autoSaveFolderId & " AND (phoneMobile LIKE ""*" & senderSql & "*"" OR phoneMobile = """ & senderSql & """ OR '" & sender & "' LIKE ""*"" + phoneMobile + ""*"")") = True And .MoveFirst() Then
+            If .SelectAll("WHERE phonebook_folder = " & autoSaveFolderId & " AND (phoneMobile LIKE ""%" & senderSql & "%"" OR phoneMobile = """ & senderSql & """ OR '" & sender & "' LIKE ""%"" + phoneMobile + ""%"")") = True And .MoveFirst() Then
                 .points = .points + IncreasePoint
                 If .points <= 0 Then
                     blnError = True
@@ -302,7 +302,7 @@ Partial Public Class frmSMSExpress
     Private Sub applyRules(ByVal sender As String, ByVal userdata As String, ByVal receiver As String)
         'validate the string
         sender = Replace(Trim(sender), "'", "''")
-        userdata = Replace(Trim(userdata), "'", "''")
+        userdata = Trim(userdata)
         receiver = Replace(Trim(receiver), "'", "''")
 
         Dim tableRules As tableRules
@@ -312,7 +312,7 @@ Partial Public Class frmSMSExpress
         Dim blnMatchSender As Boolean
         Dim lngfolder As Long
         With tableRules
-            If .SelectAll("WHERE (((InStr <> '" & userdata & "' AND MatchWholeString = 2) OR (Instr = '" & userdata & "' AND MatchWholeString = 1) OR (MatchWholeString = 0)) OR Instr = '[All]') AND Status = 1 AND (SimCard LIKE '%" & receiver & "%' OR '" & receiver & "' LIKE '%' + SimCard + '%' OR SimCard = '[All]') ORDER BY replyToSender") = True And .MoveFirst() = True Then
+            If .SelectAll("WHERE (((InStr <> '" & Replace(userdata, "'", "''") & "' AND MatchWholeString = 2) OR (Instr = '" & Replace(userdata, "'", "''") & "' AND MatchWholeString = 1) OR (MatchWholeString = 0)) OR Instr = '[All]') AND Status = 1 AND (SimCard LIKE '%" & receiver & "%' OR '" & receiver & "' LIKE '%' + SimCard + '%' OR SimCard = '[All]') ORDER BY replyToSender") = True And .MoveFirst() = True Then
                 Do While True
                     .SqlTrn = beginTrans(dbConn)
                     blnError = False
@@ -345,7 +345,7 @@ Partial Public Class frmSMSExpress
                     End If
 
                     If blnMatchSender = True Then
-                        If .MatchWholeString = 0 Then
+                        If .MatchWholeString = 0 And LCase(.InStr) <> "[all]" Then
                             If InStr(userdata, .InStr, CompareMethod.Text) <= 0 Then
                                 blnMatchSender = False
                             End If
@@ -403,13 +403,13 @@ Partial Public Class frmSMSExpress
                                         End With
                                         tablePointsLog = Nothing
 
-                                        If blnError = False And .SetInactive = 1 Then
-                                            .status = tableRules.enum_Status.Suspend
-                                            If .Update() = False Then
-                                                blnError = True
-                                            End If
-                                        End If
                                     End If
+                                End If
+                            End If
+                            If blnError = False And .SetInactive = 1 Then
+                                .status = tableRules.enum_Status.Suspend
+                                If .Update() = False Then
+                                    blnError = True
                                 End If
                             End If
                         Else
