@@ -479,7 +479,7 @@ Public Class frmNewSMS
                 m_GSMOutbox.sentTime = Now
                 m_GSMOutbox.folder = tableGSMOutbox.enum_Folder.Outbox
 
-                totalSMS = Integer.Parse(txtSMSs.Text)
+                totalSMS = Val(txtSMSs.Text)
                 ' Only receiverno changes between inserts, so every row carries the same content,
                 ' sender, status and sentTime.
                 For Each str_ReceiverNo In arrReceiverNo

@@ -574,7 +574,7 @@ Partial Public Class frmSMSExpress
             End Select
 
             ' Shows the second folder node, the Outbox, where failed items are listed.
-            tvFolder.SelectedNode = tvFolder.Nodes(1)
+            tvFolder.SelectedNode = tvFolder.Nodes(0).Nodes(1)
         Catch ex As Exception
 
         End Try
