@@ -185,6 +185,7 @@ Namespace Global.System.Data.OleDb
         Private Shared Function ToIso(ByVal text As String, ByVal culture As CultureInfo) As String
             Dim d As Date
             If Not Date.TryParse(text, culture, DateTimeStyles.NoCurrentDateDefault, d) Then Throw New InvalidCastException("Data type mismatch in criteria expression.")
+            If d.Date = Date.MinValue Then d = New Date(1899, 12, 30).Add(d.TimeOfDay) ' Jet's day 0 for a time alone
             Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
         End Function
     End Class
