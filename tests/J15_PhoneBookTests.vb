@@ -163,6 +163,7 @@ Public Class J15_PhoneBookTests
         TestApp.Start(Sub() imp.btnImport.PerformClick())
         Dim fm As frmFieldsMatching = TestApp.WaitForm(Of frmFieldsMatching)()
         TestApp.Run(Sub()
+                        fm.chkIncludeFirstRow.Checked = False
                         For Each m As String() In {({"1", "None"}), ({"2", "None"}), ({"10", "Mobile"}), ({"15", "City"})}
                             fm.lstFields.SelectedItems.Clear()
                             fm.lstFields.Items(CInt(m(0))).Selected = True

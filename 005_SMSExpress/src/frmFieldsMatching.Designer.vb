@@ -87,8 +87,8 @@ Partial Class frmFieldsMatching
         '
         'chkIncludeFirstRow
         '
-        Me.chkIncludeFirstRow.Checked = False
-        Me.chkIncludeFirstRow.CheckState = System.Windows.Forms.CheckState.Unchecked
+        Me.chkIncludeFirstRow.Checked = True
+        Me.chkIncludeFirstRow.CheckState = System.Windows.Forms.CheckState.Checked
         Me.chkIncludeFirstRow.Location = New System.Drawing.Point(238, 214)
         Me.chkIncludeFirstRow.Name = "chkIncludeFirstRow"
         Me.chkIncludeFirstRow.Size = New System.Drawing.Size(136, 18)
