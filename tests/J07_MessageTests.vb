@@ -2,6 +2,13 @@ Imports SMS_Express
 
 ''' <summary>J07, J08, J09, J13, J14, J18: composing, reading and the message lists, driven through the main window.</summary>
 Public Class J07_MessageTests
+    Implements IDisposable
+
+    ' Rows these tests queue are not left for a later test that runs the engine.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TestApp.Exec("DELETE FROM GSMOutbox WHERE receiverno LIKE '01700%' AND Status_id IN (3, 4)")
+    End Sub
+
     ' Calls a form's or control's own (non-public) handler or On... method, as a click or key press would.
     Private Shared Sub Fire(ByVal target As Object, ByVal method As String, ParamArray ByVal args() As Object)
         target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, args)
