@@ -3,7 +3,7 @@ Imports SMS_Express
 ''' <summary>J15: the phone book window (frmPhoneBookMain), each step well within the 10 s its dongle check leaves it open.</summary>
 Public Class J15_PhoneBookTests
     ' A fresh phone book window from the main window's Phone button.
-    Private Shared Function OpenBook() As frmPhoneBookMain
+    Friend Shared Function OpenBook() As frmPhoneBookMain
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Run(Sub()
                         If main.m_PhoneFrm IsNot Nothing Then main.m_PhoneFrm.Close()
@@ -34,7 +34,7 @@ Public Class J15_PhoneBookTests
         Return book.tvFolder.Nodes.Cast(Of TreeNode).SelectMany(Function(r) r.Nodes.Cast(Of TreeNode)).FirstOrDefault(Function(n) n.Text = name)
     End Function
 
-    Private Shared Sub SelectFolder(ByVal book As frmPhoneBookMain, ByVal name As String)
+    Friend Shared Sub SelectFolder(ByVal book As frmPhoneBookMain, ByVal name As String)
         TestApp.Run(Sub() book.tvFolder.SelectedNode = Folder(book, name))
     End Sub
 
@@ -175,5 +175,35 @@ Public Class J15_PhoneBookTests
         Assert.Equal({"Cy, J15||60151500003|Ipoh"}, TestApp.Query("SELECT p.FirstName, p.LastName, p.PhoneMobile, p.City FROM PhoneBook p JOIN phonebook_folder f ON f.Id = p.phonebook_folder WHERE f.folderName = 'J15 CSV' AND p.FirstName <> 'Bob'"))
         TestApp.Run(Sub() book.Close())
         IO.File.Delete(file)
+    End Sub
+End Class
+
+Public Class J15_PhoneMemoryTests
+    Implements IClassFixture(Of ModemCOM7)
+
+    ' J15: contacts exported to the SIM memory of the modem (AT+CPBS, AT+CPBW) come back into another folder with the
+    ' import from the phone (AT+CPBR); the engine holds the device.
+    <Fact>
+    Public Sub J15_ExportImportPhone()
+        ModemCOM7.Engine(True)
+        TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J15 Out', 0), ('J15 In', 0)")
+        TestApp.Exec("INSERT INTO PhoneBook (FirstName, PhoneMobile, phonebook_folder) SELECT 'Dan', '60151500004', Id FROM phonebook_folder WHERE folderName = 'J15 Out'")
+        TestApp.Exec("INSERT INTO PhoneBook (QuickName, PhoneWork, phonebook_folder) SELECT 'Eve', '6031500005', Id FROM phonebook_folder WHERE folderName = 'J15 Out'")
+        Dim book As frmPhoneBookMain = J15_PhoneBookTests.OpenBook()
+        J15_PhoneBookTests.SelectFolder(book, "J15 Out")
+        TestApp.Run(Sub()
+                        For Each itm As ListViewItem In book.lstContact.Items
+                            itm.Selected = True
+                        Next
+                    End Sub)
+        TestApp.Start(Sub() book.cmnuExportSIM.PerformClick())
+        Assert.Equal("Export contact to GSM Device successfully.", TestApp.AnswerMessageBox())
+        J15_PhoneBookTests.SelectFolder(book, "J15 In")
+        TestApp.Start(Sub() book.mnuImportGSMDevice.PerformClick())
+        TestApp.WaitUntil(Function() TestApp.Query("SELECT p.Id FROM PhoneBook p JOIN phonebook_folder f ON f.Id = p.phonebook_folder WHERE f.folderName = 'J15 In'").Count = 2, 60)
+        Assert.Equal("2 contact(s) imported from GSM Device.", TestApp.AnswerMessageBox())
+        Assert.Equal({"Dan|60151500004", "Eve|6031500005"}, TestApp.Query("SELECT p.FirstName, p.PhoneMobile FROM PhoneBook p JOIN phonebook_folder f ON f.Id = p.phonebook_folder WHERE f.folderName = 'J15 In' ORDER BY p.FirstName"))
+        Assert.Equal({"AT+CPBS=""SM"",""SM""", "AT+CPBW=,""60151500004"",,""Dan""", "AT+CPBW=,""6031500005"",,""Eve""", "AT+CPBR=?", "AT+CPBR=1"}, ModemCOM7.Log().Where(Function(l) l.Contains("+CPB")).SkipWhile(Function(l) Not l.EndsWith(",""SM""")).Take(5))
+        TestApp.Run(Sub() book.Close())
     End Sub
 End Class
