@@ -28,6 +28,13 @@ Public Class ModemCOM7
         TestApp.WaitUntil(Function() frm.tbStartStopSMSEngine.Text = caption)
     End Sub
 
+    ''' <summary>Starts the engine and waits until it has sent what other tests left queued (a +CMT: that comes in while
+    ''' the program waits for a reply is lost, as with a real modem).</summary>
+    Public Shared Sub EngineIdle()
+        Engine(True)
+        TestApp.WaitUntil(Function() TestApp.Query("SELECT Id FROM GSMOutbox WHERE Status_id IN (3, 4, 5) AND deleted = 0").Count = 0, 180)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Engine(False)
         m_Socat.Kill()
@@ -82,7 +89,7 @@ Public Class J10_GsmModemTests
     <Fact>
     Public Sub J10_Send()
         Dim frm As frmSMSExpress = TestApp.Main()
-        ModemCOM7.Engine(True)
+        ModemCOM7.EngineIdle()
         TestApp.Run(Sub() frm.tvFolder.SelectedNode = frm.tvFolder.Nodes(0).Nodes(0))
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, folder, sender) VALUES (1, '+60123456789', 'hellohello w7 €', 3, 2, 'w7')," &
                      "(5, '+60123456780', '00480065006C006C006F0020004E00E5', 3, 2, 'w7'), (3, '+60123456781', '0605040B8423F0C0FFEE', 3, 2, 'w7'), (1, '6012x', 'w7 refused', 3, 2, 'w7')")
@@ -105,7 +112,7 @@ Public Class J10_GsmModemTests
     <Fact>
     Public Sub J11_Receive()
         Dim frm As frmSMSExpress = TestApp.Main()
-        ModemCOM7.Engine(True)
+        ModemCOM7.EngineIdle()
         Dim inbox As String = IO.Path.GetFullPath("InboxW7")
         If IO.Directory.Exists(inbox) Then IO.Directory.Delete(inbox, True)
         modSMSExpress.globSaveSetting("Field_Output_Incoming_SMS", "1")
