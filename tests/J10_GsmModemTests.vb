@@ -85,7 +85,7 @@ Public Class J10_GsmModemTests
     End Sub
 
     ' J10: the outbox thread sends 7-bit, UCS2 and 8-bit-with-UDH rows as PDUs (SMSC field, septets, demo trailer), logs them
-    ' and moves them to Sent Items; the row whose PDU the modem refuses (ERROR) becomes Failed with the fail tray icon.
+    ' and moves them to Sent Items; the row whose PDU the modem refuses (+CMS ERROR) becomes Failed with the fail tray icon.
     <Fact>
     Public Sub J10_Send()
         Dim frm As frmSMSExpress = TestApp.Main()
@@ -126,7 +126,7 @@ Public Class J10_GsmModemTests
             IO.File.Move(ModemCOM7.Folder & "/w7.tmp", ModemCOM7.Folder & "/in/w7-" & i & ".pdu")
         Next
         Dim sql As String = "SELECT folder, content_id, sender, receiverno, Status_id, userdata, smsTime FROM GSMOutbox WHERE Id > " & lastId & " AND '60123456789' IN (sender, receiverno) ORDER BY folder, content_id"
-        TestApp.WaitUntil(Function() TestApp.Query(sql).Count = 3, 60)
+        TestApp.WaitUntil(Function() TestApp.Query(sql).Count = 3 AndAlso IO.Directory.Exists(inbox) AndAlso IO.Directory.GetFiles(inbox).Length = 2, 60)
         modSMSExpress.globSaveSetting("Field_Output_Incoming_SMS", "0")
         TestApp.Run(Sub() frm.InitGlobSetting())
         Dim rows As List(Of String) = TestApp.Query(sql)
