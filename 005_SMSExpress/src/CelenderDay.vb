@@ -67,9 +67,9 @@ Partial Public Class CelenderDay
         lbl.AutoSize = True
         lbl.Font = New Font("Arial", 7)
         lbl.Text = Note
-        ' Width is read while AutoSize is on, so it fits the text. AutoSize is then turned off to
-        ' fix the height at 12 while keeping that width.
-        Dim width As Integer = lbl.Width
+        ' The width that fits the text is kept when AutoSize is turned off to fix the height at 12
+        ' (PreferredWidth: Mono sizes an AutoSize label only once it is shown).
+        Dim width As Integer = lbl.PreferredWidth
         lbl.AutoSize = False
         lbl.Height = 12
         lbl.Width = width
@@ -115,9 +115,9 @@ Partial Public Class CelenderDay
             .lstView.BeginUpdate()
             Dim itm As ListViewItem, newItm As ListViewItem
             For Each itm In m_LstView.Items
-                ' A ListViewItem can belong to only one ListView, so each item is cloned before it
-                ' is added to the viewer's list.
-                newItm = itm.Clone
+                ' A ListViewItem can belong to only one ListView, so each item is copied before it
+                ' is added to the viewer's list (Mono paints no sub-items of a Clone).
+                newItm = New ListViewItem({itm.Text, itm.SubItems(1).Text})
 
                 .lstView.Items.Add(newItm)
             Next

@@ -291,6 +291,8 @@ Public Class frmGSMSetting
         If lstServices.Items.Count <= 0 Then
             TabControl1.SelectedIndex = 0
         End If
+        ' Mono raises no SelectedIndexChanged for a tab chosen before the form is shown: fill that tab here.
+        TabControl1_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub btnServiceNew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnServiceNew.Click
@@ -644,9 +646,9 @@ Public Class frmGSMSetting
                 Dim tblCOMPort = New tableCOMPort(m_DbConn)
                 With tblCOMPort
                     If .searchByname(cboCOMPortInit.Text, True) And .MoveFirst Then
-                        ' The init text is saved as typed, including line breaks, with no
-                        ' trimming.
-                        .InitString = txtInitString.Text
+                        ' The init lines are saved as typed, with no trimming, one per CRLF line
+                        ' (what InitGSMDevice splits on; Mono's TextBox.Text breaks lines with LF).
+                        .InitString = Join(txtInitString.Lines, vbCrLf)
                         If Not .Update() Then
                             MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Else

@@ -444,7 +444,7 @@ Public Class frmOption
             ' This writes under HKEY_LOCAL_MACHINE, so it needs rights to write that key. Any
             ' failure is caught below and only logged, and the other settings have already been
             ' saved.
-            objReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+            objReg = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
             If Me.chkStartUp.Checked Then
                 objReg.SetValue("SMS Express", Application.ExecutablePath)
             Else

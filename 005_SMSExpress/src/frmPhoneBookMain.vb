@@ -760,20 +760,15 @@ Public Class frmPhoneBookMain
         End If
     End Sub
     Private Sub mnuHelpIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpIndex.Click
-        Call System.Windows.Forms.Help.ShowHelp(Me, Help_Url_File, _
-                        HelpNavigator.Index, _
-                        Nothing)
+        Call System.Windows.Forms.Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuHelpSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpSearch.Click
-        Call System.Windows.Forms.Help.ShowHelp(Me, Help_Url_File, _
-                        HelpNavigator.Find, "")
+        Call System.Windows.Forms.Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuHelpContents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpContents.Click
-        Call System.Windows.Forms.Help.ShowHelp(Me, Help_Url_File, _
-                                HelpNavigator.TableOfContents, _
-                                Nothing)
+        Call System.Windows.Forms.Help.ShowHelp(Me, Help_Url_File)
     End Sub
     ''' <summary>
     ''' A successful import reloads the current folder and calls InitPublicVariables on the main

@@ -450,16 +450,16 @@ Public Class frmRulesMain
     End Sub
 
     Private Sub mnuHelpIndex_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpIndex.Click
-        Help.ShowHelp(Me, modSMSExpress.Help_Url_File, HelpNavigator.Index, Nothing)
+        Help.ShowHelp(Me, modSMSExpress.Help_Url_File)
     End Sub
 
 
     Private Sub mnuHelpSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpSearch.Click
-        Help.ShowHelp(Me, modSMSExpress.Help_Url_File, HelpNavigator.Find, "")
+        Help.ShowHelp(Me, modSMSExpress.Help_Url_File)
     End Sub
 
     Private Sub mnuHelpContents_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuHelpContents.Click
-        Help.ShowHelp(Me, modSMSExpress.Help_Url_File, HelpNavigator.TableOfContents, Nothing)
+        Help.ShowHelp(Me, modSMSExpress.Help_Url_File)
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click

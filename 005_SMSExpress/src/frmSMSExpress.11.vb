@@ -323,15 +323,15 @@ Partial Public Class frmSMSExpress
 
 
     Private Sub mnuHelpSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpSearch.Click
-        Call Help.ShowHelp(Me, Help_Url_File, HelpNavigator.Find, "")
+        Call Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIndex.Click
-        Call Help.ShowHelp(Me, Help_Url_File, HelpNavigator.Index, Nothing)
+        Call Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuHelpContents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpContents.Click
-        Call Help.ShowHelp(Me, Help_Url_File, HelpNavigator.TableOfContents, Nothing)
+        Call Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnu8BitsData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu8BitsData.Click

@@ -84,15 +84,15 @@ Public Class frmScheduler
     End Sub
 
     Private Sub mnuHelpIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpIndex.Click
-        Help.ShowHelp(Me, Help_Url_File, HelpNavigator.Index, Nothing)
+        Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuHelpSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpSearch.Click
-        Help.ShowHelp(Me, Help_Url_File, HelpNavigator.Find, "")
+        Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuHelpContents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpContents.Click
-        Help.ShowHelp(Me, Help_Url_File, HelpNavigator.TableOfContents, Nothing)
+        Help.ShowHelp(Me, Help_Url_File)
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
