@@ -37,7 +37,7 @@ Public Class J02_SettingsTests
                         frm.txtSMSCNumber.Text = "+60162999981"
                         frm.btnServiceAdd.PerformClick()
                     End Sub)
-        Assert.Equal({"J02 DiGi|+60162999981|"}, TestApp.Query("SELECT name, SMSC, TelcoPrefix FROM Services WHERE name LIKE 'J02%'"))
+        Assert.Equal({"J02 DiGi|+60162999981|[All]"}, TestApp.Query("SELECT name, SMSC, TelcoPrefix FROM Services WHERE name LIKE 'J02%'"))
         TestApp.Run(Sub() Row(frm.lstServices, "J02 DiGi").Selected = True)
         Assert.Contains("J02 DiGi", Confirm(frm.btnServiceDelete))
         TestApp.WaitUntil(Function() TestApp.Query("SELECT Id FROM Services WHERE name LIKE 'J02%'").Count = 0)

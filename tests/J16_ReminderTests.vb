@@ -20,7 +20,7 @@ Public Class J16_ReminderTests
                           add.btnSave.PerformClick()
                       End Sub)
         Assert.Contains("successfully", TestApp.AnswerMessageBox(DialogResult.No))
-        Assert.Equal({"J16 rent|0|17|15|5|" & Now.Month & "|Rent due|60111600001"}, TestApp.Query("SELECT Note, taskCategory, myDay, myHour, myMinute, myMonth, message, receiverno FROM Tasks WHERE Note LIKE 'J16%'"))
+        Assert.Equal({"J16 rent|0|17|15|5|" & Now.Month & "|Rent due|60111600001"}, TestApp.Query("SELECT Note, taskCategory, myDay, myHour, myMinute, myMonth, message, receiverno FROM Tasks WHERE Note LIKE 'J16 rent%'"))
         TestApp.WaitUntil(Function() cell().txtNote.Controls.Cast(Of Label).Any(Function(l) l.Text = "J16 rent" AndAlso l.Width > 10))
 
         TestApp.Start(Sub() GetType(CelenderDay).GetMethod("CelenderDay_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cell(), {Nothing, EventArgs.Empty}))
@@ -44,11 +44,11 @@ Public Class J16_ReminderTests
                         add.btnSave.PerformClick()
                     End Sub)
         TestApp.WaitUntil(Function() list.lstTasks.Items.Cast(Of ListViewItem).Any(Function(i) i.Text = "J16 rent paid"))
-        Assert.Equal({"J16 rent paid"}, TestApp.Query("SELECT Note FROM Tasks WHERE Note LIKE 'J16%'"))
+        Assert.Equal({"J16 rent paid"}, TestApp.Query("SELECT Note FROM Tasks WHERE Note LIKE 'J16 rent%'"))
         TestApp.Run(Sub() list.lstTasks.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "J16 rent paid").Selected = True)
         TestApp.Start(Sub() list.btnDelete.PerformClick())
         TestApp.AnswerMessageBox(DialogResult.Yes)
-        TestApp.WaitUntil(Function() TestApp.Query("SELECT Id FROM Tasks WHERE Note LIKE 'J16%'").Count = 0)
+        TestApp.WaitUntil(Function() TestApp.Query("SELECT Id FROM Tasks WHERE Note LIKE 'J16 rent%'").Count = 0)
         TestApp.Run(Sub()
                         list.Close()
                         sch.Close()
@@ -65,5 +65,6 @@ Public Class J16_ReminderTests
         TestApp.WaitUntil(Function() rows().Count = 2, 30)
         Threading.Thread.Sleep(21000)
         Assert.Equal({"60111600002|J16 due|SMS Reminder", "60111600003|J16 due|SMS Reminder"}, rows())
+        TestApp.Exec("DELETE FROM GSMOutbox WHERE receiverno LIKE '6011160000%'; DELETE FROM Tasks WHERE Note = 'J16 daily'")
     End Sub
 End Class

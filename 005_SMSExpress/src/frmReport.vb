@@ -86,7 +86,7 @@ Public Class frmReport
             ' opens.
             writer.Close()
             fileStream.Close()
-            Shell("Notepad " & sFile, AppWinStyle.MaximizedFocus)
+            Shell("Notepad """ & sFile & """", AppWinStyle.MaximizedFocus)
         Else
             MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -135,7 +135,7 @@ Public Class frmReport
             writer.WriteLine("Total SMS(s) : " & CStr(lTotalSMS))
             writer.Close()
             fileStream.Close()
-            Shell("Notepad " & sFile, AppWinStyle.MaximizedFocus)
+            Shell("Notepad """ & sFile & """", AppWinStyle.MaximizedFocus)
         Else
             MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If

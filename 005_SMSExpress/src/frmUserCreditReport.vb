@@ -136,7 +136,7 @@ Public Class frmUserCreditReport
             ' The writer is closed before Notepad starts so the text is flushed to disk.
             sw.Close()
             fsReport.Close()
-            Shell("Notepad " & strfilePath, AppWinStyle.MaximizedFocus)
+            Shell("Notepad """ & strfilePath & """", AppWinStyle.MaximizedFocus)
         Else
             MessageBox.Show(strErr, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -179,7 +179,7 @@ Public Class frmUserCreditReport
             sw.WriteLine("Total SMS(s) : " & TotalSms)
             sw.Close()
             fsReport.Close()
-            Shell("Notepad " & strfilePath, AppWinStyle.MaximizedFocus)
+            Shell("Notepad """ & strfilePath & """", AppWinStyle.MaximizedFocus)
         Else
             MessageBox.Show(strErr, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If

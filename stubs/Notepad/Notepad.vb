@@ -1,5 +1,5 @@
-' Stand-in for Windows Notepad, which the reports open with Shell("Notepad " & file): a window showing that text file.
-' Like Notepad it reads the whole command tail as the file name (the report names hold spaces and come unquoted).
+' Stand-in for Windows Notepad, which the reports open with Shell("Notepad ..."): a window showing that text file.
+' Like Notepad it takes the whole command tail as the file name.
 Module Notepad
     Sub Main(ByVal args As String())
         Dim file As String = String.Join(" ", args)
