@@ -112,7 +112,7 @@ Public Class J02_SettingsTests
     Public Sub J05_Options()
         Dim main As frmSMSExpress = TestApp.Main()
         Dim keys As String() = {"Field_Failed_SMS_MET", "Field_Failed_Receiver", "Field_Enable_Outbox", "Field_Outbox_Path", "Field_Startup"}
-        Dim old As String() = keys.Select(Function(k) GetSetting("SMS Express", "Settings", k, Nothing)).ToArray()
+        Dim old As String() = keys.Select(Function(k) GetSetting("SMS Express", "Settings", k, "")).ToArray()
         Dim outbox As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "J05Outbox")
         Try
             Dim frm As frmOption = Open(Of frmOption)(main.mnuOptions)
@@ -178,7 +178,7 @@ Public Class J02_SettingsTests
             Assert.Equal(Application.ExecutablePath, Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run").GetValue("SMS Express"))
         Finally
             For i As Integer = 0 To keys.Length - 1
-                If old(i) Is Nothing Then DeleteSetting("SMS Express", "Settings", keys(i)) Else SaveSetting("SMS Express", "Settings", keys(i), old(i))
+                If old(i) = "" Then DeleteSetting("SMS Express", "Settings", keys(i)) Else SaveSetting("SMS Express", "Settings", keys(i), old(i))
             Next
             TestApp.Run(Sub() main.InitGlobSetting())
         End Try
