@@ -67,9 +67,9 @@ Public Class frmSMSHistory
                     values(1) = IIf(IsDBNull(row("FolderName")), "", row("FolderName"))
                 End If
                 values(2) = CStr(row("userdata"))
-                ' Content ids 5, 6, 9 and 10 hold Unicode as hex code text.
                 Select Case CInt(row("content_id"))
-                    Case 5, 6, 9, 10
+                    Case tableGSMOutbox.enum_content_type._Unicode, tableGSMOutbox.enum_content_type._Unicode_Flash, _
+                         tableGSMOutbox.enum_content_type._Unicode_Report, tableGSMOutbox.enum_content_type._Unicode_Flash_Report
                         values(2) = New clsUnicodeConvert().HexcodeToUnicode(values(2))
                 End Select
                 Dim item As New ListViewItem(values)
