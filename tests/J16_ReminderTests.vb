@@ -9,7 +9,7 @@ Public Class J16_ReminderTests
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Run(Sub() main.mnuScheduler.PerformClick())
         Dim sch As frmScheduler = TestApp.WaitForm(Of frmScheduler)()
-        Dim cell As Func(Of CelenderDay) = Function() sch.Celender.pnlMonth.Controls.Cast(Of CelenderDay)().First(Function(c) c.Day = "17")
+        Dim cell As Func(Of CelenderDay) = Function() sch.Celender.pnlMonth.Controls.Cast(Of CelenderDay)().FirstOrDefault(Function(c) c.Day = "17")
         TestApp.Start(Sub() cell().cmnuAddTask.PerformClick())
         Dim add As frmAddTask = TestApp.WaitForm(Of frmAddTask)()
         TestApp.Start(Sub()
@@ -21,7 +21,8 @@ Public Class J16_ReminderTests
                       End Sub)
         Assert.Contains("successfully", TestApp.AnswerMessageBox(DialogResult.No))
         Assert.Equal({"J16 rent|0|17|15|5|" & Now.Month & "|Rent due|60111600001"}, TestApp.Query("SELECT Note, taskCategory, myDay, myHour, myMinute, myMonth, message, receiverno FROM Tasks WHERE Note LIKE 'J16 rent%'"))
-        TestApp.WaitUntil(Function() cell().txtNote.Controls.Cast(Of Label).Any(Function(l) l.Text = "J16 rent" AndAlso l.Width > 10))
+        ' Mono may run the check while the calendar is being redrawn, before the days are numbered again.
+        TestApp.WaitUntil(Function() cell() IsNot Nothing AndAlso cell().txtNote.Controls.Cast(Of Label).Any(Function(l) l.Text = "J16 rent" AndAlso l.Width > 10))
 
         TestApp.Start(Sub() GetType(CelenderDay).GetMethod("CelenderDay_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cell(), {Nothing, EventArgs.Empty}))
         Dim view As frmScheduleViewer = TestApp.WaitForm(Of frmScheduleViewer)()
