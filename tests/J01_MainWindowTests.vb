@@ -17,12 +17,40 @@ Public Class J01_MainWindowTests
         Assert.Equal(Application.StartupPath, CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\SMS Express").GetValue("StartupPath")))
     End Sub
 
+    ' J01: the splash paints each progress line while the start goes on (its label is a window of its own).
+    <Fact>
+    Public Sub J01_SplashShowsProgress()
+        Dim showProgress As Reflection.MethodInfo = GetType(modSMSExpress).GetMethod("showProgress", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        TestApp.Run(Sub()
+                        Dim painted As New List(Of String)
+                        Using splash As New frmStartUpScreen
+                            AddHandler splash.lblProgress.Paint, Sub() painted.Add(splash.lblProgress.Text)
+                            splash.Show()
+                            showProgress.Invoke(Nothing, {splash, "Loading settings ..."})
+                            Assert.Contains("Loading settings ...", painted)
+                        End Using
+                    End Sub)
+    End Sub
+
+    ' J01: a key typed in the main window (here on its toolbar) leaves the program running, though Mono looks for
+    ' a mnemonic in every control of the form, the FBUS/IrDA control among them.
+    <Fact>
+    Public Sub J01_KeyInMainWindow()
+        Dim frm As frmSMSExpress = TestApp.Main()
+        TestApp.Run(Sub()
+                        Dim msg As Message = Message.Create(frm.ToolBar1.Handle, &H102, New IntPtr(AscW("h"c)), IntPtr.Zero)
+                        frm.ToolBar1.PreProcessMessage(msg)
+                    End Sub)
+    End Sub
+
     ' J22: Help > About opens frmAbout.
     <Fact>
     Public Sub J22_About()
         TestApp.Start(Sub() TestApp.Main().mnuAbout.PerformClick())
         Dim frm As frmAbout = TestApp.WaitForm(Of frmAbout)()
+        Dim version As String = TestApp.Run(Function() frm.lblVersion.Text)
         TestApp.Run(Sub() frm.Close())
+        Assert.Matches("^Version \d+(\.\d+)+$", version)
     End Sub
 
     ' J24: the converter is not in the demo and says so.
@@ -55,5 +83,8 @@ Public Class J25_ExitTests
             Threading.Thread.Sleep(100)
         Loop
         Assert.True(frm.IsDisposed)
+        ' The tray icons go with it: Mono's finalizer would otherwise remove them after the display is gone.
+        Assert.Null(frm.ntfIcon.Icon)
+        Assert.Null(frm.ntfFail.Icon)
     End Sub
 End Class

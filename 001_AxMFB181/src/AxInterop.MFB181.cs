@@ -35,6 +35,7 @@ namespace AxMFB181
 		public new System.Windows.Forms.ContainerControl ContainingControl { get; set; }
 		protected override void SetVisibleCore(bool value) { }
 		protected override void CreateHandle() { }
+		protected override bool ProcessMnemonic(char charCode) { return false; }
 
 		private sealed class LateBound : System.Runtime.Remoting.Proxies.RealProxy
 		{

@@ -436,6 +436,9 @@ Partial Public Class frmSMSExpress
             Exit Sub
         End If
 
+        ' Mono's NotifyIcon is not in the components container; left to its finalizer it can hang the exit.
+        ntfIcon.Dispose()
+        ntfFail.Dispose()
         ClearAllGSMDevices()
 
         m_GSMEngineReceiveSMSThread.Abort()

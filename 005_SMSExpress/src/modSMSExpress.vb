@@ -57,6 +57,8 @@ Module modSMSExpress
     Private Sub showProgress(ByVal frm As frmStartUpScreen, ByVal text As String)
         frm.lblProgress.Text = text
         frm.Refresh()
+        ' The splash's label and picture are windows of their own, painted only from the message queue.
+        Application.DoEvents()
     End Sub
 
     Public Function globGetSetting(ByVal key As String, ByVal defaultValue As String) As String
