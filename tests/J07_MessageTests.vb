@@ -163,15 +163,28 @@ Public Class J07_MessageTests
         Fire(frm.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(button))
     End Sub
 
-    ' J13: a 7-bit and a Unicode message read decoded with their history; next, previous, search, delete, reply and forward.
+    ' J13: a 7-bit and a Unicode message read decoded with their history; next, previous, search, delete, reply and forward
+    ' (as the message shown: plain text after stepping back from a Unicode one).
     <Fact>
     Public Sub J13_ReadMessage()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, sender, folder, smsTime) VALUES (1, '0120000000', 'J13 hello', 1, '0170001301', 1, '1/1/2030 10:00:00'), " &
                      "(5, '0120000000', '4F60597D', 1, '0170001301', 1, '1/1/2030 10:01:00'), (1, '0170001301', 'J13 sent', 2, '0120000000', 3, '')")
-        Show(0, "J13 hello")
-        TestApp.Start(Sub() Fire(main.lstInbox, "OnDoubleClick", EventArgs.Empty))
-        Dim frm As frmReadSMS = TestApp.WaitForm(Of frmReadSMS)()
+        Dim read As Func(Of String, frmReadSMS) = Function(text)
+                                                      Show(0, text)
+                                                      TestApp.Start(Sub() Fire(main.lstInbox, "OnDoubleClick", EventArgs.Empty))
+                                                      Return TestApp.WaitForm(Of frmReadSMS)()
+                                                  End Function
+        ' Forward from the reader: the new message's text and content type; the reader closes.
+        Dim forward As Func(Of frmReadSMS, String()) = Function(reader)
+                                                           TestApp.Start(Sub() Tool(reader, reader.tbForward))
+                                                           Dim fwd As frmNewSMS = TestApp.WaitForm(Of frmNewSMS)()
+                                                           Dim shown() As String = TestApp.Run(Function() {fwd.txtMessage.Text, CStr(fwd.cboContentType.SelectedIndex)})
+                                                           TestApp.Run(Sub() fwd.Close())
+                                                           TestApp.WaitUntil(Function() Not reader.Visible)
+                                                           Return shown
+                                                       End Function
+        Dim frm As frmReadSMS = read("J13 hello")
         TestApp.Run(Sub()
                         Assert.Equal({"0170001301", "J13 hello"}, {frm.txtFrom.Text, frm.txtMessage.Text})
                         Assert.Equal({"In J13 hello", "In 你好", "Out J13 sent"}, frm.lstHistory.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text).OrderBy(Function(t) t))
@@ -180,6 +193,8 @@ Public Class J07_MessageTests
                         Tool(frm, frm.tbPrevious)
                         Assert.Equal("J13 hello", frm.txtMessage.Text)
                     End Sub)
+        Assert.Equal({"J13 hello", "0"}, forward(frm))
+        frm = read("J13 hello")
         TestApp.Start(Sub() Tool(frm, frm.ToolBarButton2))
         Dim search As frmSMSSearch = TestApp.WaitForm(Of frmSMSSearch)()
         TestApp.Run(Sub()
@@ -193,16 +208,8 @@ Public Class J07_MessageTests
                     End Sub)
         Assert.Equal({"J13 hello|1", "4F60597D|0"}, TestApp.Query("SELECT userdata, deleted FROM GSMOutbox WHERE sender = '0170001301'"))
 
-        TestApp.Start(Sub() Tool(frm, frm.tbForward))
-        Dim fwd As frmNewSMS = TestApp.WaitForm(Of frmNewSMS)()
-        TestApp.Run(Sub()
-                        Assert.Equal({"你好", "1"}, {fwd.txtMessage.Text, CStr(fwd.cboContentType.SelectedIndex)})
-                        fwd.Close()
-                    End Sub)
-        TestApp.WaitUntil(Function() Not frm.Visible)
-        Show(0, "你好")
-        TestApp.Start(Sub() Fire(main.lstInbox, "OnDoubleClick", EventArgs.Empty))
-        frm = TestApp.WaitForm(Of frmReadSMS)()
+        Assert.Equal({"你好", "1"}, forward(frm))
+        frm = read("你好")
         TestApp.Start(Sub() Tool(frm, frm.tbReply))
         Dim reply As frmNewSMS = TestApp.WaitForm(Of frmNewSMS)()
         TestApp.Run(Sub()

@@ -85,22 +85,30 @@ Public Class J10_GsmModemTests
     End Sub
 
     ' J10: the outbox thread sends 7-bit, UCS2 and 8-bit-with-UDH rows as PDUs (SMSC field, septets, demo trailer), logs them
-    ' and moves them to Sent Items; the row whose PDU the modem refuses (+CMS ERROR) becomes Failed with the fail tray icon.
+    ' and moves them to Sent Items; a long text goes in parts that fit, each with the trailer; the row whose PDU the modem
+    ' refuses (+CMS ERROR) becomes Failed with the fail tray icon.
     <Fact>
     Public Sub J10_Send()
         Dim frm As frmSMSExpress = TestApp.Main()
         ModemCOM7.EngineIdle()
         TestApp.Run(Sub() frm.tvFolder.SelectedNode = frm.tvFolder.Nodes(0).Nodes(0))
+        Dim longText As String = String.Concat(Enumerable.Repeat("w7 long text ", 20)).Substring(0, 250)
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, folder, sender) VALUES (1, '+60123456789', 'hellohello w7 €', 3, 2, 'w7')," &
-                     "(5, '+60123456780', '00480065006C006C006F0020004E00E5', 3, 2, 'w7'), (3, '+60123456781', '0605040B8423F0C0FFEE', 3, 2, 'w7'), (1, '6012x', 'w7 refused', 3, 2, 'w7')")
+                     "(5, '+60123456780', '00480065006C006C006F0020004E00E5', 3, 2, 'w7'), (3, '+60123456781', '0605040B8423F0C0FFEE', 3, 2, 'w7'), (1, '6012x', 'w7 refused', 3, 2, 'w7'), (1, '+60123456782', '" & longText & "', 3, 2, 'w7')")
         TestApp.WaitUntil(Function() TestApp.Query("SELECT Id FROM GSMOutbox WHERE sender = 'w7' AND Status_id IN (3, 5)").Count = 0, 90)
-        Assert.Equal({"+60123456789|1|3", "+60123456780|1|3", "+60123456781|1|3", "6012x|7|2"}, TestApp.Query("SELECT receiverno, Status_id, folder FROM GSMOutbox WHERE sender = 'w7' ORDER BY Id"))
-        Assert.Equal({"+60123456789|1", "+60123456780|1", "+60123456781|1"}, TestApp.Query("SELECT receiverno, Totalsms FROM smslog WHERE userdata IN ('hellohello w7 €', '00480065006C006C006F0020004E00E5', '0605040B8423F0C0FFEE') ORDER BY Id"))
+        Assert.Equal({"+60123456789|1|3", "+60123456780|1|3", "+60123456781|1|3", "6012x|7|2", "+60123456782|1|3"}, TestApp.Query("SELECT receiverno, Status_id, folder FROM GSMOutbox WHERE sender = 'w7' ORDER BY Id"))
+        Assert.Equal({"+60123456789|1", "+60123456780|1", "+60123456781|1", "+60123456782|3"}, TestApp.Query("SELECT receiverno, Totalsms FROM smslog WHERE userdata IN ('hellohello w7 €', '00480065006C006C006F0020004E00E5', '0605040B8423F0C0FFEE', '" & longText & "') ORDER BY Id"))
         Dim sent() As String = IO.File.ReadAllLines(ModemCOM7.Folder & "/sent.txt")
         Dim pdu As String = sent.First(Function(s) s.StartsWith("07910621000010F511000B910621436587F90000AA44E8329BFD4697D9"))
         Dim sms As New GSM.CSMSProtocol
         sms.importSMSSent(pdu)
         Assert.Equal("hellohello w7 € - SMS Express v2.2 (Demo) by www.textvendor.example", sms.TPUserData)
+        Dim parts As New List(Of String)
+        For Each line As String In sent.Where(Function(s) s.StartsWith("07910621000010F511000B910621436587F2"))
+            sms.importSMSSent(line)
+            parts.Add(sms.TPUserData)
+        Next
+        Assert.Equal({longText.Substring(0, 108), longText.Substring(108, 108), longText.Substring(216)}.Select(Function(t) t & " - SMS Express v2.2 (Demo) by www.textvendor.example"), parts)
         Assert.Contains("07910621000010F511000B910621436587F00008AA1000480065006C006C006F0020004E00E5", sent)
         Assert.Contains("07910621000010F551000B910621436587F100F5AA0A0605040B8423F0C0FFEE", sent)
         TestApp.WaitUntil(Function() frm.ntfFail.Visible)

@@ -75,14 +75,14 @@ Public Class J12_RulesTests
     End Sub
 
     ' Rules set up as rows: "[All]" with "contains" takes every SMS, a set-inactive rule stops after its first match, the
-    ' incoming text goes on as it came, and the point system finds its contact stored as a local number.
+    ' incoming text goes on as it came (Use Incoming Message leaves the reply empty), and the point system finds its contact stored as a local number.
     <Fact>
     Public Sub J12_RuleKinds()
         TestApp.Main()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J12 Club', 1)")
         TestApp.Exec("INSERT INTO PhoneBook (PhoneMobile, phonebook_folder, points) SELECT '0191200002', Id, 10 FROM phonebook_folder WHERE folderName = 'J12 Club'")
         TestApp.Exec("INSERT INTO Rules (sender, InStr, reply, receiverno, status, SimCard, useIncomingMsg, SetInactive, EnablePointSystem, AutoSaveFolder, IncreasePoint) VALUES " &
-                     "('[All]', '[All]', 'J12 any', '701', 1, '[All]', 0, 0, 0, '', 0), ('[All]', 'J12FWD', 'x', '702', 1, '[All]', 1, 1, 0, '', 0), " &
+                     "('[All]', '[All]', 'J12 any', '701', 1, '[All]', 0, 0, 0, '', 0), ('[All]', 'J12FWD', '', '702', 1, '[All]', 1, 1, 0, '', 0), " &
                      "('[All]', 'J12PTS', 'J12 pts', '703', 1, '[All]', 0, 0, 1, 'J12 Club', 3)")
         Receive("60191200002", "J12FWD it's J12PTS")
         Receive("60191200002", "J12FWD again")

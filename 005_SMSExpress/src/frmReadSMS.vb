@@ -168,9 +168,9 @@ Public Class frmReadSMS
                         Case Else
                             bIsUnicode = False
                     End Select
+                    ' The Forward button reads this flag to choose the content type.
+                    m_IsUnicode = bIsUnicode
                     If bIsUnicode Then
-                        ' The Forward button reads this flag to choose the content type.
-                        m_IsUnicode = True
                         Dim objConvert As New clsUnicodeConvert
                         msg = objConvert.HexcodeToUnicode(msg)
                         objConvert = Nothing

@@ -126,7 +126,7 @@ Partial Public Class frmSMSExpress
 
 
     Private Function sendRules(ByRef rulesTable As tableRules, ByVal userData As String, ByVal sender As String, ByVal receiver As String) As Boolean
-        If rulesTable.reply.Trim = "" Then Return True
+        If rulesTable.reply.Trim = "" And rulesTable.useIncomingMsg <> 1 Then Return True
         If rulesTable.replyToSender = 0 And rulesTable.receiverno.Trim = "" Then Return True
 
         Dim tableGSMOutbox As tableGSMOutbox

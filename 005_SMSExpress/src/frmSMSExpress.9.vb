@@ -41,13 +41,13 @@ Partial Public Class frmSMSExpress
                             Dim SMSTextLen As Integer
                             Dim SMSPartialCnt As Integer
                             SMSTextLen = Len(SMSText)
-                            ' Max SMS len (Exclude the UDH octets) = 160 - 7 (Octets in UDH) - 1 - 36 ////  cont.sms 6 // concatenated sms 5
-                            If SMSTextLen Mod 116 = 0 Then
+                            ' Max SMS len = 160 septets - 52 (the demo trailer added to every part) = 108
+                            If SMSTextLen Mod 108 = 0 Then
                                 ' Mod is 0 here, so the Double from "/" is a whole number and
                                 ' converts to Integer without rounding.
-                                SMSPartialCnt = SMSTextLen / 116
+                                SMSPartialCnt = SMSTextLen / 108
                             Else
-                                SMSPartialCnt = SMSTextLen \ 116 + 1
+                                SMSPartialCnt = SMSTextLen \ 108 + 1
                             End If
 
                             iTotalSMS = SMSPartialCnt
@@ -56,12 +56,11 @@ Partial Public Class frmSMSExpress
                             Do
                                 cnt1 = cnt1 + 1
 
-                                ' Each part is at most 116 chars of user text, and the demo
-                                ' trailer is added to every part, so the sent text is longer than
-                                ' 116.
-                                If Len(SMSText) > 116 Then
-                                    .SetTPUserData(SMSText.Substring(0, 116) & " - SMS Express v2.2 (Demo) by www.textvendor.example")
-                                    SMSText = SMSText.Substring(116)
+                                ' Each part is at most 108 chars of user text, so with the demo
+                                ' trailer it fits in one SMS of 160 septets.
+                                If Len(SMSText) > 108 Then
+                                    .SetTPUserData(SMSText.Substring(0, 108) & " - SMS Express v2.2 (Demo) by www.textvendor.example")
+                                    SMSText = SMSText.Substring(108)
                                 Else
                                     .SetTPUserData(SMSText & " - SMS Express v2.2 (Demo) by www.textvendor.example")
                                     SMSText = ""
@@ -177,11 +176,11 @@ Partial Public Class frmSMSExpress
                         Dim SMSTextLen As Integer
                         Dim SMSPartialCnt As Integer
                         SMSTextLen = Len(SMSText)
-                        ' Max SMS len (Exclude the UDH octets) = 160 - 7 (Octets in UDH) - 1 - 36 ////  cont.sms 6 // concatenated sms 5
-                        If SMSTextLen Mod 116 = 0 Then
-                            SMSPartialCnt = SMSTextLen / 116
+                        ' Max SMS len = 160 septets - 52 (the demo trailer added to every part) = 108
+                        If SMSTextLen Mod 108 = 0 Then
+                            SMSPartialCnt = SMSTextLen / 108
                         Else
-                            SMSPartialCnt = SMSTextLen \ 116 + 1
+                            SMSPartialCnt = SMSTextLen \ 108 + 1
                         End If
 
                         iTotalSMS = SMSPartialCnt
@@ -190,9 +189,9 @@ Partial Public Class frmSMSExpress
                         Do
                             cnt1 = cnt1 + 1
 
-                            If Len(SMSText) > 116 Then
-                                message = SMSText.Substring(0, 116) & " - SMS Express v2.2 (Demo) by www.textvendor.example"
-                                SMSText = SMSText.Substring(116)
+                            If Len(SMSText) > 108 Then
+                                message = SMSText.Substring(0, 108) & " - SMS Express v2.2 (Demo) by www.textvendor.example"
+                                SMSText = SMSText.Substring(108)
                             Else
                                 message = SMSText & " - SMS Express v2.2 (Demo) by www.textvendor.example"
                                 SMSText = ""
