@@ -32,6 +32,35 @@ Public Class J01_MainWindowTests
                     End Sub)
     End Sub
 
+    ' J01: the program started as a user starts it, with an active AT device (the modem stand-in on COM 8), connects the
+    ' device behind its splash: each init command waits short while the device's timer reads the reply.
+    <Fact>
+    Public Sub J01_StartConnectsDevice()
+        TestApp.Main()
+        Const folder As String = "ModemCOM8"
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        IO.File.Delete("COM8")
+        TestApp.NewDatabase("smsExpress.dat")
+        TestApp.Exec("INSERT INTO Services (name, SMSC, TelcoPrefix) VALUES ('W8 Service', '+60120000015', '[all]');" &
+                     "INSERT INTO COMPort (name, COM, Service_Id, SimCardNo, BaudRate, DataBits, InitString, Active, Type) VALUES ('W8 Modem', 8, last_insert_rowid(), '60129990008', 19200, 8, '', 1, 0)", "smsExpress.dat")
+        Dim modem As Process = Process.Start(New ProcessStartInfo("socat", "PTY,link=COM8,raw,echo=0 EXEC:""mono GsmModem.exe " & folder & """") With {.UseShellExecute = False})
+        Dim program As Process = Nothing
+        Dim log As String() = {}
+        Try
+            TestApp.WaitUntil(Function() IO.Directory.Exists(folder & "/in") And IO.File.Exists("COM8"))
+            program = Process.Start(New ProcessStartInfo("mono", """SMS Express.exe""") With {.UseShellExecute = False})
+            Dim limit As Date = Now.AddSeconds(30)
+            Do While log.Length < 3 And Now < limit
+                Threading.Thread.Sleep(200)
+                If IO.File.Exists(folder & "/at.log") Then log = IO.File.ReadAllLines(folder & "/at.log")
+            Loop
+        Finally
+            If program IsNot Nothing Then program.Kill()
+            modem.Kill()
+        End Try
+        Assert.Equal({"ATE0", "AT+CSCA=""+60120000015""", "AT+CMGF=0"}, log)
+    End Sub
+
     ' J01: a key typed in the main window (here on its toolbar) leaves the program running, though Mono looks for
     ' a mnemonic in every control of the form, the FBUS/IrDA control among them.
     <Fact>

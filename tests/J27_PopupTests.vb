@@ -9,12 +9,13 @@ Public Class J27_PopupTests
                         Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
                         frm.tmClose.Interval = 300
                         frm.Show()
-                        Assert.Equal(area.Height - frm.Height, frm.Top)
+                        ' Mono may report the place the window was made at until the X server answers the move.
+                        Dim corner As New Point(area.Width - frm.Width, area.Height - frm.Height)
                         Dim limit As Date = Now.AddSeconds(10)
-                        Do While frm.Left > area.Width - frm.Width AndAlso Now < limit
+                        Do While frm.Location <> corner AndAlso Now < limit
                             Application.DoEvents()
                         Loop
-                        Assert.Equal(area.Width - frm.Width, frm.Left)
+                        Assert.Equal(corner, frm.Location)
                         Do While frm.Visible AndAlso Now < limit
                             Application.DoEvents()
                         Loop

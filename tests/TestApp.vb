@@ -108,8 +108,8 @@ Public Module TestApp
         Return rows
     End Function
 
-    Public Sub Exec(ByVal sql As String)
-        Using conn As New SqliteConnection("Data Source=" & DBFile), cmd As New SqliteCommand(sql, conn)
+    Public Sub Exec(ByVal sql As String, Optional ByVal file As String = Nothing)
+        Using conn As New SqliteConnection("Data Source=" & If(file, DBFile)), cmd As New SqliteCommand(sql, conn)
             conn.Open()
             cmd.ExecuteNonQuery()
         End Using

@@ -57,8 +57,9 @@ Module modSMSExpress
     Private Sub showProgress(ByVal frm As frmStartUpScreen, ByVal text As String)
         frm.lblProgress.Text = text
         frm.Refresh()
-        ' The splash's label and picture are windows of their own, painted only from the message queue.
-        Application.DoEvents()
+        ' The splash's label and picture are windows of their own, which the form's Refresh leaves unpainted.
+        frm.lblProgress.Refresh()
+        frm.PictureBox1.Refresh()
     End Sub
 
     Public Function globGetSetting(ByVal key As String, ByVal defaultValue As String) As String
