@@ -74,15 +74,17 @@ Public Module TestApp
         Throw New TimeoutException("No window " & If(typeName, GetType(T).Name))
     End Function
 
-    ''' <summary>Closes the open message box and gives back its text.</summary>
+    ''' <summary>Closes the open message box, waits until it has gone (so that a box after it is not taken for it) and gives back its text.</summary>
     Public Function AnswerMessageBox(Optional ByVal answer As DialogResult = DialogResult.OK) As String
         Dim box As Form = WaitForm(Of Form)("MessageBoxForm")
-        Return Run(Function()
-                       Dim text As String = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box))
-                       box.DialogResult = answer
-                       box.Close()
-                       Return text
-                   End Function)
+        Dim answered As String = Run(Function()
+                                         Dim text As String = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box))
+                                         box.DialogResult = answer
+                                         box.Close()
+                                         Return text
+                                     End Function)
+        WaitUntil(Function() Not box.Visible)
+        Return answered
     End Function
 
     ''' <summary>Waits until the condition holds on the main window's thread.</summary>
