@@ -74,7 +74,8 @@ Public Module TestApp
         Throw New TimeoutException("No window " & If(typeName, GetType(T).Name))
     End Function
 
-    ''' <summary>Closes the open message box, waits until it has gone (so that a box after it is not taken for it) and gives back its text.</summary>
+    ''' <summary>Closes the open message box, waits until the code that showed it goes on (Mono's ShowDialog destroys the box's
+    ''' handle just before it returns) and gives back its text.</summary>
     Public Function AnswerMessageBox(Optional ByVal answer As DialogResult = DialogResult.OK) As String
         Dim box As Form = WaitForm(Of Form)("MessageBoxForm")
         Dim answered As String = Run(Function()
@@ -83,7 +84,7 @@ Public Module TestApp
                                          box.Close()
                                          Return text
                                      End Function)
-        WaitUntil(Function() Not box.Visible)
+        WaitUntil(Function() Not box.IsHandleCreated)
         Return answered
     End Function
 
