@@ -349,7 +349,7 @@ Public Class J07_MessageTests
                         box.txtAnswer.Text = text
                         box.btnOK.PerformClick()
                     End Sub)
-        TestApp.WaitUntil(Function() Not box.Visible)
+        TestApp.WaitUntil(Function() Not box.IsHandleCreated)
     End Sub
 
     ' J07: templates new, edit, remove and use; receivers from a contact folder, the advanced search and recent numbers.

@@ -27,6 +27,7 @@ Public Class J12_RulesTests
                         box.txtAnswer.Text = text
                         box.btnOK.PerformClick()
                     End Sub)
+        TestApp.WaitUntil(Function() Not box.IsHandleCreated)
     End Sub
 
     ' J12: a rule made in the rules window (folder, "contains", reply to the sender, point system, command) acts on an incoming SMS.

@@ -23,8 +23,10 @@ Public Class UserConnection
     ''' The first read is started here; every later read is started from StreamReceiver, which runs
     ''' on a thread-pool thread.
     ''' </summary>
-    Sub New(ByRef client As TcpClient)
+    Sub New(ByRef client As TcpClient, ByVal onReceived As cmdReceivedEventHandler)
         Me.client = client
+        ' Joined before the first read, so a request that arrives at once is not answered unhandled.
+        AddHandler cmdReceived, onReceived
 
         ' Start an asynchronous read invoking StreamReceiver to avoid lengthy operation on main thread.
         client.GetStream.BeginRead(readBuffer, 0, READ_BUFFER_SIZE, AddressOf Me.StreamReceiver, Nothing)

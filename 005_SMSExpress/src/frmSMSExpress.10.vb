@@ -31,12 +31,11 @@ Partial Public Class frmSMSExpress
 
             Do
 
-                userClient = New UserConnection(m_Listener.AcceptTcpClient)
+                userClient = New UserConnection(m_Listener.AcceptTcpClient, AddressOf OnDataReceived)
                 userClient.Name = m_ClientCount
                 System.Windows.Forms.Application.DoEvents()
                 m_ClientCount = m_ClientCount + 1
                 If m_ClientCount > 99999 Then m_ClientCount = 0
-                AddHandler userClient.cmdReceived, AddressOf OnDataReceived
             Loop While 1
 
         Catch ex As Exception
