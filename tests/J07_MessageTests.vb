@@ -230,10 +230,10 @@ Public Class J07_MessageTests
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, sender, folder, smsTime) VALUES (1, '0120000000', 'J14 move me', 2, '0170001401', 1, '1/1/2030 10:00:00')")
         TestApp.Run(Sub() main.tvFolder.SelectedNode = main.tvFolder.Nodes(0))
         TestApp.Start(Sub() main.cmnuTvNewFolder.PerformClick())
-        Answer("J14 Box")
+        TestApp.AnswerInputBox("J14 Box")
         TestApp.Run(Sub() main.tvFolder.SelectedNode = Node("J14 Box"))
         TestApp.Start(Sub() main.cmnuTvRenameFolder.PerformClick())
-        Answer("J14 Archive")
+        TestApp.AnswerInputBox("J14 Archive")
         Dim id As String = TestApp.Query("SELECT Id FROM smsFolder WHERE FolderName = 'J14 Archive'").Single()
 
         Show(0, "J14 move me")
@@ -342,16 +342,6 @@ Public Class J07_MessageTests
         IO.File.Delete(file)
     End Sub
 
-    ' Answers the next input box (templates, folder names).
-    Private Shared Sub Answer(ByVal text As String)
-        Dim box As myInputBox = TestApp.WaitForm(Of myInputBox)()
-        TestApp.Run(Sub()
-                        box.txtAnswer.Text = text
-                        box.btnOK.PerformClick()
-                    End Sub)
-        TestApp.WaitUntil(Function() Not box.IsHandleCreated)
-    End Sub
-
     ' J07: templates new, edit, remove and use; receivers from a contact folder, the advanced search and recent numbers.
     <Fact>
     Public Sub J07_TemplatesAndReceivers()
@@ -363,10 +353,10 @@ Public Class J07_MessageTests
         Dim frm As frmNewSMS = Open(Of frmNewSMS)(main.mnuNewSMS)
 
         TestApp.Start(Sub() frm.cmnuNewTemplate.PerformClick())
-        Answer("J07 see you")
+        TestApp.AnswerInputBox("J07 see you")
         TestApp.Run(Sub() frm.lstTemplates.SelectedItem = "J07 see you")
         TestApp.Start(Sub() frm.cmnuEditTemplate.PerformClick())
-        Answer("J07 see you soon")
+        TestApp.AnswerInputBox("J07 see you soon")
         TestApp.Run(Sub() frm.lstTemplates.SelectedItem = "J07 see you soon")
         TestApp.Run(Sub() Fire(frm.lstTemplates, "OnDoubleClick", EventArgs.Empty))
         Assert.Equal("J07 see you soon", TestApp.Run(Function() frm.txtMessage.Text))

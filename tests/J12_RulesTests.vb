@@ -20,16 +20,6 @@ Public Class J12_RulesTests
         Return TestApp.WaitForm(Of frmRulesMain)()
     End Function
 
-    ' Answers the input box that asks for a folder name.
-    Private Shared Sub Answer(ByVal text As String)
-        Dim box As myInputBox = TestApp.WaitForm(Of myInputBox)()
-        TestApp.Run(Sub()
-                        box.txtAnswer.Text = text
-                        box.btnOK.PerformClick()
-                    End Sub)
-        TestApp.WaitUntil(Function() Not box.IsHandleCreated)
-    End Sub
-
     ' J12: a rule made in the rules window (folder, "contains", reply to the sender, point system, command) acts on an incoming SMS.
     <Fact>
     Public Sub J12_RuleOnIncomingSMS()
@@ -37,7 +27,7 @@ Public Class J12_RulesTests
         Dim main As frmRulesMain = OpenRules()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J12 Members', 1)")
         TestApp.Start(Sub() main.mnuNewFolder.PerformClick())
-        Answer("J12 Folder")
+        TestApp.AnswerInputBox("J12 Folder")
         TestApp.Run(Sub() main.tvFolder.SelectedNode = main.tvFolder.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "J12 Folder"))
         TestApp.Start(Sub() main.mnuNewRules.PerformClick())
         Dim rule As frmRules = TestApp.WaitForm(Of frmRules)()

@@ -22,11 +22,7 @@ Public Class J15_PhoneBookTests
     ' Answers the folder name box the menu item opens and waits for the rebuilt folder tree.
     Private Shared Sub NameFolder(ByVal book As frmPhoneBookMain, ByVal item As MenuItem, ByVal name As String)
         TestApp.Start(Sub() item.PerformClick())
-        Dim box As myInputBox = TestApp.WaitForm(Of myInputBox)()
-        TestApp.Run(Sub()
-                        box.txtAnswer.Text = name
-                        box.btnOK.PerformClick()
-                    End Sub)
+        TestApp.AnswerInputBox(name)
         TestApp.WaitUntil(Function() Folder(book, name) IsNot Nothing)
     End Sub
 

@@ -88,6 +88,17 @@ Public Module TestApp
         Return answered
     End Function
 
+    ''' <summary>Answers the open input box (templates, folder names) with the text and waits, as for a message box, until
+    ''' the code that showed it goes on.</summary>
+    Public Sub AnswerInputBox(ByVal text As String)
+        Dim box As myInputBox = WaitForm(Of myInputBox)()
+        Run(Sub()
+                box.txtAnswer.Text = text
+                box.btnOK.PerformClick()
+            End Sub)
+        WaitUntil(Function() Not box.IsHandleCreated)
+    End Sub
+
     ''' <summary>Waits until the condition holds on the main window's thread.</summary>
     Public Sub WaitUntil(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim limit As Date = Now.AddSeconds(seconds)
