@@ -11,7 +11,6 @@ namespace MFB181
 {
     using System;
     using System.Runtime.InteropServices;
-    using System.Threading;
     using stdole;
 
     public enum fbSmsClass { fbSmsClassNormal, fbNoClass, fbClassFlash }
@@ -225,27 +224,15 @@ namespace MFB181
 
     internal sealed partial class __MFB181Control_EventProvider
     {
-        /// <summary>Ends every registration with the control and releases its connection point.</summary>
-        public void Finalize()
+        /// <summary>Ends every registration with the control when the provider is collected undisposed.</summary>
+        ~__MFB181Control_EventProvider()
         {
-            Monitor.Enter(this);
             try
             {
-                if (m_ConnectionPoint != null)
-                {
-                    foreach (__MFB181Control_SinkHelper pSink in m_aEventSinkHelpers)
-                        m_ConnectionPoint.Unadvise(pSink.m_dwCookie);
-                    Marshal.ReleaseComObject(m_ConnectionPoint);
-                    m_ConnectionPoint = null;
-                    m_aEventSinkHelpers = null;
-                }
+                ReleaseAllSinks();
             }
             catch (Exception)
             {
-            }
-            finally
-            {
-                Monitor.Exit(this);
             }
         }
     }

@@ -78,7 +78,7 @@ namespace MFB181
             try
             {
                 // Taken before any removal, so it still counts the sink about to be dropped.
-                int count = m_aEventSinkHelpers.Count;
+                int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
@@ -133,7 +133,7 @@ namespace MFB181
             Monitor.Enter( this ) ;
             try
             {
-                int count = m_aEventSinkHelpers.Count;
+                int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
@@ -181,7 +181,7 @@ namespace MFB181
             Monitor.Enter( this ) ;
             try
             {
-                int count = m_aEventSinkHelpers.Count;
+                int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
@@ -229,7 +229,7 @@ namespace MFB181
             Monitor.Enter( this ) ;
             try
             {
-                int count = m_aEventSinkHelpers.Count;
+                int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
@@ -277,7 +277,7 @@ namespace MFB181
             Monitor.Enter( this ) ;
             try
             {
-                int count = m_aEventSinkHelpers.Count;
+                int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
                 for (int i = 0; i < count; i++)
                 {
                     __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
@@ -311,11 +311,35 @@ namespace MFB181
             m_ConnectionPointContainer = (UCOMIConnectionPointContainer)container ;
         }
 
+        private void ReleaseAllSinks( )
+        {
+            Monitor.Enter( this ) ;
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < count; i++)
+                    {
+                        __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
+                        m_ConnectionPoint.Unadvise(pSink.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                Monitor.Exit( this ) ;
+            }
+        }
+
 	public void Dispose( )
 	{
-            Finalize() ;
-            // Finalize has already run its cleanup here, so the runtime is told not to run it
-            // again.
+            ReleaseAllSinks() ;
+            // The sinks are already released here, so the runtime is told not to run the
+            // finalizer.
             GC.SuppressFinalize( this ) ;
 	}
     }
