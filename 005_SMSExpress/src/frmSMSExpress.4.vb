@@ -1,5 +1,0 @@
-Partial Public Class frmSMSExpress
-    Inherits System.Windows.Forms.Form
-
-
-End Class
