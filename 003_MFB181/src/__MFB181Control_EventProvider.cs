@@ -32,7 +32,7 @@ namespace MFB181
             // match the interface the sink helper implements, or Advise fails.
             Guid g = new Guid( 0x1fd9c15d, 0x6553, 0x4171, 0x94, 0xfd, 0xd0, 0x5c, 0x61, 0xe8, 0xa3, 0xdd ) ;
             m_ConnectionPointContainer.FindConnectionPoint( ref g, out pCP ) ;
-            m_ConnectionPoint = (UCOMIConnectionPoint) pCP ;
+            m_ConnectionPoint = pCP ;
             // A fresh list every time Init runs. Any earlier list was already set to null when the
             // last sink was removed.
             m_aEventSinkHelpers = new ArrayList();

@@ -19,18 +19,18 @@ namespace MFB181
         /// </summary>
         public int m_dwCookie;
 
-        public void SMSSendAck(bool a, int b)
+        public void SMSSendAck(bool bAck, int iReference)
         {
             // A null delegate means nothing subscribed to this event, so the event is dropped
             // without an error.
             if (m_SMSSendAckDelegate != null)
-                m_SMSSendAckDelegate(a,b);
+                m_SMSSendAckDelegate(bAck,iReference);
         }
 
-        public void LogoAnimation(short a, short b)
+        public void LogoAnimation(short iFrame, short iFrames)
         {
             if (m_LogoAnimationDelegate != null)
-                m_LogoAnimationDelegate(a,b);
+                m_LogoAnimationDelegate(iFrame,iFrames);
         }
 
         public void IncomingLogo()
@@ -39,16 +39,16 @@ namespace MFB181
                 m_IncomingLogoDelegate();
         }
 
-        public void IncomingSMS(int a)
+        public void IncomingSMS(int iLocation)
         {
             if (m_IncomingSMSDelegate != null)
-                m_IncomingSMSDelegate(a);
+                m_IncomingSMSDelegate(iLocation);
         }
 
-        public void IncomingCall(string a)
+        public void IncomingCall(string sNumber)
         {
             if (m_IncomingCallDelegate != null)
-                m_IncomingCallDelegate(a);
+                m_IncomingCallDelegate(sNumber);
         }
 
         /*
