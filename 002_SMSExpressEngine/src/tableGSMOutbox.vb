@@ -383,11 +383,11 @@ Public Class tableGSMOutbox
     End Function
     Public Function UpdateKeepLog(ByVal LogFile As String) As Boolean
         Dim strSQL As String
-        Dim strLogFile As New System.IO.StreamWriter(LogFile, True)
+        Dim sw As New System.IO.StreamWriter(LogFile, True)
 
         strSQL = getUpdateStatement()
-        strLogFile.WriteLine(strSQL)
-        strLogFile.Close()
+        sw.WriteLine(strSQL)
+        sw.Close()
 
         Return True
     End Function
@@ -418,11 +418,11 @@ Public Class tableGSMOutbox
 
     Public Function AddNewKeepLog(ByVal LogFile As String) As Boolean
         Dim strSQL As String
-        Dim strLogFile As New System.IO.StreamWriter(LogFile, True)
+        Dim sw As New System.IO.StreamWriter(LogFile, True)
 
         strSQL = getAddNewStatement()
-        strLogFile.WriteLine(strSQL)
-        strLogFile.Close()
+        sw.WriteLine(strSQL)
+        sw.Close()
 
         Return True
     End Function
@@ -443,11 +443,11 @@ Public Class tableGSMOutbox
 
     Public Function DeleteKeepLog(ByVal LogFile As String) As Boolean
         Dim strSQL As String
-        Dim strLogFile As New System.IO.StreamWriter(LogFile, True)
+        Dim sw As New System.IO.StreamWriter(LogFile, True)
 
         strSQL = getDeleteStatement()
-        strLogFile.WriteLine(strSQL)
-        strLogFile.Close()
+        sw.WriteLine(strSQL)
+        sw.Close()
 
         Return True
     End Function
