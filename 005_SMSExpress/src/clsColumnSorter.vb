@@ -11,12 +11,12 @@ Public Class clsColumnSorter
     Private m_CurrentColumn As Integer = 0
     Private m_ColType As enum_ColType = enum_ColType.TYPE_STRING
     Private m_SortingMethod As enum_SortingMethod = enum_SortingMethod.ASE
-    Private m_Password As Integer = 0
+    Private m_SortEnabled As Integer = 0
 #End Region
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-        ' While Password is 0, every pair compares equal, so sorting leaves the order as it was.
-        If m_Password = 0 Then
+        ' While SortEnabled is 0, every pair compares equal, so sorting leaves the order as it was.
+        If m_SortEnabled = 0 Then
             Return 0
         End If
 
@@ -96,12 +96,12 @@ Public Class clsColumnSorter
         End Set
     End Property
 
-    Public Property Password() As Integer
+    Public Property SortEnabled() As Integer
         Get
-            Return m_Password
+            Return m_SortEnabled
         End Get
         Set(ByVal Value As Integer)
-            m_Password = Value
+            m_SortEnabled = Value
         End Set
     End Property
 

@@ -21,7 +21,7 @@ Public Class frmRecentContact
         For Each objItems In Me.lstContact2.Items
             sTempContact = Microsoft.VisualBasic.Right(sContact, 9)
             'string matching
-            If InStr(CStr(objItems.SubItems(1).Text), sTempContact, CompareMethod.Text) <> 0 Then
+            If InStr(objItems.SubItems(1).Text, sTempContact, CompareMethod.Text) <> 0 Then
                 Return True
             End If
         Next objItems
@@ -62,7 +62,7 @@ Public Class frmRecentContact
         tSMSLog = Nothing
 
     End Sub
-    Private Sub frmSearchContact_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRecentContact_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.InitForm()
         Catch objException As Exception

@@ -14,7 +14,7 @@ Partial Public Class frmSMSExpress
     Private Sub StopEngine()
         m_IsEngineRunning = False
         ClearAllGSMDevices()
-        Me.tbStartStopSMSEngine.ImageIndex = WM_CANCELMODE
+        Me.tbStartStopSMSEngine.ImageIndex = 31
         Me.tbStartStopSMSEngine.Text = "Start Engine"
         Me.m_lblConnectedGSM.Text = "Disconnected."
     End Sub
@@ -403,7 +403,7 @@ Partial Public Class frmSMSExpress
             trd_onlineLicence.Start()
 
             If Not m_IsEngineRunning Then
-                tbStartStopSMSEngine.ImageIndex = WM_CANCELMODE
+                tbStartStopSMSEngine.ImageIndex = 31
                 tbStartStopSMSEngine.Text = "Start Engine"
             End If
 

@@ -204,11 +204,10 @@ Partial Public Class frmSMSExpress
     Const COL_SMS_MESSAGE = 1
 
     ''' <summary>
-    ''' These are the Win32 message numbers. &amp;H11 (17) is sent to each top-level window when the
-    ''' user logs off or Windows shuts down, and &amp;H1F (31) is WM_CANCELMODE.
+    ''' The Win32 message number &amp;H11 (17), sent to each top-level window when the user logs off
+    ''' or Windows shuts down.
     ''' </summary>
     Const WM_QUERYENDSESSION As Integer = &H11
-    Const WM_CANCELMODE = &H1F
 
     Private m_AutoRecvSMS As Boolean
     Private m_CheckSMSInterval As Long

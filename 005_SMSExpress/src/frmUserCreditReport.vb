@@ -210,7 +210,7 @@ Public Class frmUserCreditReport
         End Try
     End Sub
 
-    Private Sub frmReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserCreditReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitControl()
     End Sub
 

@@ -5,7 +5,7 @@ Option Strict On
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Password is used by clsColumnSorter; set it to 1 around Me.Sort() and back to 0 after, as
+''' SortEnabled is used by clsColumnSorter; set it to 1 around Me.Sort() and back to 0 after, as
 ''' SortColumn and ReSort do.
 ''' </summary>
 Public Class myListView
@@ -38,16 +38,16 @@ Public Class myListView
     Private Function myIsNumeric(ByVal inputString As String) As Boolean
         Dim iCount As Integer
         Dim iDotCount As Integer = 0
-        Dim DasAllowedCharacters As String = "0123456789"
-        Dim DasAllowedCharacters2 As String = "-+,./"
-        Dim ch2 As Boolean = False
+        Dim strDigits As String = "0123456789"
+        Dim strNumberSymbols As String = "-+,./"
+        Dim bHasDigit As Boolean = False
 
         For iCount = 0 To inputString.Length - 1
-            If (InStr(DasAllowedCharacters, inputString.Chars(iCount)) > 0) Then
-                If Not ch2 Then
-                    ch2 = True
+            If (InStr(strDigits, inputString.Chars(iCount)) > 0) Then
+                If Not bHasDigit Then
+                    bHasDigit = True
                 End If
-            ElseIf InStr(DasAllowedCharacters2, inputString.Chars(iCount)) > 0 Then
+            ElseIf InStr(strNumberSymbols, inputString.Chars(iCount)) > 0 Then
 
             Else
                 myIsNumeric = False
@@ -55,7 +55,7 @@ Public Class myListView
             End If
         Next
 
-        If ch2 Then
+        If bHasDigit Then
             myIsNumeric = True
         Else
             myIsNumeric = False
@@ -118,16 +118,16 @@ Public Class myListView
             m_LastSortingMethod = clsColumnSorter.enum_SortingMethod.DESC
         End If
         m_LastSortingCol = iCol
-        ' Password is 1 only for the length of this Sort call and is set back to 0 after it.
-        m_ColSorter.Password = 1
+        ' SortEnabled is 1 only for the length of this Sort call and is set back to 0 after it.
+        m_ColSorter.SortEnabled = 1
         Me.Sort()
-        m_ColSorter.Password = 0
+        m_ColSorter.SortEnabled = 0
     End Sub
     Public Sub ReSort()
         If m_LastSortingCol = -1 Then Exit Sub
-        m_ColSorter.Password = 1
+        m_ColSorter.SortEnabled = 1
         Me.Sort()
-        m_ColSorter.Password = 0
+        m_ColSorter.SortEnabled = 0
     End Sub
 
     Sub SortColumn(ByVal iCol As Integer)
