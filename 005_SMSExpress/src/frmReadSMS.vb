@@ -115,7 +115,10 @@ Public Class frmReadSMS
                 ' Content ids 5, 6, 9 and 10 are treated as Unicode, and their bodies are decoded
                 ' from hex code text. Keep this list in step with the Unicode cases in LoadView.
                 Select Case CInt(objRow("content_id"))
-                    Case 5, 6, 10, 9
+                    Case tableGSMOutbox.enum_content_type._Unicode, _
+                         tableGSMOutbox.enum_content_type._Unicode_Flash, _
+                         tableGSMOutbox.enum_content_type._Unicode_Flash_Report, _
+                         tableGSMOutbox.enum_content_type._Unicode_Report
                     Case Else
                         bIsUnicode = False
                 End Select

@@ -46,7 +46,7 @@ Public Class frmRulesList
                         arrSub(COL_CONTAIN) = .InStr
                         arrSub(COL_REPLY_MESSAGE) = .reply
                         ' Fills the narrow "S" column.
-                        arrSub(3) = CInt(.replyToSender)
+                        arrSub(3) = .replyToSender
                         arrSub(4) = .receiverno
                         If .status = tableRules.enum_Status.Running Then
                             arrSub(COL_STATUS) = "Active"
@@ -102,7 +102,7 @@ Public Class frmRulesList
     End Sub
 
 
-    Private Sub frmTasksList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRulesList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         fillLstTask()
 
     End Sub
@@ -233,11 +233,10 @@ Public Class frmRulesList
                 If .searchById(CLng(lstItems.Tag), "=") And .MoveFirst Then
                     If e.NewValue = CheckState.Checked Then
                         .status = tableRules.enum_Status.Running
-                        ' Column 5 is COL_STATUS, so the text stays in step with the checkbox.
-                        lstItems.SubItems.Item(5).Text = "Active"
+                        lstItems.SubItems.Item(COL_STATUS).Text = "Active"
                     Else
                         .status = tableRules.enum_Status.Suspend
-                        lstItems.SubItems.Item(5).Text = "Inactive"
+                        lstItems.SubItems.Item(COL_STATUS).Text = "Inactive"
                     End If
                     If Not .Update() Then MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If

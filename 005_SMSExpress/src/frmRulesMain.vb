@@ -157,10 +157,10 @@ Public Class frmRulesMain
                         strItem(COL_REPLY_MESSAGE) = .reply
                         strItem(3) = .replyToSender
                         strItem(4) = .receiverno
-                        If CType(.status, tableRules.enum_Status) = tableRules.enum_Status.Running Then
-                            strItem(5) = "Active"
+                        If .status = tableRules.enum_Status.Running Then
+                            strItem(COL_STATUS) = "Active"
                         Else
-                            strItem(5) = "Inactive"
+                            strItem(COL_STATUS) = "Inactive"
                         End If
                         lstItem = New ListViewItem(strItem)
                         lstItem.Tag = .Id
@@ -297,7 +297,7 @@ Public Class frmRulesMain
 
 #Region "Menu Click  Event"
 
-    Private Sub frmPhoneBookMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRulesMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitControls()
     End Sub
 

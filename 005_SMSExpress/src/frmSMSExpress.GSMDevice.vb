@@ -159,11 +159,11 @@ ErrHandler:
 						With CType(Me.MFB.SMS, MFB181._FBSms).Inbox(i)
 							Msg_Octet7 = .Text
 							Select Case .Encoding
-								Case 1 'fbUnicode
+								Case MFB181.fbSmsMessageEncoding.fbUnicode
 									objUnicodeConvert = New clsUnicodeConvert
 									Msg_Octet7 = objUnicodeConvert.UnicodeToHexcode(Msg_Octet7)
 									Msg_Octet12 = 8
-								Case 2 'fbFlash
+								Case MFB181.fbSmsMessageEncoding.fbFlash
 									Msg_Octet12 = 245
 								Case Else
 									Msg_Octet12 = 0
