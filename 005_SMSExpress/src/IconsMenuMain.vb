@@ -72,7 +72,7 @@ Module IconsMenuMain
             sFmt.HotkeyPrefix = System.Drawing.Text.HotkeyPrefix.Show
             ' Selected is tested before HotLight, so an item in both states draws as selected.
             If CBool(EvDrawItems.State And DrawItemState.Selected) Then
-                Dim textWinth As Integer
+                Dim textWidth As Integer
                 Dim textHeight As Integer
                 sFmt.SetTabStops(30, New Single() {0})
                 Brush = New System.Drawing.Drawing2D.LinearGradientBrush(EvDrawItems.Bounds, Color.FromArgb(255, 239, 237, 222), Color.FromArgb(255, 239, 237, 222), LinearGradientMode.Horizontal)
@@ -83,9 +83,9 @@ Module IconsMenuMain
                 EvDrawItems.Graphics.DrawRectangle(New Pen(Color.DimGray), EvDrawItems.Bounds.X + 1, EvDrawItems.Bounds.Y + 1, EvDrawItems.Bounds.Width - 3, EvDrawItems.Bounds.Height)
                 ' Centres the text. With bounds 60 wide and text 40 wide this gives 30 - 20 = 10,
                 ' drawn at Left + 13.
-                textWinth = CInt(EvDrawItems.Bounds.Width / 2) - CInt(EvDrawItems.Graphics.MeasureString(Mi.Text, m_Font).Width / 2)
+                textWidth = CInt(EvDrawItems.Bounds.Width / 2) - CInt(EvDrawItems.Graphics.MeasureString(Mi.Text, m_Font).Width / 2)
                 textHeight = CInt(EvDrawItems.Bounds.Height / 2) - CInt(EvDrawItems.Graphics.MeasureString(Mi.Text, m_Font).Height / 2)
-                EvDrawItems.Graphics.DrawString(Mi.Text, m_Font, New SolidBrush(Color.Black), EvDrawItems.Bounds.Left + textWinth + 3, EvDrawItems.Bounds.Top + textHeight, sFmt)
+                EvDrawItems.Graphics.DrawString(Mi.Text, m_Font, New SolidBrush(Color.Black), EvDrawItems.Bounds.Left + textWidth + 3, EvDrawItems.Bounds.Top + textHeight, sFmt)
             ElseIf CBool(EvDrawItems.State And DrawItemState.HotLight) Then
                 sFmt.SetTabStops(60, New Single() {0})
                 'paint the background
@@ -93,7 +93,7 @@ Module IconsMenuMain
                 New Drawing2D.LinearGradientBrush(Bounds, SelectedGradientLeft, SelectedGradientRight, LinearGradientMode.Horizontal)
                 EvDrawItems.Graphics.FillRectangle(Brush, _
                 Bounds.X + 2, Bounds.Y + 1, Bounds.Width - 3, Bounds.Height - 2)
-                EvDrawItems.Graphics.DrawRectangle(Pens.Blue, Bounds.X + 1, CInt(Bounds.Y) + 1, Bounds.Width - 1, CInt(Bounds.Height) - 1)
+                EvDrawItems.Graphics.DrawRectangle(Pens.Blue, Bounds.X + 1, Bounds.Y + 1, Bounds.Width - 1, Bounds.Height - 1)
                 Brush.Dispose()
                 Brush = Nothing
 
@@ -145,7 +145,7 @@ Module IconsMenuMain
                     lBounds.Height - 3)
                     EvDrawItems.Graphics.DrawRectangle(Pens.Blue, _
                     lBounds.X - 1, _
-                    CInt(lBounds.Y + 1), _
+                    lBounds.Y + 1, _
                     lBounds.Width - 1, _
                     lBounds.Height - 3)
                     ' The icon is copied because makeShadow overwrites the pixels of the bitmap it
@@ -252,11 +252,11 @@ Module IconsMenuMain
     ''' </summary>
     Public Sub drawMenuBarItem(ByVal e As System.Windows.Forms.DrawItemEventArgs, ByVal Mi As System.Windows.Forms.MenuItem)
         If CBool(e.State And DrawItemState.HotLight) Then
-            e.Graphics.FillRectangle(New SolidBrush(SelectedGradientLeft), New Rectangle(CInt(e.Bounds.X) + 1, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
-            e.Graphics.DrawRectangle(Pens.Black, New Rectangle(CInt(e.Bounds.X) + 1, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+            e.Graphics.FillRectangle(New SolidBrush(SelectedGradientLeft), New Rectangle(e.Bounds.X + 1, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+            e.Graphics.DrawRectangle(Pens.Black, New Rectangle(e.Bounds.X + 1, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
             e.Graphics.DrawString(Mi.Text, m_Font, Brushes.Black, e.Bounds.Left + 6, e.Bounds.Top + 3)
         ElseIf CBool(e.State And DrawItemState.Selected) Then
-            e.Graphics.FillRectangle(New SolidBrush(SideBarColor), New Rectangle(CInt(e.Bounds.X) + 1, e.Bounds.Y + 1, e.Bounds.Width - 1, e.Bounds.Height - 1))
+            e.Graphics.FillRectangle(New SolidBrush(SideBarColor), New Rectangle(e.Bounds.X + 1, e.Bounds.Y + 1, e.Bounds.Width - 1, e.Bounds.Height - 1))
             ' The left, right and top edges are drawn with no bottom edge, so the open item looks
             ' joined to its drop-down.
             e.Graphics.DrawLine(Pens.Black, e.Bounds.Left + 1, e.Bounds.Top, e.Bounds.Left + 1, e.Bounds.Bottom - 1)

@@ -51,9 +51,9 @@ Public Class clsHTTPRequest
         Dim i As Integer
         Dim ret As Boolean
         If m_Fields <> "" Then
-            Row = m_Fields.Split(CStr(NEWLINE))
+            Row = m_Fields.Split(NEWLINE)
             For i = 0 To Row.Length - 1
-                Col = Row(i).Split(CStr(FIELD_VALUE_SEP))
+                Col = Row(i).Split(FIELD_VALUE_SEP)
                 If strFieldName <> Col(0) Then
                     NewFields &= Row(i) & NEWLINE
                 End If

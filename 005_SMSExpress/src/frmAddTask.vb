@@ -309,12 +309,12 @@ Public Class frmAddTask
             End If
 
             With myTasks
-                .myDay = CDate(dtpDate.Value).Day
-                .myHour = CDate(dtpTime.Value).Hour
-                .myMinute = CDate(dtpTime.Value).Minute
-                .myMonth = CDate(dtpDate.Value).Month
-                .myWeekDay = CDate(dtpDate.Value).DayOfWeek
-                .myYear = CDate(dtpDate.Value).Year
+                .myDay = dtpDate.Value.Day
+                .myHour = dtpTime.Value.Hour
+                .myMinute = dtpTime.Value.Minute
+                .myMonth = dtpDate.Value.Month
+                .myWeekDay = dtpDate.Value.DayOfWeek
+                .myYear = dtpDate.Value.Year
                 .Note = txtNote.Text.Trim
                 If chkDirectDisplay.Checked = True Then .directdisplay = 1 Else .directdisplay = 0
                 .contentType = cboContentType.SelectedIndex

@@ -92,7 +92,7 @@ Public Class myBytes
             Dim i As Integer
             Dim i2, i3 As Integer
             For i = index To m_Bytes.Length - 1
-                If m_Bytes(i) = CInt(&H0) Then
+                If m_Bytes(i) = &H0 Then
                     Exit For
                 End If
             Next

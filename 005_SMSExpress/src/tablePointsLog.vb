@@ -53,7 +53,7 @@ Public Class tablePointsLog
 		Try
 			Me.m_Id = DR.Item("Id")
 		Catch e As Exception
-			Me.m_Id = CLng("0")
+			Me.m_Id = 0
 		End Try
 		Try
 			Me.m_sender = DR.Item("sender")
@@ -68,7 +68,7 @@ Public Class tablePointsLog
 		Try
 			Me.m_points = DR.Item("points")
 		Catch e As Exception
-			Me.m_points = CLng("0")
+			Me.m_points = 0
 		End Try
 		Return True
 	End Function
