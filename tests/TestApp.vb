@@ -134,6 +134,6 @@ End Module
 Public Class ExitLast
     Implements ITestCollectionOrderer
     Public Function OrderTestCollections(ByVal collections As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
-        Return collections.OrderBy(Function(c) c.DisplayName.Contains("J25_ExitTests"))
+        Return collections.OrderBy(Function(c) c.DisplayName.Contains("ExitTests"))
     End Function
 End Class

@@ -1,7 +1,7 @@
 Imports SMS_Express
 
-''' <summary>J17 reports (opened in the Notepad stand-in) and J22 help (opened in the MONO_HELP_VIEWER program).</summary>
-Public Class J17_ReportTests
+''' <summary>Reports (opened in the Notepad stand-in) and help (opened in the MONO_HELP_VIEWER program).</summary>
+Public Class ReportTests
     ' Waits for the program whose command line holds part, stops it and gives back that command line.
     Private Shared Function StopProgram(ByVal part As String) As String
         Dim limit As Date = Now.AddSeconds(20)
@@ -28,9 +28,9 @@ Public Class J17_ReportTests
         Return IO.File.ReadAllLines(file.Replace("\", "/"))
     End Function
 
-    ' J17: the daily and monthly SMS reports and the user credit report list their rows with totals and open in Notepad.
+    ' The daily and monthly SMS reports and the user credit report list their rows with totals and open in Notepad.
     <Fact>
-    Public Sub J17_Reports()
+    Public Sub Reports()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO smslog (timestamp, receiverno, userdata, Totalsms, day, month, year) VALUES " &
                      "('2030-03-07 10:00:00', '60111700001', 'J17 first', 1, 7, 3, 2019), ('2030-03-07 11:00:00', '60111700002', 'J17 second, longer than thirty-three', 2, 8, 3, 2019)")
@@ -67,9 +67,9 @@ Public Class J17_ReportTests
                       "Total Message  : 2", "Total Point(s) : 8"}, lines.Where(Function(l) l.StartsWith("1 ") OrElse l.StartsWith("2 ") OrElse l.StartsWith("Total")))
     End Sub
 
-    ' J22: Help index, search and contents open the program's help file in the help viewer.
+    ' Help index, search and contents open the program's help file in the help viewer.
     <Fact>
-    Public Sub J22_Help()
+    Public Sub Help()
         Dim main As frmSMSExpress = TestApp.Main()
         If Environment.GetEnvironmentVariable("MONO_HELP_VIEWER") Is Nothing Then Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", "xchm")
         Assert.True(IO.File.Exists(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SMS Express 2004.chm")))

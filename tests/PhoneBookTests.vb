@@ -1,7 +1,7 @@
 Imports SMS_Express
 
-''' <summary>J15: the phone book window (frmPhoneBookMain), each step well within the 10 s its dongle check leaves it open.</summary>
-Public Class J15_PhoneBookTests
+''' <summary>The phone book window (frmPhoneBookMain), each step well within the 10 s its dongle check leaves it open.</summary>
+Public Class PhoneBookTests
     ' A fresh phone book window from the main window's Phone button.
     Friend Shared Function OpenBook() As frmPhoneBookMain
         Dim main As frmSMSExpress = TestApp.Main()
@@ -43,10 +43,10 @@ Public Class J15_PhoneBookTests
                     End Sub)
     End Sub
 
-    ' J15: folders (phone book and rule working), a contact added and edited, a group of it, both dragged to the rule
+    ' Folders (phone book and rule working), a contact added and edited, a group of it, both dragged to the rule
     ' working folder, searches, rename, remove (refused while a contact is in it), delete.
     <Fact>
-    Public Sub J15_PhoneBook()
+    Public Sub PhoneBook()
         Dim book As frmPhoneBookMain = OpenBook()
         NameFolder(book, book.mnuNewFolder, "J15 Friends")
         NameFolder(book, book.mnuRuleWorkingFolder, "J15 Rule")
@@ -121,10 +121,10 @@ Public Class J15_PhoneBookTests
         TestApp.Run(Sub() book.Close())
     End Sub
 
-    ' J15: an SMS to the selected contact, its SMS history, export to a CSV file, and a CSV file imported into the
+    ' An SMS to the selected contact, its SMS history, export to a CSV file, and a CSV file imported into the
     ' current folder with its fields matched (the file's first line names the columns and is not a contact).
     <Fact>
-    Public Sub J15_SendHistoryAndCSV()
+    Public Sub SendHistoryAndCSV()
         TestApp.Main()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J15 CSV', 0)")
         TestApp.Exec("INSERT INTO PhoneBook (FirstName, LastName, PhoneMobile, phonebook_folder) SELECT 'Bob', 'J15Tan', '60151500002', Id FROM phonebook_folder WHERE folderName = 'J15 CSV'")
@@ -174,19 +174,19 @@ Public Class J15_PhoneBookTests
     End Sub
 End Class
 
-Public Class J15_PhoneMemoryTests
+Public Class PhoneMemoryTests
     Implements IClassFixture(Of ModemCOM7)
 
-    ' J15: contacts exported to the SIM memory of the modem (AT+CPBS, AT+CPBW) come back into another folder with the
+    ' Contacts exported to the SIM memory of the modem (AT+CPBS, AT+CPBW) come back into another folder with the
     ' import from the phone (AT+CPBR); the engine holds the device.
     <Fact>
-    Public Sub J15_ExportImportPhone()
+    Public Sub ExportImportPhone()
         ModemCOM7.Engine(True)
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J15 Out', 0), ('J15 In', 0)")
         TestApp.Exec("INSERT INTO PhoneBook (FirstName, PhoneMobile, phonebook_folder) SELECT 'Dan', '60151500004', Id FROM phonebook_folder WHERE folderName = 'J15 Out'")
         TestApp.Exec("INSERT INTO PhoneBook (QuickName, PhoneWork, phonebook_folder) SELECT 'Eve', '6031500005', Id FROM phonebook_folder WHERE folderName = 'J15 Out'")
-        Dim book As frmPhoneBookMain = J15_PhoneBookTests.OpenBook()
-        J15_PhoneBookTests.SelectFolder(book, "J15 Out")
+        Dim book As frmPhoneBookMain = PhoneBookTests.OpenBook()
+        PhoneBookTests.SelectFolder(book, "J15 Out")
         TestApp.Run(Sub()
                         For Each itm As ListViewItem In book.lstContact.Items
                             itm.Selected = True
@@ -194,7 +194,7 @@ Public Class J15_PhoneMemoryTests
                     End Sub)
         TestApp.Start(Sub() book.cmnuExportSIM.PerformClick())
         Assert.Equal("Export contact to GSM Device successfully.", TestApp.AnswerMessageBox())
-        J15_PhoneBookTests.SelectFolder(book, "J15 In")
+        PhoneBookTests.SelectFolder(book, "J15 In")
         TestApp.Start(Sub() book.mnuImportGSMDevice.PerformClick())
         TestApp.WaitUntil(Function() TestApp.Query("SELECT p.Id FROM PhoneBook p JOIN phonebook_folder f ON f.Id = p.phonebook_folder WHERE f.folderName = 'J15 In'").Count = 2, 60)
         Assert.Equal("2 contact(s) imported from GSM Device.", TestApp.AnswerMessageBox())

@@ -1,5 +1,5 @@
-''' <summary>J19: another program queues an SMS through the TCP listener (localIp:localPort).</summary>
-Public Class J19_SubmitTests
+''' <summary>Another program queues an SMS through the TCP listener (localIp:localPort).</summary>
+Public Class SubmitTests
     Private Shared Function Submit(ByVal ParamArray fields As String()) As String
         Using client As New Net.Sockets.TcpClient("127.0.0.1", CInt(Configuration.ConfigurationSettings.AppSettings("localPort")))
             Dim data As Byte() = Text.Encoding.ASCII.GetBytes("GET / HTTP/1.0" & vbCrLf & String.Join(vbCrLf, fields) & vbCrLf & vbCrLf)
@@ -8,9 +8,9 @@ Public Class J19_SubmitTests
         End Using
     End Function
 
-    ' J19: a request with a Client Matching login is queued in the Outbox; a wrong password or a missing field is refused with its reason.
+    ' A request with a Client Matching login is queued in the Outbox; a wrong password or a missing field is refused with its reason.
     <Fact>
-    Public Sub J19_SubmitFromAnotherProgram()
+    Public Sub SubmitFromAnotherProgram()
         Dim main As SMS_Express.frmSMSExpress = TestApp.Main()
         Dim field As Reflection.FieldInfo = main.GetType().GetField("m_Listener", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         ' Another program here may have held localPort when the window started: its listener is started again until it has the port.

@@ -1,10 +1,10 @@
 Imports SMS_Express
 
-''' <summary>J26 in the program: FBUS/IrDA devices through the main window's MFB control.</summary>
-Public Class J26_FbusProgramTests
-    ' J26: with an FBUS device active, Start Engine and the FBUS and IrDA connection tests end at the licence check.
+''' <summary>FBUS/IrDA devices in the program, through the main window's MFB control.</summary>
+Public Class FbusProgramTests
+    ' With an FBUS device active, Start Engine and the FBUS and IrDA connection tests end at the licence check.
     <Fact>
-    Public Sub J26_FbusLicenceRefused()
+    Public Sub FbusLicenceRefused()
         Dim frm As frmSMSExpress = TestApp.Main()
         TestApp.Exec("UPDATE COMPort SET Active = 3 WHERE Active = 1; INSERT INTO Services (name, TelcoPrefix) VALUES ('J26 Tel', '[all]');" &
                      "INSERT INTO COMPort (name, COM, Service_Id, SimCardNo, Active, Type) SELECT 'J26 Nokia', 1, MAX(Id), '0123456789', 1, 3 FROM Services")
@@ -33,10 +33,10 @@ Public Class J26_FbusProgramTests
         End Try
     End Sub
 
-    ' J26: behind the check, queued 7-bit, Unicode and 8-bit messages go out through MFB.SMS and end on SMSSendAck;
+    ' Behind the check, queued 7-bit, Unicode and 8-bit messages go out through MFB.SMS and end on SMSSendAck;
     ' a refused acknowledgement marks the message Failed.
     <Fact>
-    Public Sub J26_FbusSend()
+    Public Sub FbusSend()
         Dim unicode As String = Nothing
         cvUnicode2Hexcode("J26 Привет", unicode)
         Connect()
@@ -57,10 +57,10 @@ Public Class J26_FbusProgramTests
         End Try
     End Sub
 
-    ' J26: a message the phone delivers raises IncomingSMS; it is read from the phone's inbox, stored in the Inbox
+    ' A message the phone delivers raises IncomingSMS; it is read from the phone's inbox, stored in the Inbox
     ' (Unicode as hex) and deleted from the phone.
     <Fact>
-    Public Sub J26_FbusReceive()
+    Public Sub FbusReceive()
         Dim frm As frmSMSExpress = TestApp.Main(), unicode As String = Nothing
         cvUnicode2Hexcode("J26 Привет", unicode)
         Connect()

@@ -42,13 +42,13 @@ Public Class ModemCOM7
     End Sub
 End Class
 
-''' <summary>J03 (AT connection test), J06, J10, J11 and J23 through the program with the modem stand-in.</summary>
-Public Class J10_GsmModemTests
+''' <summary>The AT connection test, the engine, sending, receiving and the test message through the program with the modem stand-in.</summary>
+Public Class GsmModemTests
     Implements IClassFixture(Of ModemCOM7)
 
-    ' J03: GSM Settings tests a new device on COM 7 (the modem answers AT with OK) and saves it.
+    ' GSM Settings tests a new device on COM 7 (the modem answers AT with OK) and saves it.
     <Fact>
-    Public Sub J03_TestATConnection()
+    Public Sub TestATConnection()
         ModemCOM7.Engine(False)
         TestApp.Start(Sub() TestApp.Main().mnuCOMPort.PerformClick())
         Dim frm As frmGSMSetting = TestApp.WaitForm(Of frmGSMSetting)()
@@ -71,9 +71,9 @@ Public Class J10_GsmModemTests
         Assert.Equal("AT", ModemCOM7.Log().Last())
     End Sub
 
-    ' J06: Start Engine opens the active device and sends the init sequence with its init line; Stop Engine lets it go.
+    ' Start Engine opens the active device and sends the init sequence with its init line; Stop Engine lets it go.
     <Fact>
-    Public Sub J06_EngineStartStop()
+    Public Sub EngineStartStop()
         Dim frm As frmSMSExpress = TestApp.Main()
         ModemCOM7.Engine(False)
         Dim before As Integer = If(IO.File.Exists(ModemCOM7.Folder & "/at.log"), ModemCOM7.Log().Length, 0)
@@ -84,11 +84,11 @@ Public Class J10_GsmModemTests
         Assert.Equal("Disconnected.", TestApp.Run(Function() frm.m_lblConnectedGSM.Text))
     End Sub
 
-    ' J10: the outbox thread sends 7-bit, UCS2 and 8-bit-with-UDH rows as PDUs (SMSC field, septets, demo trailer), logs them
+    ' The outbox thread sends 7-bit, UCS2 and 8-bit-with-UDH rows as PDUs (SMSC field, septets, demo trailer), logs them
     ' and moves them to Sent Items; a long text goes in parts that fit, each with the trailer; the row whose PDU the modem
     ' refuses (+CMS ERROR) becomes Failed with the fail tray icon.
     <Fact>
-    Public Sub J10_Send()
+    Public Sub Send()
         Dim frm As frmSMSExpress = TestApp.Main()
         ModemCOM7.EngineIdle()
         TestApp.Run(Sub() frm.tvFolder.SelectedNode = frm.tvFolder.Nodes(0).Nodes(0))
@@ -114,11 +114,11 @@ Public Class J10_GsmModemTests
         TestApp.WaitUntil(Function() frm.ntfFail.Visible)
     End Sub
 
-    ' J11: messages given to the modem are announced (+CMT:), listed (AT+CMGL=4), stored with sender, time and text (7-bit in
+    ' Messages given to the modem are announced (+CMT:), listed (AT+CMGL=4), stored with sender, time and text (7-bit in
     ' the Inbox, UCS2 as hex, the phone's sent copy in Sent Items) and deleted on the modem; the tray shows unread mail and
     ' the incoming-SMS file option writes each text to a file.
     <Fact>
-    Public Sub J11_Receive()
+    Public Sub Receive()
         Dim frm As frmSMSExpress = TestApp.Main()
         ModemCOM7.EngineIdle()
         Dim inbox As String = IO.Path.GetFullPath("InboxW7")
@@ -153,9 +153,9 @@ Public Class J10_GsmModemTests
         Assert.Equal({"Hello Nå", "hellohello"}, IO.Directory.GetFiles(inbox).Select(Function(f) IO.File.ReadAllText(f)).OrderBy(Function(t) t, StringComparer.Ordinal))
     End Sub
 
-    ' J23: the hidden toolbar button's frmTest injects a message, stored as received in the Inbox.
+    ' The hidden toolbar button's frmTest injects a message, stored as received in the Inbox.
     <Fact>
-    Public Sub J23_TestMessage()
+    Public Sub TestMessage()
         TestApp.ClickToolBar("test")
         Dim frm As frmTest = TestApp.WaitForm(Of frmTest)()
         TestApp.Run(Sub()

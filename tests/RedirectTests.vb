@@ -1,15 +1,15 @@
-''' <summary>J20: incoming SMS for a client's program are sent on to it (ClientIP:ClientPort).</summary>
-Public Class J20_RedirectTests
-    ' J20: an incoming SMS that starts with a client's name reaches that client's HTTP server with the SMS fields as headers.
+''' <summary>Incoming SMS for a client's program are sent on to it (ClientIP:ClientPort).</summary>
+Public Class RedirectTests
+    ' An incoming SMS that starts with a client's name reaches that client's HTTP server with the SMS fields as headers.
     <Fact>
-    Public Sub J20_RedirectToClient()
+    Public Sub RedirectToClient()
         TestApp.Main()
         TestApp.Exec("INSERT INTO ClientMap (ClientName, ClientIP, Password) VALUES ('J20shop', '127.0.0.1', 'pw20')")
         Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, CInt(Configuration.ConfigurationSettings.AppSettings("ClientPort")))
         listener.Start()
         Try
             Dim accept As Task(Of Net.Sockets.TcpClient) = listener.AcceptTcpClientAsync()
-            J12_RulesTests.Receive("60192000001", "j20SHOP order 7")
+            RulesTests.Receive("60192000001", "j20SHOP order 7")
             Assert.True(accept.Wait(20000))
             Using client As Net.Sockets.TcpClient = accept.Result
                 Dim reader As New IO.StreamReader(client.GetStream())

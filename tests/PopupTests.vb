@@ -1,9 +1,9 @@
 Imports System.Drawing
 
-Public Class J27_PopupTests
-    ' J27: the popup program's own form is shown, slides in to the bottom right corner and closes by itself.
+Public Class PopupTests
+    ' The popup program's own form is shown, slides in to the bottom right corner and closes by itself.
     <Fact>
-    Public Sub J27_Popup()
+    Public Sub Popup()
         OnOwnThread(Sub()
                         Dim frm As New showIndication.frmIncomingSMSIndication()
                         Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
@@ -25,7 +25,7 @@ Public Class J27_PopupTests
     End Sub
 
     <Fact>
-    Public Sub J27_ClickCloses()
+    Public Sub ClickCloses()
         OnOwnThread(Sub()
                         Dim frm As New showIndication.frmIncomingSMSIndication()
                         frm.Show()

@@ -1,11 +1,11 @@
 Imports SMS_Express
 
-''' <summary>J21: files dropped in the Outbox folder become queued SMS.</summary>
-Public Class J21_OutboxFolderTests
-    ' J21: with the option on, a file named "<receiver>-<content type>" in the Outbox path (written as the program's default,
+''' <summary>Files dropped in the Outbox folder become queued SMS.</summary>
+Public Class OutboxFolderTests
+    ' With the option on, a file named "<receiver>-<content type>" in the Outbox path (written as the program's default,
     ' "<folder>\Outbox") becomes a queued SMS and is removed.
     <Fact>
-    Public Sub J21_FileBecomesSMS()
+    Public Sub FileBecomesSMS()
         Dim main As frmSMSExpress = TestApp.Main()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "J21_" & Guid.NewGuid().ToString("N"))
         Dim keys As String() = {"Field_Enable_Outbox", "Field_Outbox_Path"}, old As String() = keys.Select(Function(k) globGetSetting(k, "")).ToArray()

@@ -1,7 +1,7 @@
 Imports SMS_Express
 
-''' <summary>J02-J05: GSM Settings (services, devices, init lines) and Options.</summary>
-Public Class J02_SettingsTests
+''' <summary>GSM Settings (services, devices, init lines) and Options.</summary>
+Public Class SettingsTests
     Private Shared Function Open(Of T As Form)(ByVal item As MenuItem) As T
         TestApp.Start(Sub() item.PerformClick())
         Return TestApp.WaitForm(Of T)()
@@ -17,9 +17,9 @@ Public Class J02_SettingsTests
         Return TestApp.AnswerMessageBox(DialogResult.Yes)
     End Function
 
-    ' J02: an operator picked from the SMSC list fills the service, which is added, changed and deleted.
+    ' An operator picked from the SMSC list fills the service, which is added, changed and deleted.
     <Fact>
-    Public Sub J02_Services()
+    Public Sub Services()
         Dim frm As frmGSMSetting = Open(Of frmGSMSetting)(TestApp.Main().mnuServices)
         TestApp.Start(Sub() frm.btnBrowseSMSC.PerformClick())
         Dim smsc As frmSMSC = TestApp.WaitForm(Of frmSMSC)()
@@ -44,9 +44,9 @@ Public Class J02_SettingsTests
         TestApp.Run(Sub() frm.Close())
     End Sub
 
-    ' J03: devices are added, changed and deleted; ticking one makes it the only active device.
+    ' Devices are added, changed and deleted; ticking one makes it the only active device.
     <Fact>
-    Public Sub J03_Devices()
+    Public Sub Devices()
         Dim main As frmSMSExpress = TestApp.Main()
         Dim active As String = String.Join(",", TestApp.Query("SELECT Id FROM COMPort WHERE Active = 1").Concat({"0"}))
         TestApp.Exec("INSERT INTO Services (name, SMSC) VALUES ('J03 Net', '+60120000003')")
@@ -84,9 +84,9 @@ Public Class J02_SettingsTests
         TestApp.Exec("UPDATE COMPort SET Active = 1 WHERE Id IN (" & active & ")")
     End Sub
 
-    ' J04: an AT device's init lines load and save (one command a CRLF line); FBUS devices take none.
+    ' An AT device's init lines load and save (one command a CRLF line); FBUS devices take none.
     <Fact>
-    Public Sub J04_InitString()
+    Public Sub InitString()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO Services (name, SMSC) VALUES ('J04 Net', '+60120000004')")
         TestApp.Exec("INSERT INTO COMPort (name, COM, Type, InitString) VALUES ('J04 Modem', 1, 0, 'AT+CSMS=0'), ('J04 Phone', 2, 3, '')")
@@ -106,10 +106,10 @@ Public Class J02_SettingsTests
         TestApp.Exec("DELETE FROM COMPort WHERE name LIKE 'J04%'; DELETE FROM Services WHERE name = 'J04 Net'")
     End Sub
 
-    ' J05: Options save every setting and take effect after OK (InitGlobSetting): failure notice, outbox folder,
+    ' Options save every setting and take effect after OK (InitGlobSetting): failure notice, outbox folder,
     ' the Run key; abbreviations are added, edited and deleted; client matching is added, edited and removed.
     <Fact>
-    Public Sub J05_Options()
+    Public Sub Options()
         Dim main As frmSMSExpress = TestApp.Main()
         Dim keys As String() = {"Field_Failed_SMS_MET", "Field_Failed_Receiver", "Field_Enable_Outbox", "Field_Outbox_Path", "Field_Startup"}
         Dim old As String() = keys.Select(Function(k) GetSetting("SMS Express", "Settings", k, "")).ToArray()

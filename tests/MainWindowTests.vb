@@ -1,10 +1,10 @@
 Imports SMS_Express
 
-''' <summary>J01, J22 (About), J24 and J25: the program's start and its main window.</summary>
-Public Class J01_MainWindowTests
-    ' J01: the start opens the database and builds the folder tree from it, with the tray icon and no device.
+''' <summary>The program's start and its main window: About, the converter, restore and exit.</summary>
+Public Class MainWindowTests
+    ' The start opens the database and builds the folder tree from it, with the tray icon and no device.
     <Fact>
-    Public Sub J01_Start()
+    Public Sub StartBuildsFolderTree()
         Dim frm As frmSMSExpress = TestApp.Main()
         TestApp.Run(Sub()
                         Dim root As TreeNode = frm.tvFolder.Nodes(0)
@@ -17,9 +17,9 @@ Public Class J01_MainWindowTests
         Assert.Equal(Application.StartupPath, CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\SMS Express").GetValue("StartupPath")))
     End Sub
 
-    ' J01: the splash paints each progress line while the start goes on (its label is a window of its own).
+    ' The splash paints each progress line while the start goes on (its label is a window of its own).
     <Fact>
-    Public Sub J01_SplashShowsProgress()
+    Public Sub SplashShowsProgress()
         Dim showProgress As Reflection.MethodInfo = GetType(modSMSExpress).GetMethod("showProgress", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
         TestApp.Run(Sub()
                         Dim painted As New List(Of String)
@@ -32,10 +32,10 @@ Public Class J01_MainWindowTests
                     End Sub)
     End Sub
 
-    ' J01: the program started as a user starts it, with an active AT device (the modem stand-in on COM 8), connects the
+    ' The program started as a user starts it, with an active AT device (the modem stand-in on COM 8), connects the
     ' device behind its splash: each init command waits short while the device's timer reads the reply.
     <Fact>
-    Public Sub J01_StartConnectsDevice()
+    Public Sub StartConnectsDevice()
         TestApp.Main()
         Const folder As String = "ModemCOM8"
         If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
@@ -61,10 +61,10 @@ Public Class J01_MainWindowTests
         Assert.Equal({"ATE0", "AT+CSCA=""+60120000015""", "AT+CMGF=0"}, log)
     End Sub
 
-    ' J01: a key typed in the main window (here on its toolbar) leaves the program running, though Mono looks for
+    ' A key typed in the main window (here on its toolbar) leaves the program running, though Mono looks for
     ' a mnemonic in every control of the form, the FBUS/IrDA control among them.
     <Fact>
-    Public Sub J01_KeyInMainWindow()
+    Public Sub KeyInMainWindow()
         Dim frm As frmSMSExpress = TestApp.Main()
         TestApp.Run(Sub()
                         Dim msg As Message = Message.Create(frm.ToolBar1.Handle, &H102, New IntPtr(AscW("h"c)), IntPtr.Zero)
@@ -72,9 +72,9 @@ Public Class J01_MainWindowTests
                     End Sub)
     End Sub
 
-    ' J22: Help > About opens frmAbout.
+    ' Help > About opens frmAbout.
     <Fact>
-    Public Sub J22_About()
+    Public Sub About()
         TestApp.Start(Sub() TestApp.Main().mnuAbout.PerformClick())
         Dim frm As frmAbout = TestApp.WaitForm(Of frmAbout)()
         Dim version As String = TestApp.Run(Function() frm.lblVersion.Text)
@@ -82,16 +82,16 @@ Public Class J01_MainWindowTests
         Assert.Matches("^Version \d+(\.\d+)+$", version)
     End Sub
 
-    ' J24: the converter is not in the demo and says so.
+    ' The converter is not in the demo and says so.
     <Fact>
-    Public Sub J24_Converter()
+    Public Sub Converter()
         TestApp.Start(Sub() TestApp.Main().mnuConvertor.PerformClick())
         Assert.Contains("not available in demo", TestApp.AnswerMessageBox())
     End Sub
 
-    ' J25: a window hidden to the tray (as minimising does) comes back with the tray's Restore; closing it only minimises.
+    ' A window hidden to the tray (as minimising does) comes back with the tray's Restore; closing it only minimises.
     <Fact>
-    Public Sub J25_MinimiseAndRestore()
+    Public Sub MinimiseAndRestore()
         Dim frm As frmSMSExpress = TestApp.Main()
         TestApp.Run(Sub() frm.Hide())
         TestApp.Run(Sub() frm.cmnuRestore.PerformClick())
@@ -101,10 +101,10 @@ Public Class J01_MainWindowTests
     End Sub
 End Class
 
-Public Class J25_ExitTests
-    ' J25: File > Exit ends the program (this class runs last: see ExitLast).
+Public Class ExitTests
+    ' File > Exit ends the program (this class runs last: see ExitLast).
     <Fact>
-    Public Sub J25_Exit()
+    Public Sub ExitEndsProgram()
         Dim frm As frmSMSExpress = TestApp.Main()
         TestApp.Start(Sub() frm.mnuExit.PerformClick())
         Dim limit As Date = Now.AddSeconds(20)

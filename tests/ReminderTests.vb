@@ -1,11 +1,11 @@
 Imports SMS_Express
 
-''' <summary>J16: reminders (frmScheduler closes itself 10 s after opening: the dongle check is in force).</summary>
-Public Class J16_ReminderTests
-    ' J16: a day's Add Task on the calendar saves a task that shows on that day and in the day view;
+''' <summary>Reminders (frmScheduler closes itself 10 s after opening: the dongle check is in force).</summary>
+Public Class ReminderTests
+    ' A day's Add Task on the calendar saves a task that shows on that day and in the day view;
     ' the task list finds it, edits it and deletes it.
     <Fact>
-    Public Sub J16_Reminders()
+    Public Sub Reminders()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Run(Sub() main.mnuScheduler.PerformClick())
         Dim sch As frmScheduler = TestApp.WaitForm(Of frmScheduler)()
@@ -56,9 +56,9 @@ Public Class J16_ReminderTests
                     End Sub)
     End Sub
 
-    ' J16: the scheduler thread queues a due task to each receiver once, with the sender "SMS Reminder".
+    ' The scheduler thread queues a due task to each receiver once, with the sender "SMS Reminder".
     <Fact>
-    Public Sub J16_ReminderThreadQueuesOnce()
+    Public Sub ReminderThreadQueuesOnce()
         TestApp.Main()
         If Now.Second > 30 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         TestApp.Exec(String.Format("INSERT INTO Tasks (Note, taskCategory, myHour, myMinute, raiseDate, message, receiverno) VALUES ('J16 daily', 1, {0:%H}, {0:%m}, '0001-01-01 00:00:00', 'J16 due', '60111600002, 60111600003')", Now))

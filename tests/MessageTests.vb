@@ -1,7 +1,7 @@
 Imports SMS_Express
 
-''' <summary>J07, J08, J09, J13, J14, J18: composing, reading and the message lists, driven through the main window.</summary>
-Public Class J07_MessageTests
+''' <summary>Composing, reading and the message lists, driven through the main window.</summary>
+Public Class MessageTests
     Implements IDisposable
 
     ' Rows these tests queue are not left for a later test that runs the engine.
@@ -29,9 +29,9 @@ Public Class J07_MessageTests
         Return TestApp.Query("SELECT content_id, receiverno, userdata, folder, Status_id FROM GSMOutbox WHERE receiverno LIKE '" & receiverLike & "' ORDER BY Id")
     End Function
 
-    ' J07: normal (with an abbreviation typed and the counters), flash, Unicode and 8-bit messages to several receivers land in the Outbox.
+    ' Normal (with an abbreviation typed and the counters), flash, Unicode and 8-bit messages to several receivers land in the Outbox.
     <Fact>
-    Public Sub J07_ComposeAndQueue()
+    Public Sub ComposeAndQueue()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO Abbreviation (Original, Abbreviated) VALUES ('tq7', 'thank you')")
         TestApp.Run(Sub()
@@ -89,9 +89,9 @@ Public Class J07_MessageTests
         Return book
     End Function
 
-    ' J08: a business card (content 3, the card payload) per receiver, from the main menu, the tray and the phone book.
+    ' A business card (content 3, the card payload) per receiver, from the main menu, the tray and the phone book.
     <Fact>
-    Public Sub J08_BusinessCard()
+    Public Sub BusinessCard()
         Dim main As frmSMSExpress = TestApp.Main()
         For Each item As MenuItem In {main.mnuBusinessCard1, main.cmnuTrayBusinessCard}
             Dim frm As frmNewBusinessCard = Open(Of frmNewBusinessCard)(item)
@@ -121,9 +121,9 @@ Public Class J07_MessageTests
         Assert.Equal("3", Outbox("0170000804").Single().Split("|"c)(0))
     End Sub
 
-    ' J09: from the phone book, [Field] and [Date:fmt] filled per contact, previewed, then Send Selected and Send All.
+    ' From the phone book, [Field] and [Date:fmt] filled per contact, previewed, then Send Selected and Send All.
     <Fact>
-    Public Sub J09_CustomisedSMS()
+    Public Sub CustomisedSMS()
         TestApp.Main()
         TestApp.Exec("INSERT INTO PhoneBook (QuickName, FirstName, PhoneMobile) VALUES ('J09Cat', 'Cathy', '0170000901'), ('J09Dan', 'Daniel', '0170000902')")
         Dim book As frmPhoneBookMain = PhoneBook("J09")
@@ -163,10 +163,10 @@ Public Class J07_MessageTests
         Fire(frm.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(button))
     End Sub
 
-    ' J13: a 7-bit and a Unicode message read decoded with their history; next, previous, search, delete, reply and forward
+    ' A 7-bit and a Unicode message read decoded with their history; next, previous, search, delete, reply and forward
     ' (as the message shown: plain text after stepping back from a Unicode one).
     <Fact>
-    Public Sub J13_ReadMessage()
+    Public Sub ReadMessage()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, sender, folder, smsTime) VALUES (1, '0120000000', 'J13 hello', 1, '0170001301', 1, '1/1/2030 10:00:00'), " &
                      "(5, '0120000000', '4F60597D', 1, '0170001301', 1, '1/1/2030 10:01:00'), (1, '0170001301', 'J13 sent', 2, '0120000000', 3, '')")
@@ -223,9 +223,9 @@ Public Class J07_MessageTests
         Return TestApp.Main().tvFolder.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text.StartsWith(name))
     End Function
 
-    ' J14: folders new, rename and delete (refused while it holds messages); a message dragged into it and deleted there.
+    ' Folders new, rename and delete (refused while it holds messages); a message dragged into it and deleted there.
     <Fact>
-    Public Sub J14_Folders()
+    Public Sub Folders()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, sender, folder, smsTime) VALUES (1, '0120000000', 'J14 move me', 2, '0170001401', 1, '1/1/2030 10:00:00')")
         TestApp.Run(Sub() main.tvFolder.SelectedNode = main.tvFolder.Nodes(0))
@@ -256,10 +256,10 @@ Public Class J07_MessageTests
         Assert.Empty(TestApp.Query("SELECT Id FROM smsFolder WHERE FolderName LIKE 'J14%'"))
     End Sub
 
-    ' J14: mark read/unread, Ctrl+F search, reply, forward and reassign sender from the Inbox; delete, then Shift+Del for good; resend from
+    ' Mark read/unread, Ctrl+F search, reply, forward and reassign sender from the Inbox; delete, then Shift+Del for good; resend from
     ' Sent Items; the fail icon's double-click shows the Outbox.
     <Fact>
-    Public Sub J14_ListActions()
+    Public Sub ListActions()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J14 Friends', 0)")
         TestApp.Exec("INSERT INTO PhoneBook (FirstName, PhoneMobile, phonebook_folder) SELECT 'J14Eve', '0170001409', MAX(Id) FROM phonebook_folder")
@@ -323,9 +323,9 @@ Public Class J07_MessageTests
                     End Sub)
     End Sub
 
-    ' J18: selected messages exported to XML and imported back with frmImportXML.
+    ' Selected messages exported to XML and imported back with frmImportXML.
     <Fact>
-    Public Sub J18_ExportImportXML()
+    Public Sub ExportImportXML()
         Dim main As frmSMSExpress = TestApp.Main()
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "J18_" & Guid.NewGuid().ToString("N") & ".xml")
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, sender, folder, smsTime) VALUES (1, '0120000000', 'J18 a', 1, '0170001801', 1, '1/1/2030 10:00:00'), " &
@@ -342,9 +342,9 @@ Public Class J07_MessageTests
         IO.File.Delete(file)
     End Sub
 
-    ' J07: templates new, edit, remove and use; receivers from a contact folder, the advanced search and recent numbers.
+    ' Templates new, edit, remove and use; receivers from a contact folder, the advanced search and recent numbers.
     <Fact>
-    Public Sub J07_TemplatesAndReceivers()
+    Public Sub TemplatesAndReceivers()
         Dim main As frmSMSExpress = TestApp.Main()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J07 Friends', 0)")
         TestApp.Exec("INSERT INTO PhoneBook (FirstName, PhoneMobile, phonebook_folder) SELECT 'J07Amy', '0170000711', MAX(Id) FROM phonebook_folder")

@@ -1,11 +1,11 @@
 Imports System.Drawing
 Imports AxMFB181
 
-Public Class J26_FbusControlTests
-    ' J26: the FBUS/IrDA control as 005's designer sets it up on a shown form; its licence check refuses;
+Public Class FbusControlTests
+    ' The FBUS/IrDA control as 005's designer sets it up on a shown form; its licence check refuses;
     ' behind it the phone connects, sends with an acknowledgement, and reports a message it receives.
     <Fact>
-    Public Sub J26_FbusPhone()
+    Public Sub FbusPhone()
         Dim frm As New Form, pnl As New Panel, MFB As New AxMFB181Control
         Dim ack As __MFB181Control_SMSSendAckEvent = Nothing, incoming As __MFB181Control_IncomingSMSEvent = Nothing
         CType(MFB, System.ComponentModel.ISupportInitialize).BeginInit()

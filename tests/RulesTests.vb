@@ -1,7 +1,7 @@
 Imports SMS_Express
 
-''' <summary>J12: the rules windows, and the rules every incoming SMS goes through.</summary>
-Public Class J12_RulesTests
+''' <summary>The rules windows, and the rules every incoming SMS goes through.</summary>
+Public Class RulesTests
     ' An incoming SMS as the hidden "test" toolbar button injects it (frmTest).
     Friend Shared Sub Receive(ByVal sender As String, ByVal text As String)
         Dim main As frmSMSExpress = TestApp.Main()
@@ -20,9 +20,9 @@ Public Class J12_RulesTests
         Return TestApp.WaitForm(Of frmRulesMain)()
     End Function
 
-    ' J12: a rule made in the rules window (folder, "contains", reply to the sender, point system, command) acts on an incoming SMS.
+    ' A rule made in the rules window (folder, "contains", reply to the sender, point system, command) acts on an incoming SMS.
     <Fact>
-    Public Sub J12_RuleOnIncomingSMS()
+    Public Sub RuleOnIncomingSMS()
         Dim flag As String = IO.Path.Combine(IO.Path.GetTempPath(), "J12_" & Guid.NewGuid().ToString("N"))
         Dim main As frmRulesMain = OpenRules()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J12 Members', 1)")
@@ -68,7 +68,7 @@ Public Class J12_RulesTests
     ' Rules set up as rows: "[All]" with "contains" takes every SMS, a set-inactive rule stops after its first match, the
     ' incoming text goes on as it came (Use Incoming Message leaves the reply empty), and the point system finds its contact stored as a local number.
     <Fact>
-    Public Sub J12_RuleKinds()
+    Public Sub RuleKinds()
         TestApp.Main()
         TestApp.Exec("INSERT INTO phonebook_folder (folderName, type) VALUES ('J12 Club', 1)")
         TestApp.Exec("INSERT INTO PhoneBook (PhoneMobile, phonebook_folder, points) SELECT '0191200002', Id, 10 FROM phonebook_folder WHERE folderName = 'J12 Club'")

@@ -1,4 +1,4 @@
-Public Class J28_EngineTests
+Public Class EngineTests
     Implements IDisposable
     ' Each test points the engine (HKCU\Software\SMS Express\StartupPath) at a folder of its own.
     Private ReadOnly m_Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "J28_" & Guid.NewGuid().ToString("N"))
@@ -16,9 +16,9 @@ Public Class J28_EngineTests
         IO.Directory.Delete(m_Dir, True)
     End Sub
 
-    ' J28: another program queues SMS through the engine's COM name; each call leaves its Outbox row in a fresh database.
+    ' Another program queues SMS through the engine's COM name; each call leaves its Outbox row in a fresh database.
     <Fact>
-    Public Sub J28_QueueFromAnotherProgram()
+    Public Sub QueueFromAnotherProgram()
         Dim db As String = IO.Path.Combine(m_Dir, "smsExpress.dat")
         TestApp.NewDatabase(db)
         Dim engine As Object = CreateObject("SMS_Express_Engine.SMS_Express_Engine_v1")
@@ -36,7 +36,7 @@ Public Class J28_EngineTests
 
     ' No database where StartupPath points: the call says so instead of queuing.
     <Fact>
-    Public Sub J28_NoDatabase()
+    Public Sub NoDatabase()
         Dim engine As New SMS_Express_Engine.SMS_Express_Engine_v1
         Assert.False(engine.sendMessage("hello", "60121111111", "Shop", False))
         Assert.Contains("smsExpress.dat", engine.ErrMessage)
