@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports AxMFB181
 
 Public Class FbusControlTests
-    ' The FBUS/IrDA control as 005's designer sets it up on a shown form; its licence check refuses;
+    ' The FBUS/IrDA control as SMS Express's designer sets it up on a shown form; its licence check refuses;
     ' behind it the phone connects, sends with an acknowledgement, and reports a message it receives.
     <Fact>
     Public Sub FbusPhone()

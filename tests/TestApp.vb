@@ -14,7 +14,7 @@ Public Module TestApp
 
     Public Sub NewDatabase(ByVal file As String)
         If IO.File.Exists(file) Then IO.File.Delete(file)
-        Using conn As New SqliteConnection("Data Source=" & file), cmd As New SqliteCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../005_SMSExpress/src/smsExpress.sql")), conn)
+        Using conn As New SqliteConnection("Data Source=" & file), cmd As New SqliteCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../SMSExpress/src/smsExpress.sql")), conn)
             conn.Open()
             cmd.ExecuteNonQuery()
         End Using

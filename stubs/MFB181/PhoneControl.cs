@@ -1,5 +1,5 @@
 // Stand-in for the Nokia FBUS/IrDA phone control object (the ActiveX control with CLSID 5BC20B37-F379-46B2-98D8-F9AFF6C0F52E
-// that 003's MFB181 types describe) and for the phone behind it: a phone in memory, with the members SMS Express calls.
+// that the MFB181 interop types describe) and for the phone behind it: a phone in memory, with the members SMS Express calls.
 // Its licence check always refuses. Compiled into AxInterop.MFB181, where AxMFB181Control makes it in place of the COM object.
 using System;
 using System.Collections;

@@ -1,5 +1,5 @@
 // The control's interfaces, enums and event delegates, with the members that AxMFB181 and SMS Express use.
-// DispIds are those of the wrapper (001) and of the classes here; interface IIDs other than the event
+// DispIds are those of the wrapper (AxMFB181) and of the classes here; interface IIDs other than the event
 // interface's are not known, so these interfaces carry none.
 #pragma warning disable 626
 namespace stdole
