@@ -122,15 +122,15 @@ Public Class UserConnection
                     ' Handlers may set IsSuccess to False and fill strErrMessage through ByRef.
                     ' With no handler attached, the client gets status 1.
                     RaiseEvent cmdReceived(Me, m_Buffer.getBytes, IsSuccess, strErrMessage)
-                    Dim SendString As New clsHTTPResponse
+                    Dim response As New clsHTTPResponse
 
                     If IsSuccess Then
-                        SendString.addProperty("status", "1")
-                        SendData(SendString.Message)
+                        response.addProperty("status", "1")
+                        SendData(response.Message)
                     Else
-                        SendString.addProperty("status", "0")
-                        SendString.addProperty("ErrMessage", strErrMessage)
-                        SendData(SendString.Message)
+                        response.addProperty("status", "0")
+                        response.addProperty("ErrMessage", strErrMessage)
+                        SendData(response.Message)
                     End If
 
                     ' After one reply the connection is closed and no new read is started, so each

@@ -83,11 +83,11 @@ Partial Public Class frmAdvSearch
 
     Private Sub btnSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearch.Click
         Try
-            Dim fate As Boolean
+            Dim bSearchFailed As Boolean
             Dim tel As tablePhoneBook
             tel = New tablePhoneBook(frmMain.dbConn)
 
-            fate = False
+            bSearchFailed = False
 
             With tel
                 Dim item As ListViewItem
@@ -98,41 +98,41 @@ Partial Public Class frmAdvSearch
                     ' The trimmed term is matched as a substring of any of the three name
                     ' columns; an empty box gives '%%', which matches every non-null value.
                     If Not .SelectAll("WHERE LastName LIKE '%" & escapeQuote(txtName.Text.Trim) & "%' OR QuickName LIKE '%" & escapeQuote(txtName.Text.Trim) & "%' OR FirstName LIKE '%" & escapeQuote(txtName.Text.Trim) & "%'") Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnCity.Checked Then
                     If Not .searchByCity(txtCity.Text.Trim, False) Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnCompanyName.Checked Then
                     If Not .searchByCompanyName(txtCompanyName.Text.Trim, False) Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnCountry.Checked Then
                     If Not .searchByCountry(txtCountry.Text.Trim, False) Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnEmail.Checked Then
                     If Not .SelectAll("WHERE EmailPersonal LIKE '%" & escapeQuote(txtEmail.Text.Trim) & "%' OR EmailWork LIKE '%" & escapeQuote(txtEmail.Text.Trim) & "%' OR EmailOther LIKE '%" & escapeQuote(txtEmail.Text.Trim) & "%'") Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnPhoneNumber.Checked Then
                     If Not .SelectAll("WHERE PhonePersonal LIKE '%" & escapeQuote(txtPhoneNumber.Text.Trim) & "%' OR PhoneWork LIKE '%" & escapeQuote(txtPhoneNumber.Text.Trim) & "%' OR PhoneMobile LIKE '%" & escapeQuote(txtPhoneNumber.Text.Trim) & "%' OR PhonePager LIKE '%" & escapeQuote(txtPhoneNumber.Text.Trim) & "%' OR PhoneFax LIKE '%" & escapeQuote(txtPhoneNumber.Text.Trim) & "%' OR PhoneOther LIKE '%" & escapeQuote(txtPhoneNumber.Text.Trim) & "%'") Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnState.Checked Then
                     If Not .searchByState(txtState.Text.Trim, False) Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 ElseIf rdBtnWebsite.Checked Then
                     If Not .searchByWebsite(txtWebsite.Text.Trim, False) Then
-                        fate = True
+                        bSearchFailed = True
                     End If
                 End If
 
-                ' fate is True only when the query call reports failure; its ErrMessage is
+                ' bSearchFailed is True only when the query call reports failure; its ErrMessage is
                 ' shown and the result list is left unchanged.
-                If fate Then
+                If bSearchFailed Then
                     MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     ' With no matching rows the list is left as it was.

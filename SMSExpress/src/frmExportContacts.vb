@@ -54,7 +54,7 @@ Public Class frmExportContacts
             End If
 
             Dim x As ListViewItem
-            Dim oneContact As Boolean = False
+            Dim bGroupSelected As Boolean = False
             Dim contactID As String = ""
             For Each x In lstContact.SelectedItems
                 ' Items with any other image index are not exported and trigger the continue
@@ -66,11 +66,11 @@ Public Class frmExportContacts
                         contactID &= "," & toSqlId(x.Tag)
                     End If
                 Else
-                    oneContact = True
+                    bGroupSelected = True
                 End If
             Next
 
-            If oneContact Then
+            If bGroupSelected Then
                 If MessageBox.Show("Contact group will not export. Do you want to continue?", "SMS Express", Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
             End If
 

@@ -122,7 +122,7 @@ Public Class frmFieldsMatching
     Private Sub btnMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveUp.Click
 
         Try
-            Dim nextitm As ListViewItem
+            Dim previtm As ListViewItem
             Dim litm As ListViewItem
             Dim s As String
 
@@ -131,23 +131,23 @@ Public Class frmFieldsMatching
                 If lstFields.SelectedItems(0).Index = 0 Then Exit Sub
 
                 'move up the item
-                nextitm = lstFields.Items(lstFields.SelectedItems(0).Index - 1)
+                previtm = lstFields.Items(lstFields.SelectedItems(0).Index - 1)
                 litm = lstFields.SelectedItems(0)
 
                 ' Only the input column text and Tag are swapped. The fixed field and its size
                 ' stay in place.
-                s = nextitm.SubItems(0).Text
-                nextitm.SubItems(0).Text = litm.SubItems(0).Text
+                s = previtm.SubItems(0).Text
+                previtm.SubItems(0).Text = litm.SubItems(0).Text
                 litm.SubItems(0).Text = s
 
-                s = CStr(nextitm.Tag)
+                s = CStr(previtm.Tag)
 
-                nextitm.Tag = litm.Tag
+                previtm.Tag = litm.Tag
                 litm.Tag = s
 
                 'select the item
-                nextitm.Selected = True
-                nextitm.EnsureVisible()
+                previtm.Selected = True
+                previtm.EnsureVisible()
 
             End If
 

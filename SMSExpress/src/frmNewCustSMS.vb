@@ -47,7 +47,7 @@ Public Class frmNewCustSMS
     ''' 250 text characters give 3 parts with 98 left. An empty message shows 1 part with the full
     ''' allowance left.
     ''' </summary>
-    Private Sub showInterfaceIsUnicode()
+    Private Sub refreshSMSCount()
 
         If Me.cboContentType.SelectedIndex = 1 Then
             '-- Unicode message
@@ -97,7 +97,7 @@ Public Class frmNewCustSMS
             End If
             .Dispose()
         End With
-        showInterfaceIsUnicode()
+        refreshSMSCount()
 
         ' The setting text is converted implicitly to Boolean; the default "1" turns abbreviation
         ' on.
@@ -147,7 +147,7 @@ Public Class frmNewCustSMS
                 .cboContentType.Select()
                 Return False
             End If
-            ' Relies on txtCharLeft holding a number, which showInterfaceIsUnicode sets during
+            ' Relies on txtCharLeft holding a number, which refreshSMSCount sets during
             ' load.
             If Decimal.Parse(.txtCharLeft.Text) < 0 Then
                 MessageBox.Show("Message too long.", "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -202,7 +202,7 @@ Public Class frmNewCustSMS
             If LCase(strFor) <> result Then
                 txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iPos) & result
                 Me.txtMessage.SelectionStart = Me.txtMessage.Text.Length
-                showInterfaceIsUnicode()
+                refreshSMSCount()
             Else
                 iPos = InStrRev(strALL, " ", iPos - 1, CompareMethod.Text)
                 If iPos = 0 Then Exit Sub
@@ -212,7 +212,7 @@ Public Class frmNewCustSMS
                 If LCase(strFor) <> result Then
                     txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iPos) & result
                     Me.txtMessage.SelectionStart = Me.txtMessage.Text.Length
-                    showInterfaceIsUnicode()
+                    refreshSMSCount()
                 End If
             End If
 
@@ -226,7 +226,7 @@ Public Class frmNewCustSMS
     ''' iStart to that "[". For example, "Hi [Name]" with iStart 0 sets iStart to 4 and returns
     ''' "Name". It returns "" when no pair is left, and also for "[]", which ends the caller's loop.
     ''' </summary>
-    Private Function getBB(ByRef iStart As Integer, ByVal inputString As String) As String
+    Private Function getNextField(ByRef iStart As Integer, ByVal inputString As String) As String
         'Set iStart to zero when first call
         iStart = InStr(iStart + 1, inputString, "[", CompareMethod.Text)
         If iStart = 0 Then Return ""
@@ -259,7 +259,7 @@ Public Class frmNewCustSMS
         With New tablePhoneBook(frmMain.dbConn)
             If .searchById(contactId, "=") And .MoveFirst Then
                 i = 0
-                Dim sField As String = getBB(i, strMessage)
+                Dim sField As String = getNextField(i, strMessage)
                 Do Until sField = ""
                     Try
                         ' A name that is not a column, or a value that cannot become text, throws
@@ -268,7 +268,7 @@ Public Class frmNewCustSMS
                         strMessage = Replace(strMessage, "[" & sField & "]", .ds.Tables(0).Rows(0).Item(sField), 1, -1, CompareMethod.Text)
                     Catch ex As Exception
                     End Try
-                    sField = getBB(i, strMessage)
+                    sField = getNextField(i, strMessage)
                 Loop
             End If
             .Dispose()
@@ -446,7 +446,7 @@ Public Class frmNewCustSMS
         For Each l In Me.lstPreview.Items
 
             ' Each row's Tag holds the contact id. The part count below uses the same rules as
-            ' showInterfaceIsUnicode, applied to the filled message.
+            ' refreshSMSCount, applied to the filled message.
             l.SubItems(2).Text = getCustomiseSMS(l.Tag)
 
             smsCount = 1
@@ -488,7 +488,7 @@ Public Class frmNewCustSMS
 
     Private Sub txtMessage_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMessage.KeyUp
         Try
-            Me.showInterfaceIsUnicode()
+            Me.refreshSMSCount()
         Catch ex As Exception
             WriteAppErrLog(ex.Message, ex)
         End Try
@@ -518,7 +518,7 @@ Public Class frmNewCustSMS
                     Me.Text = "New Customise SMS (Normal text message)"
             End Select
             ' Limits differ between types, so the counters are recalculated after a change.
-            showInterfaceIsUnicode()
+            refreshSMSCount()
         Catch ex As Exception
             WriteAppErrLog(ex.Message, ex)
         End Try
@@ -526,7 +526,7 @@ Public Class frmNewCustSMS
 
     Private Sub chkDirectDisplay_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDirectDisplay.CheckedChanged
         Try
-            showInterfaceIsUnicode()
+            refreshSMSCount()
 
         Catch ex As Exception
             WriteAppErrLog(ex.Message, ex)

@@ -44,7 +44,7 @@ Public Class frmNewSMS
     ''' Recounts characters left and SMS parts for the selected content type: 26 characters per part
     ''' for Unicode, 116 for normal text, none for 8-bit data.
     ''' </summary>
-    Private Sub showInterfaceIsUnicode()
+    Private Sub refreshSMSCount()
         Dim totalCharacters As Integer
         Dim totalSMS As Integer
 
@@ -119,7 +119,7 @@ Public Class frmNewSMS
 
         ' Fills the counters. IsValidInput parses txtCharLeft with Decimal.Parse, which fails on
         ' the empty designer text.
-        showInterfaceIsUnicode()
+        refreshSMSCount()
 
         ' Read last, so if the setting cannot be converted the exception reaches the Load handler
         ' after the lists are filled, and abbreviation stays off. "1" converts to True, "0" to
@@ -174,7 +174,7 @@ Public Class frmNewSMS
             Return False
         End If
 
-        ' txtCharLeft must hold a number here; showInterfaceIsUnicode fills it during load.
+        ' txtCharLeft must hold a number here; refreshSMSCount fills it during load.
         If Decimal.Parse(txtCharLeft.Text) < 0 Then
             MessageBox.Show("Message too long.", "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
@@ -233,7 +233,7 @@ Public Class frmNewSMS
                     ' Setting Text moves the caret to the start, hence the next line.
                     .Text = Strings.Left(.Text, startIdx) & strAbbre
                     .SelectionStart = .Text.Length
-                    showInterfaceIsUnicode()
+                    refreshSMSCount()
                 Else
 
                     ' Reached when the last word has no abbreviation, mostly because the text ends
@@ -251,7 +251,7 @@ Public Class frmNewSMS
                     If LCase(strWord) <> strAbbre Then
                         .Text = Strings.Left(.Text, startIdx) & strAbbre
                         .SelectionStart = .Text.Length
-                        showInterfaceIsUnicode()
+                        refreshSMSCount()
                     End If
 
                 End If
@@ -527,7 +527,7 @@ Public Class frmNewSMS
 
     Private Sub txtMessage_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMessage.KeyUp
         Try
-            showInterfaceIsUnicode()
+            refreshSMSCount()
 
 
         Catch ex As Exception
@@ -560,7 +560,7 @@ Public Class frmNewSMS
                     Me.btnInsertBlinking.Enabled = False
                     Me.Text = "New SMS (Normal text message)"
             End Select
-            showInterfaceIsUnicode()
+            refreshSMSCount()
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
         End Try
@@ -568,7 +568,7 @@ Public Class frmNewSMS
 
     Private Sub chkDirectDisplay_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDirectDisplay.CheckedChanged
         Try
-            showInterfaceIsUnicode()
+            refreshSMSCount()
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
         End Try

@@ -532,7 +532,7 @@ Public Class frmPhoneBookMain
                             "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
-        Dim ItemExist As Boolean = False
+        Dim bGroupSelected As Boolean = False
         Dim itm As ListViewItem
         Dim sids As String
         For Each itm In lstContact.SelectedItems
@@ -544,10 +544,10 @@ Public Class frmPhoneBookMain
                     sids = sids & "," & itm.Tag
                 End If
             Else
-                ItemExist = True
+                bGroupSelected = True
             End If
         Next
-        If ItemExist Then
+        If bGroupSelected Then
             If MessageBox.Show("Contact group will not export. Do you want to continue?", _
                                "SMS Express", MessageBoxButtons.YesNo, _
                                MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then

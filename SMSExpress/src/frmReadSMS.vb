@@ -59,7 +59,7 @@ Public Class frmReadSMS
         lstHistory.SmallImageList = frmMain.ImageList1
     End Sub
     Private Sub loadHistory()
-        Dim sSQL, cond As String
+        Dim sSQL, strErrMessage As String
         Dim sender As String
         ' Picks the other party's number: the sender for received messages and the receiver for
         ' sent ones.
@@ -96,7 +96,7 @@ Public Class frmReadSMS
         Dim objRow As DataRow
         Dim rcvValues(3) As String
         ' If the query fails, the history list is left as it was.
-        If getDataTableBySQL(sSQL, "tmp", objDT, frmMain.dbConn, cond) Then
+        If getDataTableBySQL(sSQL, "tmp", objDT, frmMain.dbConn, strErrMessage) Then
             lstHistory.BeginUpdate()
             lstHistory.Items.Clear()
             For Each objRow In objDT.Rows

@@ -360,7 +360,7 @@ Public Class frmRulesMain
         Dim selectedItem As ListViewItem
         ' This is True when a lookup or delete failed. The loop stops at the first failure, and
         ' the value is handed to endTrans together with the transaction.
-        Dim rtnStatus As Boolean = False
+        Dim bError As Boolean = False
         With New tableRules(frmMain.dbConn)
             ' All deletes in this handler share one transaction through SqlTrn.
             Dim cTrans As OleDbTransaction = beginTrans(frmMain.dbConn)
@@ -368,12 +368,12 @@ Public Class frmRulesMain
             For Each selectedItem In lstRules.SelectedItems
                 If .searchById(selectedItem.Tag, "=") And .MoveFirst Then
                     If Not .Delete() Then
-                        rtnStatus = True
+                        bError = True
                         MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit For
                     End If
                 Else
-                    rtnStatus = True
+                    bError = True
                     MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit For
                 End If
@@ -381,9 +381,9 @@ Public Class frmRulesMain
             Next
             .Dispose()
 
-            endTrans(cTrans, rtnStatus)
+            endTrans(cTrans, bError)
             ' The list is reloaded only when every selected rule was deleted.
-            If Not rtnStatus Then
+            If Not bError Then
                 fillLstView(m_CurrentFolderId)
             End If
             cTrans = Nothing

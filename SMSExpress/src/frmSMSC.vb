@@ -6,11 +6,11 @@ Imports System.Data.OleDb
 Public Class frmSMSC
 
     Private m_DbConn As OleDbConnection = Nothing
-    Private m_txt As TextBox
+    Private m_txtSMSCNo As TextBox
     Private m_txtServiceName As TextBox
 
     Public Sub New(ByVal dbConn As OleDbConnection, _
-                    ByVal txt As TextBox, _
+                    ByVal txtSMSCNo As TextBox, _
                     ByVal txtServiceName As TextBox)
         MyBase.New()
 
@@ -19,7 +19,7 @@ Public Class frmSMSC
 
         'Add any initialization after the InitializeComponent() call
         m_DbConn = dbConn
-        m_txt = txt
+        m_txtSMSCNo = txtSMSCNo
         m_txtServiceName = txtServiceName
     End Sub
 
@@ -87,7 +87,7 @@ Public Class frmSMSC
             ' Sub-item 0 holds the operator name and sub-item 1 the number, in the order fillList
             ' builds them.
             m_txtServiceName.Text = oLVI.SubItems(0).Text
-            m_txt.Text = oLVI.SubItems(1).Text
+            m_txtSMSCNo.Text = oLVI.SubItems(1).Text
             ' Setting DialogResult closes the dialog when it is shown modally, and the caller's
             ' text boxes are already filled by then.
             Me.DialogResult = DialogResult.OK

@@ -236,7 +236,7 @@ Partial Public Class frmSMSExpress
             reg_key = Nothing
 
             m_CheckSMSInterval = CLng(globGetSetting("Field_Interval", "60"))
-            m_iTmp = m_CheckSMSInterval
+            m_SecondsToNextCheck = m_CheckSMSInterval
             m_ResendAttempt = CInt(globGetSetting("Field_Resend_Attempt", "3"))
             m_Del_After_Read = CBool(globGetSetting("Field_Del_After_Read", "1"))
             m_AutoRecvSMS = CBool(globGetSetting("Field_Auto_Recv_SMS", "1"))

@@ -16,15 +16,15 @@ Partial Public Class frmSMSExpress
 	Private Function getSMSTime(ByVal strDateTime As String) As String
 		Dim Hour, Minute, Second As Integer
 		Dim AMPM, sTime As String
-		Dim year_Renamed, month_Renamed, day_Renamed As Integer
+		Dim iYear, iMonth, iDay As Integer
 		
 		On Error GoTo ErrHandler
 		
 		' Only the last two digits of the year are sent, so "20" is prefixed: a year pair of "42"
 		' parses as 2024. Any field that is too short or not numeric jumps to ErrHandler.
-		year_Renamed = Integer.Parse("20" & reverseChar(strDateTime.Substring(0, 2)))
-		month_Renamed = Integer.Parse(reverseChar(strDateTime.Substring(2, 2)))
-		day_Renamed = Integer.Parse(reverseChar(strDateTime.Substring(4, 2)))
+		iYear = Integer.Parse("20" & reverseChar(strDateTime.Substring(0, 2)))
+		iMonth = Integer.Parse(reverseChar(strDateTime.Substring(2, 2)))
+		iDay = Integer.Parse(reverseChar(strDateTime.Substring(4, 2)))
 		
 		Hour = Integer.Parse(reverseChar(strDateTime.Substring(6, 2)))
 		Minute = Integer.Parse(reverseChar(strDateTime.Substring(8, 2)))
@@ -39,15 +39,15 @@ Partial Public Class frmSMSExpress
 			If Hour = 0 Then Hour = 12
 			AMPM = "AM"
 		End If
-		sTime = month_Renamed & "/" & day_Renamed & "/" & year_Renamed & " " & Hour & ":" & Minute.ToString.PadLeft(2, "0") & ":" & Second.ToString.PadLeft(2, "0") & " " & AMPM
+		sTime = iMonth & "/" & iDay & "/" & iYear & " " & Hour & ":" & Minute.ToString.PadLeft(2, "0") & ":" & Second.ToString.PadLeft(2, "0") & " " & AMPM
 		getSMSTime = sTime
 		Exit Function
 ' An unparsable timestamp is replaced with the current local time in the same format, so imports
 ' never fail on a bad date.
 ErrHandler: 
-		year_Renamed = Now.Year
-		month_Renamed = Now.Month
-		day_Renamed = Now.Day
+		iYear = Now.Year
+		iMonth = Now.Month
+		iDay = Now.Day
 		Hour = Now.Hour
 		Minute = Now.Minute
 		Second = Now.Second
@@ -59,7 +59,7 @@ ErrHandler:
 			If Hour = 0 Then Hour = 12
 			AMPM = "AM"
 		End If
-		sTime = month_Renamed & "/" & day_Renamed & "/" & year_Renamed & " " & Hour & ":" & Minute.ToString.PadLeft(2, "0") & ":" & Second.ToString.PadLeft(2, "0") & " " & AMPM
+		sTime = iMonth & "/" & iDay & "/" & iYear & " " & Hour & ":" & Minute.ToString.PadLeft(2, "0") & ":" & Second.ToString.PadLeft(2, "0") & " " & AMPM
 		getSMSTime = sTime
 	End Function
 	

@@ -514,7 +514,7 @@ Partial Public Class frmSMSExpress
             If m_IsEngineRunning Then
                 showStatus2("Receiving SMS ...")
                 readAllGSMMessage(tmpGSMDevice, tmpGSMDevice.simCardNo)
-                m_iTmp = m_CheckSMSInterval
+                m_SecondsToNextCheck = m_CheckSMSInterval
 
                 showStatus2("")
             End If

@@ -425,10 +425,10 @@ Partial Public Class frmSMSExpress
                 ' This counts down one step per second from m_CheckSMSInterval. With an interval
                 ' of 12, the heavier refresh runs at counts 10, 5 and 0, and the view refreshes 13
                 ' times before a receive.
-                m_iTmp = m_CheckSMSInterval
+                m_SecondsToNextCheck = m_CheckSMSInterval
 
                 Do
-                    If (m_iTmp Mod 5) = 0 Then
+                    If (m_SecondsToNextCheck Mod 5) = 0 Then
                         showOutboxStatus()
                         refreshRecycleBinImage()
                         Application.DoEvents()
@@ -440,9 +440,9 @@ Partial Public Class frmSMSExpress
 
                     ' With an interval of zero or less, the loop exits after one pass without
                     ' sleeping.
-                    If m_iTmp <= 0 Then Exit Do
+                    If m_SecondsToNextCheck <= 0 Then Exit Do
                     Thread.Sleep(1000)
-                    m_iTmp -= 1
+                    m_SecondsToNextCheck -= 1
                 Loop
 
                 ' A new receive thread is created after every countdown.

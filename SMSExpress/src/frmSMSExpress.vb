@@ -225,7 +225,7 @@ Partial Public Class frmSMSExpress
     Dim m_ResendAttempt As Integer
     Dim m_CurrentFolder As Long = 1 ' initialize to Inbox
     Dim m_SilentMode As Boolean = False
-    Dim m_iTmp As Long
+    Dim m_SecondsToNextCheck As Long
     Dim m_RecycleNode As TreeNode
     Dim m_FailCount As Integer
 

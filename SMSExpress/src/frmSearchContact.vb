@@ -151,13 +151,13 @@ Public Class frmSearchContact
         Dim lstTemp As ListViewItem
         Dim strContactId As String
         Dim arContactId() As String
-        Dim blRealContactNumExists As Boolean
+        Dim blError As Boolean
         Dim objGroup As tablePhonebook_group
         Dim objContact As tablePhoneBook
         Dim ex As Exception
 
         Try
-            blRealContactNumExists = False
+            blError = False
 
             objGroup = New tablePhonebook_group(frmMain.dbConn)
             objContact = New tablePhoneBook(frmMain.dbConn)
@@ -184,7 +184,7 @@ Public Class frmSearchContact
                         Else
                             ' A group that cannot be found stops the loop and keeps the dialog
                             ' open. Numbers already combined into txt stay there.
-                            blRealContactNumExists = True
+                            blError = True
                             MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Exit For
                         End If
@@ -198,9 +198,9 @@ Public Class frmSearchContact
             objContact.Dispose()
             objContact = Nothing
 
-            'If blRealContactNumExists = False, everything is ok.
+            'If blError = False, everything is ok.
             'Otherwise an error has already been shown and the dialog stays open.
-            If blRealContactNumExists = False Then
+            If blError = False Then
                 ' btnOK has no DialogResult of its own, so the dialog closes only when this line
                 ' runs.
                 Me.DialogResult = DialogResult.OK

@@ -87,8 +87,8 @@ Public Class frmUserCreditReport
                 sSql = "SELECT * FROM pointsLog WHERE (Day(timestamp) = " & day & " AND Month(timestamp) = " & month & " AND Year(timestamp) = " & year & ") OR (timestamp >= #" & dateStart & "# AND timestamp <= #" & dateEnd & "#)"
             Else
 
-                Dim sMsg As String = Replace(Replace(cboSender.Text, "[", ""), "]", "")
-                Dim lFolderId As Long = getPhoneBookFolderId(sMsg, Nothing)
+                Dim sFolderName As String = Replace(Replace(cboSender.Text, "[", ""), "]", "")
+                Dim lFolderId As Long = getPhoneBookFolderId(sFolderName, Nothing)
 
                 sSql = "SELECT * FROM pointsLog WHERE sender in (SELECT phoneMobile FROM phoneBook WHERE phonebook_folder = " & lFolderId & ") AND ((Day(timestamp) = " & day & " AND Month(timestamp) = " & month & " AND Year(timestamp) = " & year & ") OR (timestamp >= #" & dateStart & "# AND timestamp <= #" & dateEnd & "#))"
             End If

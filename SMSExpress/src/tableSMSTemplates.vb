@@ -160,18 +160,18 @@ Public Class tableSMSTemplates
     End Property
 
     Public Function searchBytimestamp(ByVal timestamp As Date, Optional ByVal matchWholeWord As Boolean = False) As Boolean
-        Dim strCriteria As String
+        Dim strSQL As String
         If matchWholeWord Then
-            strCriteria = "SELECT * FROM [" & strTableName & "] WHERE [timestamp] = '" & Replace(timestamp, "'", "''") & "'"
+            strSQL = "SELECT * FROM [" & strTableName & "] WHERE [timestamp] = '" & Replace(timestamp, "'", "''") & "'"
         Else
-            strCriteria = "SELECT * FROM [" & strTableName & "] WHERE [timestamp] LIKE '%" & Replace(timestamp, "'", "''") & "%'"
+            strSQL = "SELECT * FROM [" & strTableName & "] WHERE [timestamp] LIKE '%" & Replace(timestamp, "'", "''") & "%'"
         End If
         m_dsIndex = 0
         Try
             m_ds.Tables(strTableName).Clear()
         Catch ex As Exception
         End Try
-        Return getDataSetBySQL(strCriteria, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
+        Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
     Dim m_Id As Long
@@ -185,14 +185,14 @@ Public Class tableSMSTemplates
     End Property
 
     Public Function searchById(ByVal Id As Long, Optional ByVal strLogic As String = "=") As Boolean
-        Dim strCriteria As String
-        strCriteria = "SELECT * FROM [" & strTableName & "] WHERE [Id] " & strLogic & " " & Id
+        Dim strSQL As String
+        strSQL = "SELECT * FROM [" & strTableName & "] WHERE [Id] " & strLogic & " " & Id
         m_dsIndex = 0
         Try
             m_ds.Tables(strTableName).Clear()
         Catch ex As Exception
         End Try
-        Return getDataSetBySQL(strCriteria, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
+        Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
     Dim m_SMS As String
@@ -210,18 +210,18 @@ Public Class tableSMSTemplates
     End Property
 
     Public Function searchBySMS(ByVal SMS As String, Optional ByVal matchWholeWord As Boolean = False) As Boolean
-        Dim strCriteria As String
+        Dim strSQL As String
         If matchWholeWord Then
-            strCriteria = "SELECT * FROM [" & strTableName & "] WHERE [SMS] = '" & Replace(SMS, "'", "''") & "'"
+            strSQL = "SELECT * FROM [" & strTableName & "] WHERE [SMS] = '" & Replace(SMS, "'", "''") & "'"
         Else
-            strCriteria = "SELECT * FROM [" & strTableName & "] WHERE [SMS] LIKE '%" & Replace(SMS, "'", "''") & "%'"
+            strSQL = "SELECT * FROM [" & strTableName & "] WHERE [SMS] LIKE '%" & Replace(SMS, "'", "''") & "%'"
         End If
         m_dsIndex = 0
         Try
             m_ds.Tables(strTableName).Clear()
         Catch ex As Exception
         End Try
-        Return getDataSetBySQL(strCriteria, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
+        Return getDataSetBySQL(strSQL, strTableName, m_ds, m_dbConn, m_ErrMessage, m_SqlTrn)
     End Function
 
     Public Function SelectAll(Optional ByVal WhereExpression As String = "") As Boolean Implements IDBClass.SelectAll
