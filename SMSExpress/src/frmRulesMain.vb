@@ -186,16 +186,16 @@ Public Class frmRulesMain
         If lstRules.SelectedItems.Count <= 0 Then Exit Sub
         If MessageBox.Show("Confirm to delete the selected items?", "SMS Express", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Exit Sub
         Dim selectedItem As ListViewItem
-        Dim sqlStmt As String, errMesg As String, tStr As String = ""
+        Dim sqlStmt As String, errMesg As String, strIds As String = ""
         For Each selectedItem In lstRules.SelectedItems
-            If tStr = "" Then
-                tStr = selectedItem.Tag
+            If strIds = "" Then
+                strIds = selectedItem.Tag
             Else
-                tStr = tStr & "," & selectedItem.Tag
+                strIds = strIds & "," & selectedItem.Tag
             End If
         Next
 
-        sqlStmt = "DELETE FROM Rules WHERE Id in (" & tStr & ")"
+        sqlStmt = "DELETE FROM Rules WHERE Id in (" & strIds & ")"
         If Not ExecSQL(sqlStmt, frmMain.dbConn, errMesg, Nothing) Then
             MessageBox.Show(errMesg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
@@ -271,17 +271,17 @@ Public Class frmRulesMain
 
             ' Matching is case-insensitive on the Sender and Containing columns. In the all-folder
             ' branch, single quotes are doubled so the text stays inside the SQL string literal.
-            Dim tStr As String = txtSearch.Text.Trim
+            Dim strSearch As String = txtSearch.Text.Trim
             Dim lstItem As ListViewItem
             If AllFolder Then
-                fillLstView("WHERE sender LIKE '%" & tStr.Replace("'", "''") & "%' OR InStr LIKE '%" & tStr.Replace("'", "''") & "%'")
+                fillLstView("WHERE sender LIKE '%" & strSearch.Replace("'", "''") & "%' OR InStr LIKE '%" & strSearch.Replace("'", "''") & "%'")
             Else
                 ' Current-folder search removes non-matching rows from the list already shown, so
                 ' repeated searches narrow it further. Reload restores the full folder. An empty
                 ' search text removes nothing, because InStr returns 1 for an empty search string.
                 lstRules.BeginUpdate()
                 For Each lstItem In lstRules.Items
-                    If Not (InStr(lstItem.SubItems.Item(0).Text, tStr, CompareMethod.Text) > 0 Or InStr(lstItem.SubItems.Item(1).Text, tStr, CompareMethod.Text) > 0) Then
+                    If Not (InStr(lstItem.SubItems.Item(0).Text, strSearch, CompareMethod.Text) > 0 Or InStr(lstItem.SubItems.Item(1).Text, strSearch, CompareMethod.Text) > 0) Then
                         lstItem.Remove()
                     End If
                 Next

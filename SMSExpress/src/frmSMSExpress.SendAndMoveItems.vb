@@ -649,15 +649,15 @@ Partial Public Class frmSMSExpress
 
     Private Function getReplyMobileNumber2(ByVal inputString As String) As String
         ' get replied mobile number
-        Dim b As Integer
-        Dim c As Integer
+        Dim iOpenParen As Integer
+        Dim iCloseParen As Integer
 
         ' Takes the text between the first "(" and the first ")", so "Name (12345)" gives "12345".
         ' Text without "(" is returned unchanged.
-        b = InStr(inputString, "(", CompareMethod.Text)
-        If b > 0 Then
-            c = InStr(inputString, ")", CompareMethod.Text)
-            getReplyMobileNumber2 = Mid(inputString, b + 1, c - b - 1)
+        iOpenParen = InStr(inputString, "(", CompareMethod.Text)
+        If iOpenParen > 0 Then
+            iCloseParen = InStr(inputString, ")", CompareMethod.Text)
+            getReplyMobileNumber2 = Mid(inputString, iOpenParen + 1, iCloseParen - iOpenParen - 1)
         Else
             getReplyMobileNumber2 = inputString
         End If
@@ -665,15 +665,15 @@ Partial Public Class frmSMSExpress
 
     Private Sub IncomingSMS(ByVal gsmDevice As clsNokia7110, ByVal ReceivedData As String, ByVal ReceiverNo As String)
         Dim incomingSMSCheckDelay As Long
-        Dim tmp As String
+        Dim strDelaySetting As String
 
-        tmp = ConfigurationSettings.AppSettings("IncomingSMSCheckDelay")
+        strDelaySetting = ConfigurationSettings.AppSettings("IncomingSMSCheckDelay")
 
         ' The delay falls back to 200 ms when the setting is blank or not numeric.
-        If Trim(tmp) = "" Then
+        If Trim(strDelaySetting) = "" Then
             incomingSMSCheckDelay = 200
-        ElseIf IsNumeric(Trim(tmp)) Then
-            incomingSMSCheckDelay = Long.Parse(tmp)
+        ElseIf IsNumeric(Trim(strDelaySetting)) Then
+            incomingSMSCheckDelay = Long.Parse(strDelaySetting)
         Else
             incomingSMSCheckDelay = 200
         End If

@@ -114,25 +114,25 @@ Public Class frmScheduler
     End Sub
 
     Private Sub mnu_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles mnuFile.DrawItem, mnuExit.DrawItem, mnuTask.DrawItem, mnuHelp.DrawItem, mnuAbout.DrawItem, mnuNewTask.DrawItem, mnuEditTask.DrawItem, mnuDeleteTask.DrawItem, mnuHelpSep1.DrawItem, mnuHelpContents.DrawItem, mnuHelpSearch.DrawItem, mnuHelpIndex.DrawItem
-        Dim iType As Integer, pMI As System.Windows.Forms.MenuItem
+        Dim iconIndex As Integer, pMI As System.Windows.Forms.MenuItem
         pMI = CType(sender, System.Windows.Forms.MenuItem)
         ' The icon is looked up by the lowercased menu text, including the ampersand. Renaming an
         ' item drops its icon. Top-level items and the separator get no icon.
         Select Case LCase(pMI.Text)
-            Case "&exit" : iType = 12
-            Case "&about" : iType = 11
-            Case "&edit tasks" : iType = 22
-            Case "&delete tasks" : iType = 2
-            Case "&new tasks" : iType = 13
-            Case "&search" : iType = 33
-            Case "&index" : iType = 34
-            Case "&contents" : iType = 20
-            Case Else : iType = -1
+            Case "&exit" : iconIndex = 12
+            Case "&about" : iconIndex = 11
+            Case "&edit tasks" : iconIndex = 22
+            Case "&delete tasks" : iconIndex = 2
+            Case "&new tasks" : iconIndex = 13
+            Case "&search" : iconIndex = 33
+            Case "&index" : iconIndex = 34
+            Case "&contents" : iconIndex = 20
+            Case Else : iconIndex = -1
         End Select
-        If iType = -1 Then
+        If iconIndex = -1 Then
             IconsMenuMain.DrawItems(e, pMI, Nothing)
         Else
-            IconsMenuMain.DrawItems(e, pMI, frmMain.ImageList1.Images(iType))
+            IconsMenuMain.DrawItems(e, pMI, frmMain.ImageList1.Images(iconIndex))
         End If
     End Sub
 
