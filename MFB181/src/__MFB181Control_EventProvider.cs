@@ -318,7 +318,8 @@ namespace MFB181
             {
                 if (m_ConnectionPoint != null)
                 {
-                    int count = m_aEventSinkHelpers == null ? 0 : m_aEventSinkHelpers.Count;
+                    // Init and the last removal set or clear the list together with the connection point.
+                    int count = m_aEventSinkHelpers.Count;
                     for (int i = 0; i < count; i++)
                     {
                         __MFB181Control_SinkHelper pSink = (__MFB181Control_SinkHelper) m_aEventSinkHelpers[i];
