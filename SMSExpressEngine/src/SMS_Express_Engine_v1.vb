@@ -44,7 +44,7 @@ Public Class tableContentType
         Try
             m_timestamp = dr.Item("timestamp")
         Catch ex As Exception
-
+            m_timestamp = Nothing
         End Try
 
         Try
@@ -56,19 +56,19 @@ Public Class tableContentType
         Try
             m_octet1 = dr.Item("octet1")
         Catch ex As Exception
-
+            m_octet1 = 0
         End Try
 
         Try
             m_octet12 = dr.Item("octet12")
         Catch ex As Exception
-
+            m_octet12 = 0
         End Try
 
         Try
             m_description = dr.Item("description")
         Catch ex As Exception
-
+            m_description = Nothing
         End Try
 
         Return True
@@ -86,6 +86,7 @@ Public Class tableContentType
 
             Return True
         End If
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -226,12 +227,14 @@ Public Class tableContentType
         Dim strSql As String = getUpdateStatement()
 
         If ExecSQL(strSql, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
-            Dim drEdit As DataRow
-            drEdit = m_ds.Tables(strTableName).Rows(m_dsIndex)
-            drEdit.Item("timestamp") = m_timestamp
-            drEdit.Item("octet1") = m_octet1
-            drEdit.Item("octet12") = m_octet12
-            drEdit.Item("description") = m_description
+            If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex >= 0 AndAlso m_dsIndex < m_ds.Tables(strTableName).Rows.Count Then
+                Dim drEdit As DataRow
+                drEdit = m_ds.Tables(strTableName).Rows(m_dsIndex)
+                drEdit.Item("timestamp") = m_timestamp
+                drEdit.Item("octet1") = m_octet1
+                drEdit.Item("octet12") = m_octet12
+                drEdit.Item("description") = m_description
+            End If
             Return True
         End If
 
@@ -282,7 +285,7 @@ Public Class tableContentType
     Public Function AddNewKeepLog(ByVal LogFile As String) As Boolean
         Dim sw As New IO.StreamWriter(LogFile, True)
         Dim strSql As String = getAddNewStatement()
-        sw.Write(strSql)
+        sw.WriteLine(strSql)
         sw.Close()
 
         Return True
