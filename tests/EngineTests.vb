@@ -40,5 +40,17 @@ Public Class EngineTests
         Dim engine As New SMS_Express_Engine.SMS_Express_Engine_v1
         Assert.False(engine.sendMessage("hello", "60121111111", "Shop", False))
         Assert.Contains("smsExpress.dat", engine.ErrMessage)
+        ' A transaction that cannot open its database lets go of the database lock, so another thread's call still gets it.
+        Dim beginTrans As Reflection.MethodInfo = engine.GetType().Assembly.GetType("SMS_Express_Engine.modDBFunction").GetMethod("beginTrans")
+        Dim conn As Object = Activator.CreateInstance(beginTrans.GetParameters()(0).ParameterType)
+        conn.ConnectionString = "Data Source=" & IO.Path.Combine(m_Dir, "smsExpress.dat")
+        Assert.ThrowsAny(Of Exception)(Function() beginTrans.Invoke(Nothing, {conn}))
+        Assert.True(Threading.Tasks.Task.Run(Function()
+                                                 Using lock As New Threading.Mutex(False, "SMSExpress_dbConn")
+                                                     If Not lock.WaitOne(5000) Then Return False
+                                                     lock.ReleaseMutex()
+                                                     Return True
+                                                 End Using
+                                             End Function).Result)
     End Sub
 End Class

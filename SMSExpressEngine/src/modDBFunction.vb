@@ -7,7 +7,7 @@ Imports System.Threading
 ''' </summary>
 Module modDBFunction
     Const MUTEX_NAME As String = "SMSExpress_dbConn"
-    Private mtx As Mutex
+    Private mtx As New Mutex(False, MUTEX_NAME)
     ''' <summary>
     ''' Execute a SQL statement to manipulate database
     ''' </summary>
@@ -20,7 +20,6 @@ Module modDBFunction
         Dim objCommand As OleDbCommand
         Dim no_of_record_affected As Long
 
-        mtx = New Mutex(False, MUTEX_NAME)
         ' There is no timeout, so this blocks until any other holder releases the mutex. Every
         ' exit path below must call ReleaseMutex.
         mtx.WaitOne()
@@ -75,7 +74,6 @@ Module modDBFunction
         Dim DT As DataTable
         Dim bRetval As Boolean
 
-        mtx = New Mutex(False, MUTEX_NAME)
         mtx.WaitOne()
 
         With OleDbConn
@@ -141,7 +139,6 @@ Module modDBFunction
         Dim objCommand As OleDbCommand
         Dim ObjAdapter As OleDbDataAdapter
 
-        mtx = New Mutex(False, MUTEX_NAME)
         mtx.WaitOne()
 
         With OleDbConn
@@ -196,7 +193,6 @@ Module modDBFunction
         Dim objCommand As OleDbCommand
         Dim ObjAdapter As OleDbDataAdapter
 
-        mtx = New Mutex(False, MUTEX_NAME)
         mtx.WaitOne()
 
         With OleDbConn
@@ -248,7 +244,6 @@ Module modDBFunction
         Dim objCommand As OleDbCommand
         Dim ObjAdapter As OleDbDataAdapter
 
-        mtx = New Mutex(False, MUTEX_NAME)
         mtx.WaitOne()
 
         With OleDbConn
@@ -304,7 +299,6 @@ Module modDBFunction
         Dim s As String
         Dim sqlTrn As OleDbTransaction
 
-        mtx = New Mutex(False, MUTEX_NAME)
         mtx.WaitOne()
 
         With OleDBConn
@@ -322,6 +316,7 @@ Module modDBFunction
         ' All statements share one transaction. If any statement fails or affects no rows, every
         ' earlier one is undone. For example, with three statements where the second updates 0
         ' rows, the first is rolled back and the third never runs.
+        Try
         sqlTrn = OleDBConn.BeginTransaction
 
         objCommand = New OleDbCommand
@@ -357,7 +352,9 @@ Module modDBFunction
 
         objCommand.Dispose()
 
-        mtx.ReleaseMutex()
+        Finally
+            mtx.ReleaseMutex()
+        End Try
     End Function
 
     ''' <summary>
@@ -365,28 +362,35 @@ Module modDBFunction
     ''' beginTrans left held for the whole transaction.
     ''' </summary>
     Public Sub endTrans(ByVal sqlTrn As OleDbTransaction, ByVal IsError As Boolean)
-        If IsError Then
-            sqlTrn.Rollback()
-        Else
-            sqlTrn.Commit()
-        End If
-        mtx.ReleaseMutex()
+        Try
+            If IsError Then
+                sqlTrn.Rollback()
+            Else
+                sqlTrn.Commit()
+            End If
+        Finally
+            mtx.ReleaseMutex()
+        End Try
     End Sub
     ''' <summary>
     ''' Return Transaction Object
     ''' </summary>
     ''' <returns>Transaction Object</returns>
     Public Function beginTrans(ByVal OleDbConn As OleDbConnection) As OleDbTransaction
-        mtx = New Mutex(False, MUTEX_NAME)
         ' The mutex stays held after this returns, so other processes wait until endTrans. Calls
         ' on this same thread that pass the transaction do not block, because the owning thread
         ' can take the mutex again.
         mtx.WaitOne()
-        With OleDbConn
-            If .State = ConnectionState.Closed Then
-                .Open()
-            End If
-            Return .BeginTransaction()
-        End With
+        Try
+            With OleDbConn
+                If .State = ConnectionState.Closed Then
+                    .Open()
+                End If
+                Return .BeginTransaction()
+            End With
+        Catch
+            mtx.ReleaseMutex()
+            Throw
+        End Try
     End Function
 End Module
