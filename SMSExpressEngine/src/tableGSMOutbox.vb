@@ -81,12 +81,12 @@ Public Class tableGSMOutbox
             End Try
 
             Try
-                m_errmsg = .Item("errmsg")
+                m_errmsg = .Item("errmsg").ToString()
             Catch objException
             End Try
 
             Try
-                m_sender = .Item("sender")
+                m_sender = .Item("sender").ToString()
             Catch objException
             End Try
 
@@ -96,12 +96,12 @@ Public Class tableGSMOutbox
             End Try
 
             Try
-                m_smsTime = .Item("smsTime")
+                m_smsTime = .Item("smsTime").ToString()
             Catch objException
             End Try
 
             Try
-                m_sentTime = .Item("sentTime")
+                m_sentTime = .Item("sentTime").ToString()
             Catch objException
             End Try
 
@@ -135,6 +135,7 @@ Public Class tableGSMOutbox
             m_dsIndex = m_dsIndex + 1
             Return True
         Else
+            If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
             Return False
         End If
     End Function
@@ -353,6 +354,7 @@ Public Class tableGSMOutbox
 
         If (ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)) = True Then
             'update the cuttent record set
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
                 .Item("timestamp") = m_timestamp
                 .Item("msgIdx") = m_msgIdx
@@ -396,8 +398,8 @@ Public Class tableGSMOutbox
         Dim strSQL As String
         strSQL = getAddNewStatement()
         If (ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn)) = True Then
-            'get max ID for auto-increment Field
-            strSQL = "SELECT MAX(Id) as MaxId FROM " & strTableName
+            'get new ID for auto-increment Field
+            strSQL = "SELECT @@IDENTITY as MaxId"
             Return getSingleValueBySQL(strSQL, strTableName, "MaxId", m_Id, m_dbConn, m_ErrMessage, m_SqlTrn)
         Else
             Return False

@@ -130,11 +130,11 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
-    ' Jet SQL to SQLite: TOP n, #m/d/yyyy#, Day/Month/Year(), Left(), & and + (beside a string) as concatenation,
+    ' Jet SQL to SQLite: TOP n, @@IDENTITY (the last AutoNumber on this connection), #m/d/yyyy#, Day/Month/Year(), Left(), & and + (beside a string) as concatenation,
     ' double-quoted strings, and text compared with or written into a date/time column (read in the current culture,
     ' as CStr(Date) wrote it) stored as yyyy-MM-dd HH:mm:ss.
     Friend NotInheritable Class JetSql
-        Private Shared ReadOnly Tokens As New Regex("'(?:[^']|'')*'|""(?:[^""]|"""")*""|#[^#]*#|\[[^\]]*\]|\d+(?:\.\d+)?|\w+|<>|<=|>=|\S")
+        Private Shared ReadOnly Tokens As New Regex("'(?:[^']|'')*'|""(?:[^""]|"""")*""|#[^#]*#|\[[^\]]*\]|\d+(?:\.\d+)?|@@\w+|\w+|<>|<=|>=|\S")
         Private Shared ReadOnly DateParts As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {{"Day", "%d"}, {"Month", "%m"}, {"Year", "%Y"}}
         Private Shared ReadOnly Comparisons As String() = {"=", "<>", "<", ">", "<=", ">="}
 
@@ -158,6 +158,8 @@ Namespace Global.System.Data.OleDb
                     s = "'" & ToIso(s.Substring(1, s.Length - 2).Replace("''", "'"), CultureInfo.CurrentCulture) & "'"
                 ElseIf s = "&" OrElse s = "+" AndAlso (p.StartsWith("'") OrElse p.StartsWith("""") OrElse nx.StartsWith("'") OrElse nx.StartsWith("""")) Then
                     s = "||"
+                ElseIf s.ToUpper = "@@IDENTITY" Then
+                    s = "last_insert_rowid()"
                 ElseIf s.ToUpper = "TOP" AndAlso p.ToUpper = "SELECT" Then
                     limit = " LIMIT " & nx : s = "" : t(i + 1) = ""
                 ElseIf DateParts.ContainsKey(s) AndAlso nx = "(" Then
