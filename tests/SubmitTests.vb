@@ -25,5 +25,13 @@ Public Class SubmitTests
         Assert.Contains("status:0" & vbCrLf & "ErrMessage:Invalid Client login.", Submit("clientname:J19app", "password:bad", "receiverno:60121900002", "sender:J19", "userdata:J19 bad"))
         Assert.Contains("ErrMessage:Receiver number cannot be empty.", Submit("clientname:J19app", "password:pw19", "sender:J19", "userdata:J19 none"))
         Assert.Equal({"60121900001|J19 hello|1|2|3"}, TestApp.Query("SELECT receiverno, userdata, content_id, folder, Status_id FROM GSMOutbox WHERE sender = 'J19'"))
+        ' A program that closes its side before the request is complete has the connection closed, not read again forever.
+        Using client As New Net.Sockets.TcpClient("127.0.0.1", CInt(Configuration.ConfigurationSettings.AppSettings("localPort")))
+            Dim data As Byte() = Text.Encoding.ASCII.GetBytes("GET / HTTP/1.0" & vbCrLf & "sender:J19")
+            client.GetStream().Write(data, 0, data.Length)
+            client.Client.Shutdown(Net.Sockets.SocketShutdown.Send)
+            client.ReceiveTimeout = 10000
+            Assert.Equal(0, client.GetStream().Read(data, 0, data.Length))
+        End Using
     End Sub
 End Class

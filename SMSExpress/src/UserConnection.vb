@@ -148,10 +148,10 @@ Public Class UserConnection
                     End SyncLock
                 End If
             Else
-                ' A zero-byte read also waits 50 ms and re-arms the read instead of closing.
-                System.Threading.Thread.Sleep(50)
+                ' A zero-byte read means the peer has closed its side, so the connection is closed.
                 SyncLock client.GetStream
-                    client.GetStream.BeginRead(readBuffer, 0, READ_BUFFER_SIZE, AddressOf Me.StreamReceiver, ar)
+                    client.GetStream.Close()
+                    client.Close()
                 End SyncLock
             End If
 
