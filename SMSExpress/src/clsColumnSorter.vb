@@ -37,11 +37,7 @@ Public Class clsColumnSorter
                 Case enum_ColType.TYPE_INTEGER
                     ' The text must parse as Decimal. Otherwise the outer Catch returns 0 for the
                     ' pair.
-                    If Decimal.Parse(text1) > Decimal.Parse(text2) Then
-                        intResult = 1
-                    Else
-                        intResult = -1
-                    End If
+                    intResult = Decimal.Parse(text1).CompareTo(Decimal.Parse(text2))
                 Case enum_ColType.TYPE_DATETIME
                     Try
                         intResult = DateTime.Parse(text1).CompareTo(DateTime.Parse(text2))
