@@ -59,6 +59,7 @@ Public Class clsEventLogger
         Finally
             ' Runs on every path so the mutex is always released after WaitOne.
             mut.ReleaseMutex()
+            mut.Close()
         End Try
     End Sub
 
@@ -96,6 +97,7 @@ Public Class clsEventLogger
         Catch ex2 As Exception
         Finally
             mut.ReleaseMutex()
+            mut.Close()
         End Try
     End Sub
 
