@@ -29,9 +29,9 @@ Public Class clsHTTPResponse
         Dim laText() As String
         Dim lnIdx As Integer
 
-        ' Tokens are split on single spaces, so ErrorDesc gets only the third token: "404 Not
-        ' Found" yields "Not".
-        laText = strMessage.Split(New Char() {" "c})
+        ' Tokens are split on single spaces and line breaks, so ErrorDesc gets only the third
+        ' token: "404 Not Found" yields "Not".
+        laText = strMessage.Split(New Char() {" "c, ControlChars.Cr, ControlChars.Lf})
         If laText.Length >= 3 Then
             m_HTTPVersion = laText(0)
             m_ErrorNumber = laText(1)
@@ -99,13 +99,14 @@ Public Class clsHTTPResponse
             Dim laItems() As String
             Dim strTmp As String
 
-            laFields = m_Fields.Split(New Char() {ControlChars.Cr})
+            laFields = m_Fields.Split(New String() {NEWLINE}, StringSplitOptions.RemoveEmptyEntries)
             For lnCtr = 0 To laFields.Length - 1
                 laItems = laFields(lnCtr).Split(New Char() {FIELD_VALUE_SEP})
                 If strFieldName <> laItems(0) Then
                     strTmp &= laFields(lnCtr) & NEWLINE
                 End If
             Next
+            m_Fields = strTmp
         End If
     End Function
 
@@ -142,9 +143,18 @@ Public Class clsHTTPResponse
     Public ReadOnly Property Message() As String
         Get
             ' Status line, then the fields, then the blank line that ends the headers.
-            Return m_HTTPVersion & " " & m_ErrorNumber & " " & m_ErrorDesc & NEWLINE & m_Fields & NEWLINE & NEWLINE
+            Return m_HTTPVersion & " " & m_ErrorNumber & " " & m_ErrorDesc & NEWLINE & fieldsWithoutStatusLine() & NEWLINE & NEWLINE
         End Get
     End Property
+
+    Private Function fieldsWithoutStatusLine() As String
+        Dim lnIdx As Integer
+        If m_Fields = "" Then Return m_Fields
+        lnIdx = m_Fields.IndexOf(NEWLINE)
+        If lnIdx < 0 Then lnIdx = m_Fields.Length
+        If m_Fields.Substring(0, lnIdx).Contains(FIELD_VALUE_SEP) Then Return m_Fields
+        Return m_Fields.Substring(Math.Min(lnIdx + NEWLINE.Length, m_Fields.Length))
+    End Function
 
     Public ReadOnly Property ErrMessage() As String
         Get
