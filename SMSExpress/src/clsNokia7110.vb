@@ -74,6 +74,8 @@ Public Class clsNokia7110
         m_tmRead.Interval = 100
     End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
+        m_tmRead.Enabled = False
+        m_tmRead.Dispose()
         If m_Rs232.IsOpen Then
             m_Rs232.Close()
             m_Rs232 = Nothing
@@ -82,7 +84,7 @@ Public Class clsNokia7110
 
     ''' <summary>
     ''' Reads one byte per call until Read returns -1. Each check looks only at the tail of the
-    ''' buffer: "OK" within the last 4 chars covers "OK" plus CR LF, "ERROR" within the last 12, and
+    ''' buffer: "OK" must end it as a whole line followed by CR LF, "ERROR" within the last 12, and
     ''' the "&gt;" text prompt within the last 3.
     ''' </summary>
     Private Sub m_tmRead_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_tmRead.Tick
@@ -90,7 +92,7 @@ Public Class clsNokia7110
             While m_Rs232.Read(1) <> -1
                 m_ReceivedData = m_ReceivedData + Chr(m_Rs232.InputStream(0))
                 If m_ReceivedData.Length >= 4 Then
-                    If InStr(m_ReceivedData.Substring(m_ReceivedData.Length - 4), "OK", CompareMethod.Text) > 0 Then
+                    If m_ReceivedData.EndsWith(vbLf & "OK" & vbCrLf, StringComparison.Ordinal) OrElse String.Equals(m_ReceivedData, "OK" & vbCrLf, StringComparison.Ordinal) Then
                         m_IsResponseReceived = True
                         m_IsOKReceived = True
                     End If
@@ -147,6 +149,7 @@ Public Class clsNokia7110
     End Function
     Public Function ClosePort() As Boolean
         Try
+            m_tmRead.Enabled = False
             m_Rs232.Close()
             Return True
         Catch ex As Exception
@@ -208,6 +211,8 @@ Public Class clsNokia7110
             m_IsAppSendingCmd = False
             Return True
         Catch ex As Exception
+            m_ErrMessage = ex.Message
+            m_IsAppSendingCmd = False
             Return False
         End Try
     End Function
@@ -356,6 +361,7 @@ Public Class clsNokia7110
             ' 3,"12345",129,"Home" gives index 3, number 12345, type 129, name Home.
             Do
                 lnIdx = InStr(lsTmp, ",")
+                If lnCtr = 3 Then lnIdx = 0
                 If lnIdx Then
                     loc = Mid(lsTmp, 1, lnIdx - 1)
                     laResult(lnCtr) = loc
