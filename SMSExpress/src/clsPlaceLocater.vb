@@ -57,7 +57,7 @@ Public Class clsPlaceLocater
     Sub CleanPlace()
         Dim thing As Object
 
-        For Each thing In m_EmptyPlace.Controls
+        For Each thing In New System.Collections.ArrayList(CType(m_EmptyPlace.Controls, System.Collections.ICollection))
             If thing IsNot Nothing Then
                 thing.Dispose()
             End If
