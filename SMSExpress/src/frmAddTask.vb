@@ -206,7 +206,7 @@ Public Class frmAddTask
             Dim iCaret As Integer, sEncoded As String, sWord As String
             Dim sSentence As String
 
-            sSentence = txtMessage.Text
+            sSentence = Microsoft.VisualBasic.Left(txtMessage.Text, txtMessage.SelectionStart)
             iCaret = InStrRev(sSentence, " ", -1, CompareMethod.Text)
             If iCaret = 0 Then
                 sWord = sSentence
@@ -216,8 +216,8 @@ Public Class frmAddTask
 
             sEncoded = getAbbreviation(LCase(sWord))
             If LCase(sWord) <> sEncoded Then
-                txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iCaret) & sEncoded
-                txtMessage.SelectionStart = txtMessage.Text.Length
+                txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iCaret) & sEncoded & Mid(txtMessage.Text, sSentence.Length + 1)
+                txtMessage.SelectionStart = iCaret + sEncoded.Length
                 refreshSMSCount()
             Else ' sencoded = lcase(...
                 iCaret = InStrRev(sSentence, " ", iCaret - 1, CompareMethod.Text)
@@ -225,8 +225,8 @@ Public Class frmAddTask
                 sWord = Trim(Mid(sSentence, iCaret))
                 sEncoded = getAbbreviation(LCase(sWord))
                 If LCase(sWord) <> sEncoded Then
-                    txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iCaret) & sEncoded
-                    txtMessage.SelectionStart = txtMessage.Text.Length
+                    txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iCaret) & sEncoded & Mid(txtMessage.Text, sSentence.Length + 1)
+                    txtMessage.SelectionStart = iCaret + sEncoded.Length
                     refreshSMSCount()
                 Else ' sencoded = lcase(...
                 End If
@@ -405,7 +405,9 @@ Public Class frmAddTask
                 Select Case e.KeyCode
                     Case Asc("A") To Asc("Z")
                         'do nothing when input is letter
-                    Case Keys.Delete, Keys.Back, Keys.End, Keys.Home, Keys.Up, Keys.Down, Keys.Left, Keys.Right
+                    Case Keys.D0 To Keys.D9
+                        If e.Shift Then execAbbreviation()
+                    Case Keys.Delete, Keys.Back, Keys.End, Keys.Home, Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.ShiftKey, Keys.ControlKey
                         'function key that no need to execute abbreviation
                     Case Else
                         execAbbreviation()
