@@ -43,9 +43,12 @@ Partial Public Class frmAdvSearch
 
     Private Function IsExistsInListView(ByVal lst As ListView, ByVal lstItem As ListViewItem) As Boolean
         For Each item As ListViewItem In lst.Items
-            ' Duplicates are judged only by Tag, which holds the mobile number, so two
-            ' contacts sharing one mobile number are listed once.
-            If item.Tag = lstItem.Tag Then
+            ' Duplicates are judged by Tag, which holds the mobile number, so two
+            ' contacts sharing one mobile number are listed once. Items without a Tag
+            ' are judged by their displayed name.
+            If lstItem.Tag Is Nothing Then
+                If item.Tag Is Nothing AndAlso item.Text = lstItem.Text Then Return True
+            ElseIf item.Tag = lstItem.Tag Then
                 Return True
             End If
         Next

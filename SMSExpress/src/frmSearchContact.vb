@@ -55,12 +55,14 @@ Public Class frmSearchContact
     End Sub
 
     ''' <summary>
-    ''' Rows count as duplicates when their Tags are equal. Row text is not compared.
+    ''' Rows count as duplicates when their Tags are equal. Rows without a Tag are compared by text.
     ''' </summary>
     Private Function IsExistsInListView(ByVal lst As ListView, ByVal lstItem As ListViewItem) As Boolean
         Dim i As ListViewItem
         For Each i In lst.Items
-            If i.Tag = lstItem.Tag Then
+            If lstItem.Tag Is Nothing Then
+                If i.Tag Is Nothing AndAlso i.Text = lstItem.Text Then Return True
+            ElseIf i.Tag = lstItem.Tag Then
                 Return True
             End If
         Next
