@@ -43,6 +43,7 @@ Public Class frmExportContacts
 	
     Private Sub exportContact(ByVal memory As enum_memory)
         Dim cancel As Boolean
+        Dim exported As Boolean
 
 
         Try
@@ -73,12 +74,14 @@ Public Class frmExportContacts
             If bGroupSelected Then
                 If MessageBox.Show("Contact group will not export. Do you want to continue?", "SMS Express", Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
             End If
+            If contactID = "" Then Me.Close() : Exit Sub
 
             Dim rs As tablePhoneBook
 
             Dim strWhere As String = "WHERE Id IN (" & contactID & ")"
 
             rs = New tablePhoneBook(m_frmMain.dbConn)
+            Try
             With rs
 
                 ' And is not short-circuit, so MoveFirst runs even when SelectAll returns False.
@@ -93,6 +96,7 @@ Public Class frmExportContacts
 
                     Dim arrDevice As ArrayList = modSMSExpress.getGSMDevices
                     Dim gsmDevice As clsNokia7110
+                    Try
                     If arrDevice.Count > 0 Then
 
 
@@ -170,6 +174,7 @@ Public Class frmExportContacts
                                         System.Windows.Forms.Application.DoEvents()
                                     End With
                                 Loop While rs.MoveNext = True
+                                exported = True
 
 
                             Case tableCOMPort.enum_ConnectionType.IrDA, tableCOMPort.enum_ConnectionType.FBUS
@@ -179,20 +184,24 @@ Public Class frmExportContacts
 
                         End Select
                     End If
+                    Finally
+                        releaseGSMDevice()
+                    End Try
 exitExportContact:
-                    releaseGSMDevice()
                 End If
             End With
-
+            Finally
             rs.Dispose()
             rs = Nothing
+            End Try
             ' After a cancel the dialog stays open with no success message.
-            If cancel = False Then
+            If cancel = False AndAlso exported Then
                 MessageBox.Show("Export contact to GSM Device successfully.", "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Close()
             End If
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
+            MessageBox.Show("Unable to export contacts to GSM Device." & vbCrLf & ex.Message, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 	

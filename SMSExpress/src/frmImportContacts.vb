@@ -68,6 +68,7 @@ Public Class frmImportContacts
             End If
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
+            MessageBox.Show("Unable to import contacts from GSM Device." & vbCrLf & ex.Message, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
