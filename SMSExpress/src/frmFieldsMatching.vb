@@ -205,7 +205,12 @@ Public Class frmFieldsMatching
         Try
             If lstFields.SelectedItems.Count > 0 Then
                 'select the combo 
-                cboFields.Text = lstFields.SelectedItems(0).Text
+                Dim tagText As String = CStr(lstFields.SelectedItems(0).Tag)
+                If tagText = "" Then
+                    cboFields.SelectedIndex = 0
+                Else
+                    cboFields.SelectedIndex = CInt(tagText) + 1
+                End If
             End If
 
         Catch ex As Exception
