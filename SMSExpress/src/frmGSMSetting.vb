@@ -751,6 +751,7 @@ Public Class frmGSMSetting
         Dim frm As New frmSMSC(m_DbConn, txtSMSCNumber, txtServiceName)
         With frm
             .ShowDialog(Me)
+            .Dispose()
         End With
 
     End Sub
