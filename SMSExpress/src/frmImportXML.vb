@@ -32,8 +32,8 @@ Public Class frmImportXML
 
     Private Sub doImportXML()
         Dim strFilename As String
-        ' True means the import failed. A cancelled dialog or a first table with no rows leaves it
-        ' False.
+        ' True means the import failed or the dialog was cancelled. A first table with no rows
+        ' leaves it False.
         Dim bResult As Boolean = False
         If getOpenFilename(strFilename, "XML file|*.xml") Then
             Try
@@ -60,6 +60,7 @@ Public Class frmImportXML
                             ' All rows share this one transaction. endTrans is passed the failure
                             ' flag, so the import is finished as a single unit.
                             .SqlTrn = beginTrans(frmMain.dbConn)
+                            Try
                             For Each dr In ds.Tables(0).Rows
                                 .content_id = dr("content_id")
                                 .deleted = dr("deleted")
@@ -88,8 +89,13 @@ Public Class frmImportXML
                                     Application.DoEvents()
                                 End If
                             Next
-                            endTrans(.SqlTrn, bResult)
-                            .Dispose()
+                            Catch
+                                bResult = True
+                                Throw
+                            Finally
+                                endTrans(.SqlTrn, bResult)
+                                .Dispose()
+                            End Try
                         End With
                         tbl = Nothing
                     End With
@@ -98,6 +104,8 @@ Public Class frmImportXML
                 bResult = True
                 MessageBox.Show(ex.Message, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
+        Else
+            bResult = True
         End If
         ' Setting DialogResult closes the form when it is shown modally.
         If Not bResult Then
