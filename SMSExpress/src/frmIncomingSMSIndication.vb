@@ -16,8 +16,8 @@ Public Class frmIncomingSMSIndication
     ''' </summary>
     Private Sub frmIncomingSMSIndication_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         With Screen.PrimaryScreen.WorkingArea
-            Me.Left = .Width
-            Me.Top = .Height - Me.Height
+            Me.Left = .Right
+            Me.Top = .Bottom - Me.Height
         End With
 
         Dim ctl As Control
@@ -45,7 +45,7 @@ Public Class frmIncomingSMSIndication
             Application.DoEvents()
             S = Screen.PrimaryScreen
             With Me
-                i = S.WorkingArea.Width - .Width
+                i = S.WorkingArea.Right - .Width
                 Do While i < .Left
                     ' Moves 5 pixels every 10 ms and snaps to the target on the last step. For
                     ' example, with a 1024-wide area and a 172-wide form, the window stops exactly

@@ -26,8 +26,8 @@ Public Class frmIncomingSMSIndication
 
         Screen1 = Screen.PrimaryScreen
         myrect = Screen1.WorkingArea
-        Me.Left = myrect.Width
-        Me.Top = myrect.Height - Me.Height
+        Me.Left = myrect.Right
+        Me.Top = myrect.Bottom - Me.Height
         For Each ctl In Me.Controls
             AddHandler ctl.Click, New System.EventHandler(AddressOf my_OnClick)
             ' Only one level of nested controls gets the click handler.
@@ -53,7 +53,7 @@ Public Class frmIncomingSMSIndication
 
         Screen1 = Screen.PrimaryScreen
         myrect = Screen1.WorkingArea
-        ToLeft = myrect.Width - Me.Width
+        ToLeft = myrect.Right - Me.Width
 
         With Me
             Do While ToLeft < .Left
