@@ -108,6 +108,7 @@ Partial Public Class frmNewBusinessCard
                     .Status_id = tableGSMOutbox.enum_status.Pending_Unread
                     .userdata = bin
                     For Each receiver As String In sr
+                        If Trim(receiver) = "" Then Continue For
                         .receiverno = Trim(receiver)
                         ' The first failed insert ends the transaction with True, the failure
                         ' path, so no recipient of this batch stays queued and the dialog stays
@@ -115,6 +116,7 @@ Partial Public Class frmNewBusinessCard
                         If Not (.AddNew) Then
                             Call endTrans(trn, True)
                             MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            .Dispose()
                             Exit Sub
                         End If
                     Next
