@@ -195,7 +195,7 @@ Public Class frmNewContact
                 ' for instance on an empty year, the error is ignored and saving goes on.
                 If (cboDOBMonth.SelectedIndex = -1) = False Or (cboDOBDay.SelectedIndex = -1) = False Then
                     Try
-                        .DOB = (cboDOBMonth.SelectedIndex + 1) & "/" & (cboDOBDay.SelectedIndex + 1) & "/" & txtDOBYear.Text
+                        .DOB = Date.Parse((cboDOBMonth.SelectedIndex + 1) & "/" & (cboDOBDay.SelectedIndex + 1) & "/" & txtDOBYear.Text, System.Globalization.CultureInfo.InvariantCulture)
                     Catch ex As Exception
                         'nothing
                     End Try
