@@ -184,12 +184,12 @@ Public Class frmNewCustSMS
     ''' <summary>
     ''' Runs on KeyDown, before the pressed key reaches the text, so it sees the text typed so far.
     ''' It first tries the word after the last space, then the word after the space before it.
-    ''' Left(text, iPos) keeps everything up to and including that space, so anything after the
-    ''' replaced word is dropped. With no space at all, iPos is 0 and the whole text is replaced.
+    ''' Only the text before the caret is searched, and the text after the caret is kept. With no
+    ''' space at all, iPos is 0 and the whole text before the caret is replaced.
     ''' </summary>
     Private Sub execAbbreviation()
         Try
-            Dim strALL As String = txtMessage.Text
+            Dim strALL As String = Microsoft.VisualBasic.Left(txtMessage.Text, txtMessage.SelectionStart)
             Dim iPos As Integer
             iPos = InStrRev(strALL, " ", , CompareMethod.Text)
             Dim strFor, result As String
@@ -200,8 +200,8 @@ Public Class frmNewCustSMS
             End If
             result = getAbbreviation(LCase(strFor))
             If LCase(strFor) <> result Then
-                txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iPos) & result
-                Me.txtMessage.SelectionStart = Me.txtMessage.Text.Length
+                txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iPos) & result & Mid(txtMessage.Text, strALL.Length + 1)
+                Me.txtMessage.SelectionStart = iPos + result.Length
                 refreshSMSCount()
             Else
                 iPos = InStrRev(strALL, " ", iPos - 1, CompareMethod.Text)
@@ -210,8 +210,8 @@ Public Class frmNewCustSMS
                 strFor = Trim(Mid(strALL, iPos))
                 result = getAbbreviation(LCase(strFor))
                 If LCase(strFor) <> result Then
-                    txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iPos) & result
-                    Me.txtMessage.SelectionStart = Me.txtMessage.Text.Length
+                    txtMessage.Text = Microsoft.VisualBasic.Left(txtMessage.Text, iPos) & result & Mid(txtMessage.Text, strALL.Length + 1)
+                    Me.txtMessage.SelectionStart = iPos + result.Length
                     refreshSMSCount()
                 End If
             End If
@@ -331,6 +331,7 @@ Public Class frmNewCustSMS
                     If Not .AddNew Then
                         endTrans(.SqlTrn, True)
                         MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        .Dispose()
                         Exit Sub
                     End If
                 Next
@@ -390,6 +391,7 @@ Public Class frmNewCustSMS
                     If Not .AddNew Then
                         endTrans(.SqlTrn, True)
                         MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        .Dispose()
                         Exit Sub
                     End If
                 Next
@@ -546,10 +548,12 @@ Public Class frmNewCustSMS
         Try
             If m_EnableAbbreviation Then
                 Select Case e.KeyCode
-                    ' Letters and navigation keys never trigger expansion; any other key expands
-                    ' the word just finished.
+                    ' Letters, digits, modifier and navigation keys never trigger expansion; any other
+                    ' key, or Shift with a digit, expands the word just finished.
                     Case Keys.A To Keys.Z
-                    Case Keys.Delete, Keys.Back, Keys.End, Keys.Home, Keys.Up, Keys.Down, Keys.Left, Keys.Right
+                    Case Keys.D0 To Keys.D9
+                        If e.Shift Then execAbbreviation()
+                    Case Keys.Delete, Keys.Back, Keys.End, Keys.Home, Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.ShiftKey, Keys.ControlKey
                     Case Else
                         execAbbreviation()
                 End Select
