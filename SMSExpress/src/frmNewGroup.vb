@@ -150,6 +150,8 @@ Public Class frmNewGroup
                 .Dispose()
             End With
             objGroup = Nothing
+            objPhonebook.Dispose()
+            objPhonebook = Nothing
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
         End Try
