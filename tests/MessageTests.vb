@@ -42,9 +42,10 @@ Public Class MessageTests
         Dim frm As frmNewSMS = Open(Of frmNewSMS)(main.mnuNewSMS)
         TestApp.Run(Sub()
                         frm.txtReceivers.Text = "0170000701,0170000702"
-                        frm.txtMessage.Text = "tq7"
+                        frm.txtMessage.Text = "tq7 later"
+                        frm.txtMessage.SelectionStart = 3
                         Fire(frm.txtMessage, "OnKeyDown", New KeyEventArgs(Keys.Space))
-                        Assert.Equal("thank you", frm.txtMessage.Text)
+                        Assert.Equal({"thank you later", "9"}, {frm.txtMessage.Text, CStr(frm.txtMessage.SelectionStart)})
                         frm.txtMessage.Text = New String("x"c, 120)
                         Fire(frm.txtMessage, "OnKeyUp", New KeyEventArgs(Keys.X))
                         Assert.Equal({"112", "2"}, {frm.txtCharLeft.Text, frm.txtSMSs.Text})

@@ -193,6 +193,7 @@ Public Class frmNewSMS
             getInputString = .ShowDialog(Me)
             ' The answer is copied back even on Cancel; callers use it only when the result is OK.
             inputString = .txtAnswer.Text
+            .Dispose()
         End With
     End Function
 #End Region
@@ -216,7 +217,7 @@ Public Class frmNewSMS
 
             With Me.txtMessage
 
-                strWholeWord = .Text
+                strWholeWord = Strings.Left(.Text, .SelectionStart)
                 startIdx = InStrRev(strWholeWord, " ", , CompareMethod.Text)
                 If startIdx = 0 Then
                     strWord = strWholeWord
@@ -231,8 +232,8 @@ Public Class frmNewSMS
                     ' Left keeps the text up to and including the space found, so only the word
                     ' after it is replaced. With no space (startIdx 0) the whole text is replaced.
                     ' Setting Text moves the caret to the start, hence the next line.
-                    .Text = Strings.Left(.Text, startIdx) & strAbbre
-                    .SelectionStart = .Text.Length
+                    .Text = Strings.Left(.Text, startIdx) & strAbbre & Mid(.Text, strWholeWord.Length + 1)
+                    .SelectionStart = startIdx + strAbbre.Length
                     refreshSMSCount()
                 Else
 
@@ -249,8 +250,8 @@ Public Class frmNewSMS
                     strAbbre = getAbbreviation(LCase(strWord))
 
                     If LCase(strWord) <> strAbbre Then
-                        .Text = Strings.Left(.Text, startIdx) & strAbbre
-                        .SelectionStart = .Text.Length
+                        .Text = Strings.Left(.Text, startIdx) & strAbbre & Mid(.Text, strWholeWord.Length + 1)
+                        .SelectionStart = startIdx + strAbbre.Length
                         refreshSMSCount()
                     End If
 
@@ -442,8 +443,8 @@ Public Class frmNewSMS
             With m_GSMOutbox
 
                 m_GSMOutbox.SqlTrn = beginTrans(frmMain.dbConn)
-                ' Entries are not trimmed and empty ones are kept: "123, 456," gives "123", " 456"
-                ' and "". Each becomes its own outbox row.
+                ' Entries are trimmed and empty ones are skipped: "123, 456," gives "123" and
+                ' "456". Each becomes its own outbox row.
                 arrReceiverNo = Me.txtReceivers.Text.Split(","c)
 
                 If cboContentType.SelectedIndex = 1 Then
@@ -483,13 +484,16 @@ Public Class frmNewSMS
                 ' Only receiverno changes between inserts, so every row carries the same content,
                 ' sender, status and sentTime.
                 For Each str_ReceiverNo In arrReceiverNo
-                    m_GSMOutbox.receiverno = str_ReceiverNo
+                    If str_ReceiverNo.Trim <> "" Then
+                    m_GSMOutbox.receiverno = str_ReceiverNo.Trim
                     If Not m_GSMOutbox.AddNew Then
                         ' A failed insert ends the shared transaction with True and leaves before
                         ' StartSendSMS and before DialogResult is set, so the window stays open.
                         endTrans(m_GSMOutbox.SqlTrn, True)
                         MessageBox.Show(m_GSMOutbox.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        .Dispose()
                         Exit Sub
+                    End If
                     End If
                 Next
 
@@ -592,9 +596,11 @@ Public Class frmNewSMS
         Try
             If m_EnableAbbreviation Then
                 Select Case e.KeyCode
-                    ' Letters A to Z are mid-word and never trigger a replacement. Every key not
-                    ' listed, such as space, digits, punctuation or Enter, does.
-                    Case 65 To 90
+                    ' Letters A to Z, digits and Shift or Ctrl alone are mid-word and never trigger a
+                    ' replacement. Every key not listed, such as space, punctuation or Enter, does.
+                    Case 65 To 90, 16, 17
+                    Case 48 To 57
+                        If e.Shift Then execAbbreviation()
                     Case 46, 8
                         ' Delete, Backspace, End, Home and the arrow keys:
                         ' ignore it

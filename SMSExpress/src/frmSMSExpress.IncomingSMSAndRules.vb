@@ -179,7 +179,7 @@ Partial Public Class frmSMSExpress
                 Dim strRecName As String
                 For Each strRecName In rulesTable.receiverno.Split(",")
                     If Trim(strRecName) <> "" Then
-                        .receiverno = strRecName
+                        .receiverno = Trim(strRecName)
                         If .AddNew = False Then
                             MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             blnError = True
