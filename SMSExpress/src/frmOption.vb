@@ -448,9 +448,9 @@ Public Class frmOption
             If Me.chkStartUp.Checked Then
                 objReg.SetValue("SMS Express", Application.ExecutablePath)
             Else
-                ' DeleteValue throws when no "SMS Express" entry exists. That exception reaches
-                ' the Catch and is only logged.
-                objReg.DeleteValue("SMS Express")
+                ' DeleteValue does nothing when no "SMS Express" entry exists, so the key is
+                ' still closed below.
+                objReg.DeleteValue("SMS Express", False)
             End If
             objReg.Close()
             objReg = Nothing
