@@ -232,6 +232,7 @@ Public Class frmPhoneBookMain
             Next
             lstContact.EndUpdate()
             endTrans(sqlTrn, IsError)
+            If IsError Then fillLstContact(m_CurrentFolderId)
             m.Dispose()
             m = Nothing
             g.Dispose()
@@ -245,7 +246,7 @@ Public Class frmPhoneBookMain
             Return False
         End If
         With New tablePhoneBook(frmMain.dbConn)
-            ' Only contacts are counted here. Any contact still in the folder blocks the removal.
+            ' Contacts and groups are counted here. Any item still in the folder blocks the removal.
             If .searchByphonebook_folder(FolderId, "=") = True Then
                 If .MoveFirst = True Then
                     MessageBox.Show("There is item in the folder, please remove the item first.", _
@@ -256,6 +257,24 @@ Public Class frmPhoneBookMain
             Else
                 MessageBox.Show(.ErrMessage, _
                                 "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                .Dispose()
+                Return False
+            End If
+            .Dispose()
+        End With
+        With New tablePhonebook_group(frmMain.dbConn)
+            If .searchByphonebook_folder(FolderId, "=") = True Then
+                If .MoveFirst = True Then
+                    MessageBox.Show("There is item in the folder, please remove the item first.", _
+                                    "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    .Dispose()
+                    Return False
+                End If
+            Else
+                MessageBox.Show(.ErrMessage, _
+                                "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                .Dispose()
+                Return False
             End If
             .Dispose()
         End With
@@ -273,8 +292,8 @@ Public Class frmPhoneBookMain
             End If
             .Dispose()
         End With
-        ' Callers rebuild the tree when this returns True. False is returned only for id 0 or a
-        ' folder that still holds contacts.
+        ' Callers rebuild the tree when this returns True. False is returned only for id 0, a
+        ' folder that still holds contacts or groups, or a failed lookup.
         Return True
     End Function
     ''' <summary>
@@ -290,6 +309,7 @@ Public Class frmPhoneBookMain
             .lblQuestion.Text = strQuestion
             getInputString = .ShowDialog(Me)
             inputString = .txtAnswer.Text
+            .Dispose()
         End With
         formInput = Nothing
     End Function
@@ -448,6 +468,7 @@ Public Class frmPhoneBookMain
                     sqls.Add("UPDATE GSMOutbox set receiverno = '" & newnumber & "' WHERE receiverno IN ('" & _
                                 sqlOld & "','" & sqlOld2 & "')")
                     If ExecSQLs(sqls, frmMain.dbConn, errMsg) = True Then
+                        itm.SubItems(1).Text = Trim(.txtAnswer.Text)
                         MessageBox.Show("Mobile number updated.", _
                                             "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
@@ -554,6 +575,11 @@ Public Class frmPhoneBookMain
                 Exit Sub
             End If
         End If
+        If sids = "" Then
+            MessageBox.Show("Please select contacts for export.", _
+                            "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
+        End If
         If sfd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Dim strWhere As String
             strWhere = "WHERE Id IN (" & sids & ")"
@@ -598,11 +624,14 @@ Public Class frmPhoneBookMain
                     Loop While .MoveNext()
                     sw.Close()
                     fs.Close()
+                    MessageBox.Show("CSV File export successfully.", "SMS Express", _
+                                    MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Else
+                    MessageBox.Show(.ErrMessage, _
+                                    "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
                 .Dispose()
             End With
-            MessageBox.Show("CSV File export successfully.", "SMS Express", _
-                            MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 
@@ -678,6 +707,7 @@ Public Class frmPhoneBookMain
             cmnuSep3.Visible = True
             cmnuExportContact.Visible = True
             cmnuSendCustomise.Visible = True
+            cmnuChangeMobileNo.Visible = True
             ' History is offered only for exactly one selected row that has a mobile number.
             If Me.lstContact.SelectedItems.Count = 1 Then
                 If Me.lstContact.SelectedItems(0) _
@@ -738,6 +768,7 @@ Public Class frmPhoneBookMain
             .txtReceivers.Text = receivers
             .cboContentType.SelectedIndex = 0
             .ShowDialog(Me)
+            .Dispose()
         End With
         NewForm = Nothing
     End Sub
@@ -1181,6 +1212,7 @@ Public Class frmPhoneBookMain
             p = tvFolder.PointToClient(New Point(e.X, e.Y))
             Dim DestinationNode As TreeNode
             DestinationNode = tvFolder.GetNodeAt(p)
+            If DestinationNode Is Nothing Then Exit Sub
             trn = beginTrans(frmMain.dbConn)
             lstContact.BeginUpdate()
             'remove items
