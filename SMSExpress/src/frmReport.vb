@@ -55,6 +55,7 @@ Public Class frmReport
         Dim sErrMsg As String
         Dim lTotalSMS As Long
 
+        Try
         IsOK = getDataTableBySQL(sSQL, "DailyReport", oDT, dbConn, sErrMsg)
         If IsOK Then
             writer.WriteLine("DAILY REPORT FROM " & dateStart & " to " & dateEnd & vbNewLine)
@@ -90,6 +91,10 @@ Public Class frmReport
         Else
             MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
+        Finally
+            writer.Close()
+            fileStream.Close()
+        End Try
         oDT.Dispose()
     End Sub
 
@@ -109,6 +114,7 @@ Public Class frmReport
         Dim IsOK As Boolean
         Dim sErrMsg As String
 
+        Try
         IsOK = getDataTableBySQL(sSQL, "DailyReport", oDT, dbConn, sErrMsg)
         If IsOK Then
             writer.WriteLine("MONTHLY REPORT FOR " & month & "/" & year & vbNewLine)
@@ -121,7 +127,7 @@ Public Class frmReport
                 iCount = iCount + 1
                 ' The grouped key comes back as text such as 3/7/2024 and is reformatted to
                 ' 03/07/2024.
-                sDate = Format$(CDate(oRow.Item("Date")), "MM/dd/yyyy")
+                sDate = Format$(DateTime.ParseExact(CStr(oRow.Item("Date")), "M/d/yyyy", System.Globalization.CultureInfo.InvariantCulture), "MM/dd/yyyy")
                 sTotalMsg = oRow.Item("Total Message")
                 sTotalSMS = oRow.Item("Total SMS")
 
@@ -139,6 +145,10 @@ Public Class frmReport
         Else
             MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
+        Finally
+            writer.Close()
+            fileStream.Close()
+        End Try
         oDT.Dispose()
     End Sub
 
