@@ -37,6 +37,9 @@ Public Class RulesTests
                           rule.cboInStr.Text = "J12JOIN"
                           rule.txtMessage.Text = "Welcome J12"
                           rule.chkReplyToSender.Checked = True
+                          rule.chkReplyToOthers.Checked = True
+                          rule.txtReceivers.Text = "60191299999"
+                          rule.chkReplyToOthers.Checked = False
                           rule.btnAdvance.PerformClick()
                       End Sub)
         Dim adv As frmRulesAdv = TestApp.WaitForm(Of frmRulesAdv)()

@@ -185,15 +185,15 @@ Public Class frmRules
     End Function
 
     ''' <summary>
-    ''' Works on the end of the text, not at the caret. It first tries the last word, then the last
-    ''' two words together, and replaces the first one that has an abbreviation.
+    ''' Works on the text before the caret. It first tries the last word there, then the last two
+    ''' words together, and replaces the first one that has an abbreviation.
     ''' </summary>
     Private Sub execAbbreviation()
         Try
             Dim lPos As Integer
             Dim newWord As String
             Dim originalWord As String
-            Dim currentMessage As String = txtMessage.Text
+            Dim currentMessage As String = Strings.Left(txtMessage.Text, txtMessage.SelectionStart)
 
             ' A start of -1 searches from the end of the string. When there is no space, the whole
             ' message is treated as one word, and Left(..., 0) keeps nothing before it.
@@ -208,10 +208,10 @@ Public Class frmRules
 
             If LCase$(originalWord) <> newWord Then
                 ' Left keeps everything up to and including the space, so only the matched word is
-                ' replaced. The caret moves to the end so the key still being pressed lands after
-                ' the new word.
-                txtMessage.Text = Strings.Left(txtMessage.Text, lPos) & newWord
-                txtMessage.SelectionStart = txtMessage.Text.Length
+                ' replaced. The caret moves after the new word so the key still being pressed lands
+                ' there.
+                txtMessage.Text = Strings.Left(txtMessage.Text, lPos) & newWord & Mid(txtMessage.Text, currentMessage.Length + 1)
+                txtMessage.SelectionStart = lPos + newWord.Length
                 refreshSMSCount()
                 Exit Sub
             End If
@@ -225,8 +225,8 @@ Public Class frmRules
             newWord = getAbbreviation(LCase$(originalWord))
 
             If LCase$(originalWord) <> newWord Then
-                txtMessage.Text = Strings.Left(txtMessage.Text, lPos) & newWord
-                txtMessage.SelectionStart = txtMessage.Text.Length
+                txtMessage.Text = Strings.Left(txtMessage.Text, lPos) & newWord & Mid(txtMessage.Text, currentMessage.Length + 1)
+                txtMessage.SelectionStart = lPos + newWord.Length
                 refreshSMSCount()
                 Exit Sub
             End If
@@ -391,7 +391,11 @@ Public Class frmRules
                 .AutoSaveFolder = m_AutoSaveFolder
                 .IncreasePoint = m_IncreasePoint
                 .DecreasePoint = m_DecreasePoint
-                .receiverno = txtReceivers.Text.Trim
+                If chkReplyToOthers.Checked Then
+                    .receiverno = txtReceivers.Text.Trim
+                Else
+                    .receiverno = ""
+                End If
                 .comm = m_Comm
                 .appStyle = m_AppStyle
 
@@ -662,10 +666,14 @@ Public Class frmRules
         Try
             If m_EnableAbbreviation Then
                 Select Case e.KeyCode
-                    ' Letters and editing or navigation keys do not end a word. Any other key,
-                    ' such as space, punctuation, Enter or a digit, triggers abbreviation before
-                    ' that key's character is inserted.
+                    ' Letters, digits, modifier keys and editing or navigation keys do not end a word. Any
+                    ' other key, such as space, punctuation, Enter or Shift with a digit, triggers
+                    ' abbreviation before that key's character is inserted.
                     Case Keys.A To Keys.Z
+                        Exit Select
+                    Case Keys.D0 To Keys.D9
+                        If e.Shift Then Call execAbbreviation()
+                    Case Keys.ShiftKey, Keys.ControlKey
                         Exit Select
                     Case Keys.Delete, Keys.Back, Keys.End, Keys.Home, Keys.Up, Keys.Down, Keys.Left, Keys.Right
                         Exit Select
