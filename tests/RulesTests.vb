@@ -58,6 +58,14 @@ Public Class RulesTests
         Assert.Contains("added", TestApp.AnswerMessageBox(DialogResult.No))
         TestApp.WaitUntil(Function() rule.IsDisposed)
         Assert.Equal(1, TestApp.Run(Function() main.lstRules.Items.Count))
+        ' Dropped on "Rules Category", the rule moves to the root folder (0).
+        TestApp.Start(Sub()
+                          main.lstRules.Items(0).Selected = True
+                          Dim root As TreeNode = main.tvFolder.Nodes(0)
+                          Dim p As Drawing.Point = main.tvFolder.PointToScreen(New Drawing.Point(root.Bounds.X + 5, root.Bounds.Y + 5))
+                          GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.tvFolder, {New DragEventArgs(Nothing, 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.Move)})
+                      End Sub)
+        TestApp.WaitUntil(Function() TestApp.Query("SELECT folder_Id FROM Rules WHERE InStr = 'J12JOIN'").SequenceEqual({"0"}))
         TestApp.Run(Sub() main.Close())
 
         Receive("60191200001", "please J12JOIN me")

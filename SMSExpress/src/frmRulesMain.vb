@@ -121,11 +121,11 @@ Public Class frmRulesMain
                         End If
                         lstItem = New ListViewItem(strItem)
                         lstItem.Tag = .Id
-                        ' This is checked again after the row is built, just before DoEvents and
-                        ' Add, so a row from the old folder is not added after the selection has
-                        ' changed.
-                        If .folder_Id <> m_CurrentFolderId Then Exit Do
+                        ' This is checked again after the row is built, just after DoEvents and
+                        ' before Add, so a row from the old folder is not added after the selection
+                        ' has changed.
                         Application.DoEvents()
+                        If .folder_Id <> m_CurrentFolderId Then Exit Do
                         lstRules.Items.Add(lstItem)
                     Loop While .MoveNext
                 End If
@@ -151,6 +151,7 @@ Public Class frmRulesMain
                 lstRules.BeginUpdate()
                 lstRules.Items.Clear()
                 If .SelectAll(sqlStatement) And .MoveFirst Then
+                    Dim startFolderId As Long = m_CurrentFolderId
                     Do
                         strItem(COL_SENDER) = .sender
                         strItem(COL_CONTAIN) = .InStr
@@ -166,6 +167,7 @@ Public Class frmRulesMain
                         lstItem.Tag = .Id
                         lstRules.Items.Add(lstItem)
                         Application.DoEvents()
+                        If m_CurrentFolderId <> startFolderId Then Exit Do
                     Loop While .MoveNext
                 End If
                 lstRules.EndUpdate()
@@ -204,7 +206,8 @@ Public Class frmRulesMain
     End Sub
 
     ''' <summary>
-    ''' Returns False for folder 0 and for a folder that still holds rules. Otherwise it returns
+    ''' Returns False for folder 0, for a folder that still holds rules, and when the rule lookup
+    ''' fails. Otherwise it returns
     ''' True, and the caller rebuilds the tree.
     ''' </summary>
     Private Function removeFolder(ByVal FolderId As Long) As Boolean
@@ -218,6 +221,8 @@ Public Class frmRulesMain
                 End If
             Else
                 MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                .Dispose()
+                Return False
             End If
             .Dispose()
         End With
@@ -638,7 +643,7 @@ Public Class frmRulesMain
             Next
             ' Moves every selected rule to the folder whose Id is in the target node's Tag. The
             ' current folder is then reloaded, so the moved rules disappear from the list.
-            Dim sqlStmt As String = "UPDATE Rules SET folder_Id = " & tNode.Tag & " WHERE Id in (" & selectedIds & ")"
+            Dim sqlStmt As String = "UPDATE Rules SET folder_Id = " & CLng(tNode.Tag) & " WHERE Id in (" & selectedIds & ")"
             Dim errMesg As String
             If Not ExecSQL(sqlStmt, frmMain.dbConn, errMesg, Nothing) Then
                 MessageBox.Show(errMesg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
