@@ -39,6 +39,7 @@ Partial Public Class frmSMSExpress
             Loop While 1
 
         Catch ex As Exception
+            clsEventLogger.WriteAppErrLog(ex.Message, ex)
         End Try
 
     End Sub
@@ -111,6 +112,7 @@ Partial Public Class frmSMSExpress
                 End If
             End With
         Catch ex As Exception
+            If Not gsm Is Nothing Then gsm.Dispose()
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
             strErrMessage = ex.Message
             IsSuccess = False
