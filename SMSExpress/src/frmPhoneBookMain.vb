@@ -476,6 +476,7 @@ Public Class frmPhoneBookMain
                                             "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End If
+                .Dispose()
             End With
         End If
     End Sub
@@ -505,6 +506,7 @@ Public Class frmPhoneBookMain
                     .EndUpdate()
                 End With
                 .ShowDialog(Me)
+                .Dispose()
             End With
         End If
     End Sub
@@ -696,6 +698,7 @@ Public Class frmPhoneBookMain
                         getPhoneNumber(number, True)
                 .loadHistory()
                 .ShowDialog(Me)
+                .Dispose()
             End With
             frmSMSHistory = Nothing
         End If

@@ -277,6 +277,7 @@ Public Class frmReadSMS
         Dim objForm As New frmSMSSearch(lstHistory)
         With objForm
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Private Sub lstHistory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstHistory.SelectedIndexChanged
@@ -506,6 +507,7 @@ Public Class frmReadSMS
                     .txtReceivers.Text = txtFrom.Tag
                     .cboContentType.SelectedIndex = 0
                     .ShowDialog(Me.Owner)
+                    .Dispose()
 
                 End With
                 ' This window closes once the reply dialog returns.
@@ -523,6 +525,7 @@ Public Class frmReadSMS
                     .frmMain = frmMain
                     .txtMessage.Text = txtMessage.Text.Trim
                     .ShowDialog(Me.Owner)
+                    .Dispose()
                 End With
                 Me.Close()
             End If

@@ -87,6 +87,7 @@ Public Class frmRulesMain
             .lblQuestion.Text = strQuestion
             getInputString = .ShowDialog(Me)
             inputString = .txtAnswer.Text
+            .Dispose()
         End With
 
     End Function

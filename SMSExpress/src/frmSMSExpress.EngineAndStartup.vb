@@ -489,6 +489,7 @@ Partial Public Class frmSMSExpress
         End Select
         With New frmSMSSearch(objItem)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

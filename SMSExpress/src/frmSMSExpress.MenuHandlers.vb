@@ -140,6 +140,7 @@ Partial Public Class frmSMSExpress
             o_frm.txtMessage.Text = u_data
         End If
         o_frm.ShowDialog(Me)
+        o_frm.Dispose()
     End Sub
 
     Private Sub cmnuInboxRestore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmnuInboxRestore.Click
@@ -560,6 +561,9 @@ Partial Public Class frmSMSExpress
         ' endTrans is handed hasError, so the outcome of the whole batch follows whether any
         ' update failed. List items were already removed one by one inside the loop.
         endTrans(oSqlTrn, hasError)
+        If hasError Then
+            fillLstbox(m_CurrentFolder)
+        End If
 
         o_table.Dispose()
         o_table = Nothing

@@ -757,6 +757,7 @@ Partial Public Class frmSMSExpress
             ' inputString is overwritten even when the dialog is cancelled, so callers must check
             ' the returned DialogResult.
             inputString = .txtAnswer.Text
+            .Dispose()
         End With
     End Function
 End Class
