@@ -330,6 +330,7 @@ Partial Public Class frmSMSExpress
                         .Id = CType(lstInbox.SelectedItems(0).Tag, Int64)
                         .MainFormView = m_CurrentFolder
                         .ShowDialog(Me)
+                        .Dispose()
                     End With
 
                 Case 2 ' outbox
@@ -350,6 +351,7 @@ Partial Public Class frmSMSExpress
                         .MainFormView = m_CurrentFolder
                         .frmMain = Me
                         .ShowDialog(Me)
+                        .Dispose()
                     End With
                 Case 3 'sent items
                     Call setStatus(lstOutbox.SelectedItems(0), tableGSMOutbox.enum_status.Read)
@@ -360,6 +362,7 @@ Partial Public Class frmSMSExpress
                         .MainFormView = m_CurrentFolder
                         .frmMain = Me
                         .ShowDialog(Me)
+                        .Dispose()
                     End With
                 Case Else
                     Call setStatus(lstInbox.SelectedItems(0), tableGSMOutbox.enum_status.Read)
@@ -370,6 +373,7 @@ Partial Public Class frmSMSExpress
                         .Id = CType(lstInbox.SelectedItems(0).Tag, Int64)
                         .MainFormView = m_CurrentFolder
                         .ShowDialog(Me)
+                        .Dispose()
                     End With
             End Select
 
