@@ -516,16 +516,18 @@ FinishProc:
 		CType(Me.MFB.SMS, MFB181._FBSms).MustWait = False
 		m_SMSAck = 0
 		CType(Me.MFB.SMS, MFB181._FBSms).SendHex(receiver, strSMSData, strUDH, MFB181.fbSmsClass.fbNoClass, False)
-		' Waits until m_SMSAck is set elsewhere to 1 (sent) or 2 (failed). DoEvents keeps messages
-		' flowing meanwhile. There is no timeout. Any other nonzero value returns the enum's zero
-		' value.
-		While m_SMSAck = 0
+		' Waits until m_SMSAck is set elsewhere to 1 (sent) or 2 (failed), or 40 seconds pass, which
+		' counts as failed. DoEvents keeps messages flowing meanwhile. Any other nonzero value returns
+		' the enum's zero value.
+		Dim lnTimeOut As Integer = 200 '40 seconds
+		While m_SMSAck = 0 And lnTimeOut > 0
 			System.Windows.Forms.Application.DoEvents()
 			System.Threading.Thread.Sleep(200)
+			lnTimeOut = lnTimeOut - 1
 		End While
 		If m_SMSAck = 1 Then
 			MFBSendHex = clsNokia7110.enum_GSMStatus.ERR_OK
-		ElseIf m_SMSAck = 2 Then 
+		ElseIf m_SMSAck = 2 Or m_SMSAck = 0 Then
 			MFBSendHex = clsNokia7110.enum_GSMStatus.ERR_ERROR
 		End If
 	End Function
@@ -543,13 +545,15 @@ FinishProc:
 				CType(Me.MFB.SMS, MFB181._FBSms).SendMessage(receiver, SMS2Send, MFB181.fbSmsClass.fbNoClass, False)
 				
 		End Select
-		While m_SMSAck = 0
+		Dim lnTimeOut As Integer = 200 '40 seconds
+		While m_SMSAck = 0 And lnTimeOut > 0
 			System.Windows.Forms.Application.DoEvents()
 			System.Threading.Thread.Sleep(200)
+			lnTimeOut = lnTimeOut - 1
 		End While
 		If m_SMSAck = 1 Then
 			MFBSendText = clsNokia7110.enum_GSMStatus.ERR_OK
-		ElseIf m_SMSAck = 2 Then 
+		ElseIf m_SMSAck = 2 Or m_SMSAck = 0 Then
 			MFBSendText = clsNokia7110.enum_GSMStatus.ERR_ERROR
 		End If
 	End Function
@@ -574,14 +578,16 @@ FinishProc:
 				CType(Me.MFB.SMS, MFB181._FBSms).SendUnicode(receiver, SMS2Send, MFB181.fbSmsClass.fbNoClass, False)
 		End Select
 		
-		While m_SMSAck = 0
+		Dim lnTimeOut As Integer = 200 '40 seconds
+		While m_SMSAck = 0 And lnTimeOut > 0
 			System.Windows.Forms.Application.DoEvents()
 			System.Threading.Thread.Sleep(200)
+			lnTimeOut = lnTimeOut - 1
 		End While
 		
 		If m_SMSAck = 1 Then
 			MFBSendUnicode = clsNokia7110.enum_GSMStatus.ERR_OK
-		ElseIf m_SMSAck = 2 Then 
+		ElseIf m_SMSAck = 2 Or m_SMSAck = 0 Then
 			MFBSendUnicode = clsNokia7110.enum_GSMStatus.ERR_ERROR
 		End If
 		
