@@ -29,9 +29,9 @@ Partial Public Class frmTasksList
         Dim lstItem As ListViewItem, objTask As tableTasks, itemStr(3) As String
         Dim strAMPM As String, myHour As Integer, strSuffix As String
         Try
+            lstTasks.BeginUpdate()
             objTask = New tableTasks(frmMain.dbConn)
 
-            lstTasks.BeginUpdate()
             lstTasks.Items.Clear()
             ' And is not short-circuit, so MoveFirst runs even when SelectAll returns False.
             If objTask.SelectAll("") = True And objTask.MoveFirst = True Then
@@ -86,14 +86,15 @@ Partial Public Class frmTasksList
                     lstTasks.Items.Add(lstItem)
                 Loop Until objTask.MoveNext = False
             End If
-            lstTasks.EndUpdate()
-
-            objTask.Dispose()
-            objTask = Nothing
 
             refreshStatus()
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
+        Finally
+            lstTasks.EndUpdate()
+
+            If objTask IsNot Nothing Then objTask.Dispose()
+            objTask = Nothing
         End Try
     End Sub
     '================================================================
@@ -215,6 +216,10 @@ Partial Public Class frmTasksList
             objTrn = Nothing
         Catch ex As Exception
             clsEventLogger.WriteAppErrLog(ex.Message, ex)
+            If objData IsNot Nothing Then
+                objData.Dispose()
+                If objTrn IsNot Nothing Then Call endTrans(objTrn, True)
+            End If
         End Try
     End Sub
     '========================================================================
