@@ -103,6 +103,7 @@ Public Class frmUserCreditReport
 
         Dim fsReport As New FileStream(strfilePath, FileMode.Create)
         Dim sw As New StreamWriter(fsReport)
+        Try
 
         Dim dsData As New DataTable("DailyReport")
         Dim totalMsg As Integer = 0
@@ -141,6 +142,10 @@ Public Class frmUserCreditReport
             MessageBox.Show(strErr, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
         dsData.Dispose()
+        Finally
+            sw.Close()
+            fsReport.Close()
+        End Try
     End Sub
 
     Private Sub ShowMonthlyReport(ByVal month As Integer, ByVal year As Integer)
@@ -254,7 +259,7 @@ Public Class frmUserCreditReport
 
                     ' The month is listed record by record through ShowDailyReport, with the range
                     ' from the 1st to the last day.
-                    ShowDailyReport(sDateStart, sDateEnd, 1, month, year)
+                    ShowDailyReport(sDateStart, sDateEnd, DateTime.DaysInMonth(year, month), month, year)
 
             End Select
         Catch ex As Exception
