@@ -21,14 +21,14 @@ Public Class myBytes
     End Sub
     Public Sub add(ByVal str As String, Optional ByVal endWithNull As Boolean = False)
         Dim pos As Long = m_Size
-        m_Size += str.Length
+        m_Size += Encoding.ASCII.GetByteCount(str)
         Dim bb() As Byte = CType(m_Bytes.Clone(), Byte())
 
-        ReDim m_Bytes(CInt(m_Size - 1))
+        ReDim m_Bytes(CInt(Math.Max(m_Size, 1L) - 1))
         bb.CopyTo(m_Bytes, 0)
         Dim byteString() As Byte
-        ' ASCII encoding turns characters above 127 into "?", so one byte per character keeps
-        ' m_Size in step.
+        ' ASCII encoding turns characters above 127 into "?"; m_Size grows by the encoded byte
+        ' count to stay in step.
         byteString = Encoding.ASCII.GetBytes(str)
         Dim i As Integer
         For i = 0 To byteString.Length - 1
@@ -65,6 +65,7 @@ Public Class myBytes
         Next
     End Sub
     Public Sub add(ByVal bb() As Byte)
+        If bb.Length = 0 Then Exit Sub
         Dim pos As Long = m_Size
         m_Size += bb.Length
         Dim bb_() As Byte = CType(m_Bytes.Clone(), Byte())
