@@ -77,6 +77,7 @@ Public Class tableAbbreviation
             m_dsIndex = m_dsIndex + 1
             Return True
         Else
+            If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
             Return False
         End If
     End Function
@@ -91,8 +92,12 @@ Public Class tableAbbreviation
     End Function
 
     Public Function MoveTo(ByVal vRow As Integer) As Boolean Implements IDBClass.MoveTo
-        m_dsIndex = vRow
-        Return LoadSearchedResult(m_dsIndex)
+        If LoadSearchedResult(vRow) Then
+            m_dsIndex = vRow
+            Return True
+        Else
+            Return False
+        End If
     End Function
 
     Public Function IsEndOfRecord() As Boolean Implements IDBClass.IsEndOfRecord
@@ -173,9 +178,11 @@ Public Class tableAbbreviation
     Public Function Update() As Boolean Implements IDBClass.Update
         Dim SQLstmt As String = getUpdateStatement()
         If ExecSQL(SQLstmt, m_dbConn, m_ErrMessage, m_SqlTrn) Then
-            Dim rec_row As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
-            rec_row("Original") = m_Original
-            rec_row("Abbreviated") = m_Abbreviated
+            If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex >= 0 AndAlso m_dsIndex < m_ds.Tables(strTableName).Rows.Count Then
+                Dim rec_row As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
+                rec_row("Original") = m_Original
+                rec_row("Abbreviated") = m_Abbreviated
+            End If
             Return True
         Else
             Return False
@@ -226,7 +233,7 @@ Public Class tableAbbreviation
     Public Function AddNewKeepLog(ByVal LogFile As String) As Boolean
         Dim fp As New StreamWriter(LogFile, True)
         Dim SQLstmt As String = getAddNewStatement()
-        fp.Write(SQLstmt)
+        fp.WriteLine(SQLstmt)
         fp.Close()
         Return True
     End Function
