@@ -122,7 +122,7 @@ Public Class tableCOMPort
         Try
             m_timestamp = CDate(drTemp.Item("timestamp"))
         Catch ex As Exception
-            m_timestamp = CDate("")
+            m_timestamp = Nothing
         End Try
 
         Try
@@ -205,6 +205,7 @@ Public Class tableCOMPort
             m_dsIndex = m_dsIndex + 1
             Return (True)
         End If
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -420,8 +421,8 @@ Public Class tableCOMPort
 
         If ExecSQL(SQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             ' The database is written first, then the cached row at m_dsIndex gets the same
-            ' values, so later Move calls reload the new data. A record must have been loaded
-            ' through a search or Move first.
+            ' values, so later Move calls reload the new data.
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
                 .Item("timestamp") = m_timestamp
 
