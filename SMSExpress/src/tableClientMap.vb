@@ -49,6 +49,7 @@ Private m_reserve As String
     Try
      m_timestamp = CType(row("timestamp"), Date)
     Catch ex As Exception
+          m_timestamp = Nothing
     End Try
 
     Try
@@ -93,6 +94,7 @@ Private m_reserve As String
       m_dsIndex = m_dsIndex + 1
       Return True
     Else
+      If Not IsNothing(m_ds.Tables(strTableName)) AndAlso m_dsIndex + 1 = m_ds.Tables(strTableName).Rows.Count Then m_dsIndex = m_dsIndex + 1
       Return False
     End If
   End Function
@@ -235,6 +237,7 @@ Private m_reserve As String
     strSQLUpdate = getUpdateStatement()
 
     If ExecSQL(strSQLUpdate, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
+      If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
       With m_ds.Tables(strTableName).Rows(m_dsIndex)
         .Item("timestamp") = m_timestamp
         .Item("ClientName") = m_ClientName
@@ -315,7 +318,7 @@ Private m_reserve As String
 
     strSQLInsert = getAddNewStatement()
 
-    stmWriter.Write(strSQLInsert)
+    stmWriter.WriteLine(strSQLInsert)
     stmWriter.Close()
 
     Return True
