@@ -107,7 +107,7 @@ Public Class tableContentType
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
-
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
     End Function
 
     Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
@@ -277,13 +277,16 @@ Public Class tableContentType
 
         strSQL = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) Then
-            With m_ds.Tables(strTableName).Rows(m_dsIndex)
+            If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex >= 0 _
+                AndAlso m_dsIndex < m_ds.Tables(strTableName).Rows().Count() Then
+                With m_ds.Tables(strTableName).Rows(m_dsIndex)
 
-                .Item("timestamp") = m_timestamp
-                .Item("octet1") = m_octet1
-                .Item("octet12") = m_octet12
-                .Item("description") = m_description
-            End With
+                    .Item("timestamp") = m_timestamp
+                    .Item("octet1") = m_octet1
+                    .Item("octet12") = m_octet12
+                    .Item("description") = m_description
+                End With
+            End If
 
             Return True
         End If
@@ -368,7 +371,7 @@ Public Class tableContentType
 
         strSQL = getAddNewStatement()
 
-        objFSLog.Write(strSQL)
+        objFSLog.WriteLine(strSQL)
         objFSLog.Close()
 
         AddNewKeepLog = True
