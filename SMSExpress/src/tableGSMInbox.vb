@@ -113,6 +113,7 @@ Public Class tableGSMInbox
             m_dsIndex += 1
             Return True
         Else
+            If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
             Return False
         End If
     End Function
@@ -253,6 +254,7 @@ Public Class tableGSMInbox
     Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             Dim objRow As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
             objRow("timestamp") = m_timestamp
             objRow("sender") = m_sender
@@ -320,7 +322,7 @@ Public Class tableGSMInbox
         Dim objStreamWriter As New StreamWriter(LogFile, True)
         Dim strSQL As String
         strSQL = getAddNewStatement()
-        objStreamWriter.Write(strSQL)
+        objStreamWriter.WriteLine(strSQL)
         objStreamWriter.Close()
         Return True
     End Function
