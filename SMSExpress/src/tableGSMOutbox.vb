@@ -310,6 +310,10 @@ Public Class tableGSMOutbox
             m_dsIndex = m_dsIndex + 1
             Return True
         Else
+            ' step past the last record so that IsEndOfRecord returns True
+            If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex + 1 = m_ds.Tables(strTableName).Rows.Count Then
+                m_dsIndex = m_dsIndex + 1
+            End If
             Return False
         End If
 
@@ -734,6 +738,7 @@ Public Class tableGSMOutbox
 
         If ExecSQL(stSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
             ' update the value of m_ds based on m_dsIndex
+            If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex < m_ds.Tables(strTableName).Rows.Count Then
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
 
                 ' #### DYNAMIC CODE START - Part 4: UPDATE BY ROW ####
@@ -775,6 +780,7 @@ Public Class tableGSMOutbox
                 ' #### DYNAMIC CODE END - Part 4: UPDATE BY ROW ####
 
             End With
+            End If
 
             Return True
         Else
@@ -856,9 +862,9 @@ Public Class tableGSMOutbox
         stSQL = getAddNewStatement()
 
         If ExecSQL(stSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
-            ' Run the sql to get the Max() value of the Primary Key for that newly added record
+            ' Run the sql to get the value of the Primary Key for that newly added record
 
-            stSQL = "SELECT MAX(Id) as MaxId FROM " & strTableName
+            stSQL = "SELECT @@IDENTITY as MaxId"
             Return getSingleValueBySQL(stSQL, Me.strTableName, "MaxId", m_Id, m_dbConn, Me.m_ErrMessage, m_SqlTrn)
         Else
             Return False
@@ -919,7 +925,7 @@ Public Class tableGSMOutbox
 
         stISQL = getAddNewStatement()
 
-        objStreamWriter.Write(stISQL)
+        objStreamWriter.WriteLine(stISQL)
 
         objStreamWriter.Close()
 
