@@ -232,6 +232,7 @@ Public Class tablePhoneBook
             m_dsIndex = m_dsIndex + 1
             Return True
         Else
+            If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
             Return False
         End If
     End Function
@@ -687,6 +688,7 @@ Public Class tablePhoneBook
         Dim sql As String = Me.getUpdateStatement()
         If ExecSQL(sql, Me.m_dbConn, Me.m_ErrMessage, Me.m_SqlTrn) Then
             Dim dr As DataRow
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_ds.Tables(strTableName).Rows.Count <= m_dsIndex Then Return True
             dr = m_ds.Tables(strTableName).Rows(m_dsIndex)
             dr.Item("timestamp") = m_timestamp
             dr.Item("FirstName") = m_FirstName
@@ -805,7 +807,7 @@ Public Class tablePhoneBook
         Dim sql As String
         Dim objStream As New System.IO.StreamWriter(LogFile, True)
         sql = getAddNewStatement()
-        objStream.Write(sql)
+        objStream.WriteLine(sql)
         objStream.Close()
         Return True
     End Function
