@@ -83,6 +83,7 @@ Public Class tablePhonebook_folder
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
+        If m_dsIndex < m_ds.Tables(strTableName).Rows.Count Then m_dsIndex = m_dsIndex + 1
         Return False
     End Function
 
@@ -191,6 +192,7 @@ Public Class tablePhonebook_folder
 
         If ExecSQL(SQLStatement, m_dbConn, m_ErrMessage, m_SqlTrn) = False Then Exit Function
 
+        If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
         row = m_ds.Tables(strTableName).Rows(m_dsIndex)
         row("timestamp") = m_timestamp
         row("folderName") = m_folderName
@@ -260,7 +262,7 @@ Public Class tablePhonebook_folder
 
         sw = New StreamWriter(LogFile, True)
         SQLStatement = getAddNewStatement()
-        sw.Write(SQLStatement)
+        sw.WriteLine(SQLStatement)
         sw.Close()
         Return True
     End Function
