@@ -88,6 +88,7 @@ Public Class tablePhonebook_group : Implements IDisposable
             m_dsIndex = m_dsIndex + 1
             Return True
         Else
+            If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
             Return False
         End If
     End Function
@@ -219,12 +220,14 @@ Public Class tablePhonebook_group : Implements IDisposable
         Dim strSQL As String
         strSQL = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
-            With m_ds.Tables(strTableName).Rows(m_dsIndex)
-                .Item("timestamp") = m_timestamp
-                .Item("group_contact") = m_group_contact
-                .Item("Name") = m_Name
-                .Item("phonebook_folder") = m_phonebook_folder
-            End With
+            If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex >= 0 AndAlso m_ds.Tables(strTableName).Rows.Count > m_dsIndex Then
+                With m_ds.Tables(strTableName).Rows(m_dsIndex)
+                    .Item("timestamp") = m_timestamp
+                    .Item("group_contact") = m_group_contact
+                    .Item("Name") = m_Name
+                    .Item("phonebook_folder") = m_phonebook_folder
+                End With
+            End If
             Return True
         End If
     End Function
