@@ -84,6 +84,7 @@ Public Class tablePointsLog
 			MoveNext = True
 			Exit Function
 		End If
+		m_dsIndex = m_ds.Tables(strTableName).Rows.Count
 		MoveNext = False
 	End Function
 	
@@ -191,6 +192,7 @@ Public Class tablePointsLog
 		Dim strSQL As String = getUpdateStatement()
 		Dim DR As DataRow
 		If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
+			If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
 			DR = m_ds.Tables(strTableName).Rows(m_dsIndex)
 			DR.Item("timestamp") = Me.m_timestamp
 			DR.Item("sender") = Me.m_sender
@@ -253,7 +255,7 @@ Public Class tablePointsLog
 		Dim strSQL As String
 		sw = New IO.StreamWriter(LogFile, True)
 		strSQL = getAddNewStatement()
-		sw.Write(strSQL)
+		sw.WriteLine(strSQL)
 		sw.Close()
 		Return True
 	End Function
