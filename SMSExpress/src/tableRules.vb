@@ -73,7 +73,7 @@ Public Class tableRules
             Try
                 m_timestamp = .Item("timestamp")
             Catch ex As Exception
-                m_timestamp = CDate("")
+                m_timestamp = Nothing
             End Try
             Try
                 m_Id = .Item("Id")
@@ -187,6 +187,7 @@ Public Class tableRules
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
     Public Function MovePrevious() As Boolean Implements IDBClass.MovePrevious
@@ -491,6 +492,7 @@ Public Class tableRules
     Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
                 .Item("timestamp") = m_timestamp
                 .Item("sender") = m_sender
@@ -610,7 +612,7 @@ Public Class tableRules
     Public Function AddNewKeepLog(ByVal LogFile As String) As Boolean
         Dim objLog As New System.IO.StreamWriter(LogFile, True)
         Dim strSQL As String = getAddNewStatement()
-        objLog.Write(strSQL)
+        objLog.WriteLine(strSQL)
         objLog.Close()
         Return True
     End Function
