@@ -139,6 +139,7 @@ Public Class tableSMSLog
             m_dsIndex += 1
             Return True
         End If
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -318,6 +319,7 @@ Public Class tableSMSLog
         Dim strSQL As String
         strSQL = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) = True Then
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
                 .Item("timestamp") = m_timestamp
                 .Item("receiverno") = m_receiverno
@@ -398,7 +400,7 @@ Public Class tableSMSLog
         Dim strSQL As String
         Dim oWrite As New StreamWriter(LogFile, True)
         strSQL = getAddNewStatement()
-        oWrite.Write(strSQL)
+        oWrite.WriteLine(strSQL)
         oWrite.Close()
         Return True
     End Function
