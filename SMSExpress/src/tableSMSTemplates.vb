@@ -96,7 +96,7 @@ Public Class tableSMSTemplates
             Try
                 m_timestamp = .Item("timestamp")
             Catch ex As Exception
-                m_timestamp = ""
+                m_timestamp = Nothing
             End Try
             Try
                 m_Id = .Item("Id")
@@ -122,6 +122,7 @@ Public Class tableSMSTemplates
             m_dsIndex = m_dsIndex + 1
             Return True
         Else
+            If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
             Return False
         End If
     End Function
@@ -238,6 +239,7 @@ Public Class tableSMSTemplates
     Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
                 .Item("timestamp") = m_timestamp
                 .Item("SMS") = m_SMS
@@ -291,7 +293,7 @@ Public Class tableSMSTemplates
         Dim fs As New StreamWriter(LogFile, True)
         Dim strSQL As String
         strSQL = getAddNewStatement()
-        fs.Write(strSQL)
+        fs.WriteLine(strSQL)
         fs.Close()
         Return True
     End Function
