@@ -151,6 +151,7 @@ Public Class tableTasks
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -389,6 +390,7 @@ Public Class tableTasks
     Public Function Update() As Boolean Implements IDBClass.Update
         Dim strSQL As String = getUpdateStatement()
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_SqlTrn) Then
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             With m_ds.Tables(strTableName).Rows(m_dsIndex)
                 .Item("timestamp") = m_timestamp
                 .Item("Note") = m_Note
