@@ -116,14 +116,15 @@ Public Class tableTempo
     End Function
 
     ''' <summary>
-    ''' The index moves only when the load succeeds. With 3 rows and the cursor at index 2, MoveNext
-    ''' returns False and the cursor stays at 2.
+    ''' With 3 rows and the cursor at index 2, MoveNext returns False and moves the cursor to 3, so
+    ''' IsEndOfRecord returns True; the fields keep row 2.
     ''' </summary>
     Function MoveNext() As Boolean Implements IDBClass.MoveNext
         If LoadSearchedResult(m_dsIndex + 1) Then
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -279,6 +280,7 @@ Public Class tableTempo
         If ExecSQL(Sql, m_dbConn, m_ErrMessage, m_SqlTrn) Then
             'update the current dataset row with all the new property values
             Dim datarow As DataRow
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             datarow = m_ds.Tables(strTableName).Rows(m_dsIndex)
             datarow("field") = m_field
             datarow("value") = m_value
