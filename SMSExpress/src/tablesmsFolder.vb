@@ -39,7 +39,7 @@ Public Class tablesmsFolder
     Try
       m_timestamp = row.Item("timestamp")
     Catch Ex As Exception
-      m_timestamp = "" 'Not Found value type is not DateTime so just initialize variable
+      m_timestamp = Nothing 'Not Found value type is not DateTime so just initialize variable
     End Try
     Try
       m_Id = row.Item("Id")
@@ -170,6 +170,7 @@ Public Class tablesmsFolder
   Public Function Update() As Boolean Implements IDBClass.Update
     Dim SQLstr As String = getUpdateStatement()
     If ExecSQL(SQLstr, m_dbConn, m_ErrMessage, m_SqlTrn) Then
+      If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
       Dim row As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
       row.Item("timestamp") = m_timestamp
       row.Item("FolderName") = m_FolderName
@@ -267,6 +268,7 @@ Public Class tablesmsFolder
       m_dsIndex += 1
       Return True
     Else
+      If m_ds.Tables.Contains(strTableName) AndAlso m_dsIndex < m_ds.Tables(strTableName).Rows.Count Then m_dsIndex += 1
       Return False
     End If
   End Function
