@@ -51,7 +51,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
         Try
             m_timestamp = CDate(rowInLoading("timestamp"))
         Catch ex As Exception
-            m_timestamp = CDate("")
+            m_timestamp = Nothing
         End Try
         Try
             m_Id = CLng(rowInLoading("Id"))
@@ -88,7 +88,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
-
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -204,6 +204,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
             ' Update the dataset according to the update statement
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             Dim rowInLoading As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
             rowInLoading("timestamp") = m_timestamp
             rowInLoading("name") = m_name
@@ -473,7 +474,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
         Try
             m_timestamp = CDate(rowInLoading("timestamp"))
         Catch ex As Exception
-            m_timestamp = CDate("")
+            m_timestamp = Nothing
         End Try
         Try
             m_Id = CLng(rowInLoading("Id"))
@@ -500,7 +501,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
             m_dsIndex = m_dsIndex + 1
             Return True
         End If
-
+        If m_ds.Tables.Contains(strTableName) Then m_dsIndex = m_ds.Tables(strTableName).Rows.Count
         Return False
     End Function
 
@@ -585,6 +586,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
             ' Update the dataset according to the update statement
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
             Dim rowInLoading As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
             rowInLoading("timestamp") = m_timestamp
             rowInLoading("foldername") = m_foldername
