@@ -51,13 +51,14 @@ Public Class clsHTTPRequest
         Dim i As Integer
         Dim ret As Boolean
         If m_Fields <> "" Then
-            Row = m_Fields.Split(NEWLINE)
+            Row = m_Fields.Split(New String() {NEWLINE}, StringSplitOptions.RemoveEmptyEntries)
             For i = 0 To Row.Length - 1
                 Col = Row(i).Split(FIELD_VALUE_SEP)
                 If strFieldName <> Col(0) Then
                     NewFields &= Row(i) & NEWLINE
                 End If
             Next
+            m_Fields = NewFields
         End If
         Return ret
     End Function
