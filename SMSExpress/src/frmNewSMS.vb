@@ -485,15 +485,15 @@ Public Class frmNewSMS
                 ' sender, status and sentTime.
                 For Each str_ReceiverNo In arrReceiverNo
                     If str_ReceiverNo.Trim <> "" Then
-                    m_GSMOutbox.receiverno = str_ReceiverNo.Trim
-                    If Not m_GSMOutbox.AddNew Then
-                        ' A failed insert ends the shared transaction with True and leaves before
-                        ' StartSendSMS and before DialogResult is set, so the window stays open.
-                        endTrans(m_GSMOutbox.SqlTrn, True)
-                        MessageBox.Show(m_GSMOutbox.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        .Dispose()
-                        Exit Sub
-                    End If
+                        m_GSMOutbox.receiverno = str_ReceiverNo.Trim
+                        If Not m_GSMOutbox.AddNew Then
+                            ' A failed insert ends the shared transaction with True and leaves before
+                            ' StartSendSMS and before DialogResult is set, so the window stays open.
+                            endTrans(m_GSMOutbox.SqlTrn, True)
+                            MessageBox.Show(m_GSMOutbox.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            .Dispose()
+                            Exit Sub
+                        End If
                     End If
                 Next
 
