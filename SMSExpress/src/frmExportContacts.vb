@@ -82,117 +82,117 @@ Public Class frmExportContacts
 
             rs = New tablePhoneBook(m_frmMain.dbConn)
             Try
-            With rs
+                With rs
 
-                ' And is not short-circuit, so MoveFirst runs even when SelectAll returns False.
-                If .SelectAll(strWhere) And .MoveFirst Then
-                    With Me.pgBar
-                        .Minimum = 0
-                        ' One progress step per record found, so the bar fills after the last
-                        ' write.
-                        .Maximum = rs.getTotalRecordsFound
-                        .Value = .Minimum
-                    End With
+                    ' And is not short-circuit, so MoveFirst runs even when SelectAll returns False.
+                    If .SelectAll(strWhere) And .MoveFirst Then
+                        With Me.pgBar
+                            .Minimum = 0
+                            ' One progress step per record found, so the bar fills after the last
+                            ' write.
+                            .Maximum = rs.getTotalRecordsFound
+                            .Value = .Minimum
+                        End With
 
-                    Dim arrDevice As ArrayList = modSMSExpress.getGSMDevices
-                    Dim gsmDevice As clsNokia7110
-                    Try
-                    If arrDevice.Count > 0 Then
-
-
-                        Dim CMDString As String
-                        ' Only the first device returned is used.
-                        gsmDevice = arrDevice(0)
-                        Select Case gsmDevice.ConnectionType
-
-                            Case tableCOMPort.enum_ConnectionType.Bluetooth, tableCOMPort.enum_ConnectionType.DLR3
-
-                                '- select memory first
-                                Select Case memory
-                                    Case Is = frmExportContacts.enum_memory.Phone_Memory
-                                        CMDString = "AT+CPBS=""ME"",""ME"""
-                                        showStatus("Selecting device storing memory (Phone Memory) ...")
-                                    Case Is = frmExportContacts.enum_memory.SIM_Memory
-                                        CMDString = "AT+CPBS=""SM"",""SM"""
-                                        showStatus("Selecting device storing memory (SIM Memory) ...")
-                                End Select
+                        Dim arrDevice As ArrayList = modSMSExpress.getGSMDevices
+                        Dim gsmDevice As clsNokia7110
+                        Try
+                            If arrDevice.Count > 0 Then
 
 
-                                ' A command counts as done only when the send succeeds and OK was
-                                ' received. Answering Yes writes into whatever storage the device
-                                ' already has selected.
-                                If Not (gsmDevice.sendATCommand(CMDString, False, clsNokia7110.enum_EndChr.CR, clsNokia7110.enum_ResponseCode.ALL) And gsmDevice.IsOKReceived) Then
-                                    If MessageBox.Show("Unable to select storing memory. Do you want to continue?", "SMS Express", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
-                                        cancel = True
-                                    End If
-                                End If
+                                Dim CMDString As String
+                                ' Only the first device returned is used.
+                                gsmDevice = arrDevice(0)
+                                Select Case gsmDevice.ConnectionType
 
-                                ' The jump still reaches releaseGSMDevice, so the device is
-                                ' released on cancel.
-                                If cancel = True Then GoTo exitExportContact
+                                    Case tableCOMPort.enum_ConnectionType.Bluetooth, tableCOMPort.enum_ConnectionType.DLR3
 
-                                Dim strToWrite As String
-                                Dim name As String
-                                Dim phoneNo As String
-                                Do
+                                        '- select memory first
+                                        Select Case memory
+                                            Case Is = frmExportContacts.enum_memory.Phone_Memory
+                                                CMDString = "AT+CPBS=""ME"",""ME"""
+                                                showStatus("Selecting device storing memory (Phone Memory) ...")
+                                            Case Is = frmExportContacts.enum_memory.SIM_Memory
+                                                CMDString = "AT+CPBS=""SM"",""SM"""
+                                                showStatus("Selecting device storing memory (SIM Memory) ...")
+                                        End Select
 
-                                    ' The name falls back from QuickName to FirstName to LastName,
-                                    ' and the number from mobile to personal, work and then other.
-                                    name = rs.QuickName
-                                    If Trim(name) = "" Then
-                                        name = rs.FirstName
-                                        If Trim(name) = "" Then name = rs.LastName
-                                    End If
 
-                                    phoneNo = rs.PhoneMobile
-                                    If Trim(phoneNo) = "" Then
-                                        phoneNo = rs.PhonePersonal
-                                        If Trim(phoneNo) = "" Then
-                                            phoneNo = rs.PhoneWork
-                                            If Trim(phoneNo) = "" Then
-                                                phoneNo = rs.PhoneOther
+                                        ' A command counts as done only when the send succeeds and OK was
+                                        ' received. Answering Yes writes into whatever storage the device
+                                        ' already has selected.
+                                        If Not (gsmDevice.sendATCommand(CMDString, False, clsNokia7110.enum_EndChr.CR, clsNokia7110.enum_ResponseCode.ALL) And gsmDevice.IsOKReceived) Then
+                                            If MessageBox.Show("Unable to select storing memory. Do you want to continue?", "SMS Express", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                                                cancel = True
                                             End If
                                         End If
-                                    End If
 
-                                    ' The index is left empty, so the device picks the location.
-                                    ' Name "Ann" and number "123" give AT+CPBW=,"123",,"Ann".
-                                    strToWrite = "AT+CPBW=," & Chr(34) & phoneNo & Chr(34) & ",," & Chr(34) & name & Chr(34)
+                                        ' The jump still reaches releaseGSMDevice, so the device is
+                                        ' released on cancel.
+                                        If cancel = True Then GoTo exitExportContact
 
-                                    showStatus("Transfering contacts (" & name & ") to your GSM Device ...")
-                                    If Not (gsmDevice.sendATCommand(strToWrite, False, clsNokia7110.enum_EndChr.CR, clsNokia7110.enum_ResponseCode.ALL) And gsmDevice.IsOKReceived) Then
-                                        If MessageBox.Show("Unable to write " & name & " - " & phoneNo & " into GSM Device." & vbCrLf & "Do you want to continue?", "SMS Express", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
-                                            cancel = True
-                                        End If
-                                    End If
-                                    ' Records after this one are not written, and the bar stays
-                                    ' where it is.
-                                    If cancel = True Then Exit Do
+                                        Dim strToWrite As String
+                                        Dim name As String
+                                        Dim phoneNo As String
+                                        Do
 
-                                    With pgBar
-                                        .Value += 1
-                                        System.Windows.Forms.Application.DoEvents()
-                                    End With
-                                Loop While rs.MoveNext = True
-                                exported = True
+                                            ' The name falls back from QuickName to FirstName to LastName,
+                                            ' and the number from mobile to personal, work and then other.
+                                            name = rs.QuickName
+                                            If Trim(name) = "" Then
+                                                name = rs.FirstName
+                                                If Trim(name) = "" Then name = rs.LastName
+                                            End If
+
+                                            phoneNo = rs.PhoneMobile
+                                            If Trim(phoneNo) = "" Then
+                                                phoneNo = rs.PhonePersonal
+                                                If Trim(phoneNo) = "" Then
+                                                    phoneNo = rs.PhoneWork
+                                                    If Trim(phoneNo) = "" Then
+                                                        phoneNo = rs.PhoneOther
+                                                    End If
+                                                End If
+                                            End If
+
+                                            ' The index is left empty, so the device picks the location.
+                                            ' Name "Ann" and number "123" give AT+CPBW=,"123",,"Ann".
+                                            strToWrite = "AT+CPBW=," & Chr(34) & phoneNo & Chr(34) & ",," & Chr(34) & name & Chr(34)
+
+                                            showStatus("Transfering contacts (" & name & ") to your GSM Device ...")
+                                            If Not (gsmDevice.sendATCommand(strToWrite, False, clsNokia7110.enum_EndChr.CR, clsNokia7110.enum_ResponseCode.ALL) And gsmDevice.IsOKReceived) Then
+                                                If MessageBox.Show("Unable to write " & name & " - " & phoneNo & " into GSM Device." & vbCrLf & "Do you want to continue?", "SMS Express", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                                                    cancel = True
+                                                End If
+                                            End If
+                                            ' Records after this one are not written, and the bar stays
+                                            ' where it is.
+                                            If cancel = True Then Exit Do
+
+                                            With pgBar
+                                                .Value += 1
+                                                System.Windows.Forms.Application.DoEvents()
+                                            End With
+                                        Loop While rs.MoveNext = True
+                                        exported = True
 
 
-                            Case tableCOMPort.enum_ConnectionType.IrDA, tableCOMPort.enum_ConnectionType.FBUS
+                                    Case tableCOMPort.enum_ConnectionType.IrDA, tableCOMPort.enum_ConnectionType.FBUS
 
-                                'write phonebook entry not supported for IrDA and FBUS
-                                MessageBox.Show("Sorry, write phone book entry is not available for " & gsmDevice.ConnectionType.ToString & " connection type.", "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                        'write phonebook entry not supported for IrDA and FBUS
+                                        MessageBox.Show("Sorry, write phone book entry is not available for " & gsmDevice.ConnectionType.ToString & " connection type.", "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
-                        End Select
-                    End If
-                    Finally
-                        releaseGSMDevice()
-                    End Try
+                                End Select
+                            End If
+                        Finally
+                            releaseGSMDevice()
+                        End Try
 exitExportContact:
-                End If
-            End With
+                    End If
+                End With
             Finally
-            rs.Dispose()
-            rs = Nothing
+                rs.Dispose()
+                rs = Nothing
             End Try
             ' After a cancel the dialog stays open with no success message.
             If cancel = False AndAlso exported Then
