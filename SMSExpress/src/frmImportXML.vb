@@ -61,34 +61,34 @@ Public Class frmImportXML
                             ' flag, so the import is finished as a single unit.
                             .SqlTrn = beginTrans(frmMain.dbConn)
                             Try
-                            For Each dr In ds.Tables(0).Rows
-                                .content_id = dr("content_id")
-                                .deleted = dr("deleted")
-                                .errmsg = dr("errmsg")
-                                .folder = dr("folder")
-                                .msgIdx = dr("msgIdx")
-                                .receiverno = dr("receiverno")
-                                .sender = dr("sender")
+                                For Each dr In ds.Tables(0).Rows
+                                    .content_id = dr("content_id")
+                                    .deleted = dr("deleted")
+                                    .errmsg = dr("errmsg")
+                                    .folder = dr("folder")
+                                    .msgIdx = dr("msgIdx")
+                                    .receiverno = dr("receiverno")
+                                    .sender = dr("sender")
 
-                                .sentTime = dr("sentTime")
-                                .smsTime = dr("smsTime")
-                                .Status_id = dr("Status_id")
-                                .timestamp = dr("timestamp")
-                                .userdata = dr("userdata")
-                                ' The first failing row stops the loop and marks the whole import
-                                ' as failed.
-                                If Not .AddNew Then
-                                    MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                    bResult = True
-                                    Exit For
-                                Else
-                                    lblStatus.Text = "Importing message ... (" & .sender & ")"
-                                    With pgBar
-                                        .Value = .Value + 1
-                                    End With
-                                    Application.DoEvents()
-                                End If
-                            Next
+                                    .sentTime = dr("sentTime")
+                                    .smsTime = dr("smsTime")
+                                    .Status_id = dr("Status_id")
+                                    .timestamp = dr("timestamp")
+                                    .userdata = dr("userdata")
+                                    ' The first failing row stops the loop and marks the whole import
+                                    ' as failed.
+                                    If Not .AddNew Then
+                                        MessageBox.Show(.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                        bResult = True
+                                        Exit For
+                                    Else
+                                        lblStatus.Text = "Importing message ... (" & .sender & ")"
+                                        With pgBar
+                                            .Value = .Value + 1
+                                        End With
+                                        Application.DoEvents()
+                                    End If
+                                Next
                             Catch
                                 bResult = True
                                 Throw

@@ -56,41 +56,41 @@ Public Class frmReport
         Dim lTotalSMS As Long
 
         Try
-        IsOK = getDataTableBySQL(sSQL, "DailyReport", oDT, dbConn, sErrMsg)
-        If IsOK Then
-            writer.WriteLine("DAILY REPORT FROM " & dateStart & " to " & dateEnd & vbNewLine)
-            writer.WriteLine("REF    Date        Message                            Total SMS  Receiver")
-            writer.WriteLine("===    ====        =======                            =========  ========")
+            IsOK = getDataTableBySQL(sSQL, "DailyReport", oDT, dbConn, sErrMsg)
+            If IsOK Then
+                writer.WriteLine("DAILY REPORT FROM " & dateStart & " to " & dateEnd & vbNewLine)
+                writer.WriteLine("REF    Date        Message                            Total SMS  Receiver")
+                writer.WriteLine("===    ====        =======                            =========  ========")
 
-            Dim oRow As DataRow
-            Dim sDate, sReceiver, sTotalSMS, sMessage As String
-            For Each oRow In oDT.Rows
-                iCount = iCount + 1
-                sMessage = oRow.Item("userdata")
-                ' Longer messages become 30 characters plus "..." (33 in all), so the 35-wide
-                ' column keeps at least two spaces before Total SMS.
-                If sMessage.Length > 33 Then sMessage = Strings.Left(sMessage, 30) & "..."
-                sDate = Format$(oRow.Item("timestamp"), "MM/dd/yyyy")
-                sReceiver = oRow.Item("receiverno")
+                Dim oRow As DataRow
+                Dim sDate, sReceiver, sTotalSMS, sMessage As String
+                For Each oRow In oDT.Rows
+                    iCount = iCount + 1
+                    sMessage = oRow.Item("userdata")
+                    ' Longer messages become 30 characters plus "..." (33 in all), so the 35-wide
+                    ' column keeps at least two spaces before Total SMS.
+                    If sMessage.Length > 33 Then sMessage = Strings.Left(sMessage, 30) & "..."
+                    sDate = Format$(oRow.Item("timestamp"), "MM/dd/yyyy")
+                    sReceiver = oRow.Item("receiverno")
 
-                sTotalSMS = CStr(oRow.Item("totalsms"))
-                lTotalSMS = lTotalSMS + Long.Parse(sTotalSMS)
+                    sTotalSMS = CStr(oRow.Item("totalsms"))
+                    lTotalSMS = lTotalSMS + Long.Parse(sTotalSMS)
 
-                ' Pad widths 7, 12, 35 and 11 line up with the header columns above.
-                writer.WriteLine(iCount.ToString.PadRight(7) & sDate.PadRight(12) & sMessage.PadRight(35) & sTotalSMS.PadRight(11) & getPhoneNumber(sReceiver, True))
-            Next
+                    ' Pad widths 7, 12, 35 and 11 line up with the header columns above.
+                    writer.WriteLine(iCount.ToString.PadRight(7) & sDate.PadRight(12) & sMessage.PadRight(35) & sTotalSMS.PadRight(11) & getPhoneNumber(sReceiver, True))
+                Next
 
-            writer.WriteLine(ControlChars.NewLine + ControlChars.NewLine)
-            writer.WriteLine("Total Message: " & CStr(iCount))
-            writer.WriteLine("Total SMS(s) : " & CStr(lTotalSMS))
-            ' The writer is closed before Notepad starts, so the report is flushed to disk when it
-            ' opens.
-            writer.Close()
-            fileStream.Close()
-            Shell("Notepad """ & sFile & """", AppWinStyle.MaximizedFocus)
-        Else
-            MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+                writer.WriteLine(ControlChars.NewLine + ControlChars.NewLine)
+                writer.WriteLine("Total Message: " & CStr(iCount))
+                writer.WriteLine("Total SMS(s) : " & CStr(lTotalSMS))
+                ' The writer is closed before Notepad starts, so the report is flushed to disk when it
+                ' opens.
+                writer.Close()
+                fileStream.Close()
+                Shell("Notepad """ & sFile & """", AppWinStyle.MaximizedFocus)
+            Else
+                MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         Finally
             writer.Close()
             fileStream.Close()
@@ -115,36 +115,36 @@ Public Class frmReport
         Dim sErrMsg As String
 
         Try
-        IsOK = getDataTableBySQL(sSQL, "DailyReport", oDT, dbConn, sErrMsg)
-        If IsOK Then
-            writer.WriteLine("MONTHLY REPORT FOR " & month & "/" & year & vbNewLine)
-            writer.WriteLine("REF     Date        Total Message    Total SMS(s)")
-            writer.WriteLine("===     ====        =============    ============")
+            IsOK = getDataTableBySQL(sSQL, "DailyReport", oDT, dbConn, sErrMsg)
+            If IsOK Then
+                writer.WriteLine("MONTHLY REPORT FOR " & month & "/" & year & vbNewLine)
+                writer.WriteLine("REF     Date        Total Message    Total SMS(s)")
+                writer.WriteLine("===     ====        =============    ============")
 
-            Dim oRow As DataRow
-            Dim sDate, sTotalMsg, sTotalSMS As String
-            For Each oRow In oDT.Rows
-                iCount = iCount + 1
-                ' The grouped key comes back as text such as 3/7/2024 and is reformatted to
-                ' 03/07/2024.
-                sDate = Format$(DateTime.ParseExact(CStr(oRow.Item("Date")), "M/d/yyyy", System.Globalization.CultureInfo.InvariantCulture), "MM/dd/yyyy")
-                sTotalMsg = oRow.Item("Total Message")
-                sTotalSMS = oRow.Item("Total SMS")
+                Dim oRow As DataRow
+                Dim sDate, sTotalMsg, sTotalSMS As String
+                For Each oRow In oDT.Rows
+                    iCount = iCount + 1
+                    ' The grouped key comes back as text such as 3/7/2024 and is reformatted to
+                    ' 03/07/2024.
+                    sDate = Format$(DateTime.ParseExact(CStr(oRow.Item("Date")), "M/d/yyyy", System.Globalization.CultureInfo.InvariantCulture), "MM/dd/yyyy")
+                    sTotalMsg = oRow.Item("Total Message")
+                    sTotalSMS = oRow.Item("Total SMS")
 
-                lTotalMsg = lTotalMsg + Long.Parse(sTotalMsg)
-                lTotalSMS = lTotalSMS + Long.Parse(sTotalSMS)
-                ' Pad widths 8, 12 and 17 line up with the monthly header columns.
-                writer.WriteLine(iCount.ToString.PadRight(8) & sDate.PadRight(12) & sTotalMsg.PadRight(17) & sTotalSMS)
-            Next
-            writer.WriteLine(ControlChars.NewLine + ControlChars.NewLine)
-            writer.WriteLine("Total Message: " & CStr(lTotalMsg))
-            writer.WriteLine("Total SMS(s) : " & CStr(lTotalSMS))
-            writer.Close()
-            fileStream.Close()
-            Shell("Notepad """ & sFile & """", AppWinStyle.MaximizedFocus)
-        Else
-            MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+                    lTotalMsg = lTotalMsg + Long.Parse(sTotalMsg)
+                    lTotalSMS = lTotalSMS + Long.Parse(sTotalSMS)
+                    ' Pad widths 8, 12 and 17 line up with the monthly header columns.
+                    writer.WriteLine(iCount.ToString.PadRight(8) & sDate.PadRight(12) & sTotalMsg.PadRight(17) & sTotalSMS)
+                Next
+                writer.WriteLine(ControlChars.NewLine + ControlChars.NewLine)
+                writer.WriteLine("Total Message: " & CStr(lTotalMsg))
+                writer.WriteLine("Total SMS(s) : " & CStr(lTotalSMS))
+                writer.Close()
+                fileStream.Close()
+                Shell("Notepad """ & sFile & """", AppWinStyle.MaximizedFocus)
+            Else
+                MessageBox.Show(sErrMsg, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         Finally
             writer.Close()
             fileStream.Close()

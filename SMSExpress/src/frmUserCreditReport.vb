@@ -105,43 +105,43 @@ Public Class frmUserCreditReport
         Dim sw As New StreamWriter(fsReport)
         Try
 
-        Dim dsData As New DataTable("DailyReport")
-        Dim totalMsg As Integer = 0
-        Dim totalPoints As Long = 0
+            Dim dsData As New DataTable("DailyReport")
+            Dim totalMsg As Integer = 0
+            Dim totalPoints As Long = 0
 
-        If getDataTableBySQL(sSql, "DailyReport", dsData, dbConn, strErr) Then
-            sw.WriteLine("DAILY REPORT OF USER CREDIT FROM " & dateStart & " to " & dateEnd & vbCrLf)
-            sw.WriteLine("REF    Date        Message                            Points  Sender number")
-            sw.WriteLine("===    ====        =======                            ======  =============")
+            If getDataTableBySQL(sSql, "DailyReport", dsData, dbConn, strErr) Then
+                sw.WriteLine("DAILY REPORT OF USER CREDIT FROM " & dateStart & " to " & dateEnd & vbCrLf)
+                sw.WriteLine("REF    Date        Message                            Points  Sender number")
+                sw.WriteLine("===    ====        =======                            ======  =============")
 
-            For Each drow As DataRow In dsData.Rows
-                totalMsg += 1
-                Dim msg As String = drow("message")
-                ' Keeps the message column at 33 characters, e.g. a 40-character message becomes
-                ' 30 characters plus "...".
-                If msg.Length > 33 Then
-                    msg = Microsoft.VisualBasic.Left(msg, 30) & "..."
-                End If
+                For Each drow As DataRow In dsData.Rows
+                    totalMsg += 1
+                    Dim msg As String = drow("message")
+                    ' Keeps the message column at 33 characters, e.g. a 40-character message becomes
+                    ' 30 characters plus "...".
+                    If msg.Length > 33 Then
+                        msg = Microsoft.VisualBasic.Left(msg, 30) & "..."
+                    End If
 
-                Dim strDate As String = Format(drow("timestamp"), "MM/dd/yyyy")
-                Dim strSender As String = drow("sender")
-                Dim strPoints As String = drow("points")
-                totalPoints += Long.Parse(strPoints)
-                ' Pad widths 7/12/35/8 line up with the header columns.
-                sw.WriteLine(totalMsg.ToString.PadRight(7) & strDate.PadRight(12) & msg.PadRight(35) & strPoints.PadRight(8) & strSender)
-            Next
+                    Dim strDate As String = Format(drow("timestamp"), "MM/dd/yyyy")
+                    Dim strSender As String = drow("sender")
+                    Dim strPoints As String = drow("points")
+                    totalPoints += Long.Parse(strPoints)
+                    ' Pad widths 7/12/35/8 line up with the header columns.
+                    sw.WriteLine(totalMsg.ToString.PadRight(7) & strDate.PadRight(12) & msg.PadRight(35) & strPoints.PadRight(8) & strSender)
+                Next
 
-            sw.WriteLine(vbCrLf & vbCrLf)
-            sw.WriteLine("Total Message  : " & totalMsg)
-            sw.WriteLine("Total Point(s) : " & totalPoints)
-            ' The writer is closed before Notepad starts so the text is flushed to disk.
-            sw.Close()
-            fsReport.Close()
-            Shell("Notepad """ & strfilePath & """", AppWinStyle.MaximizedFocus)
-        Else
-            MessageBox.Show(strErr, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
-        dsData.Dispose()
+                sw.WriteLine(vbCrLf & vbCrLf)
+                sw.WriteLine("Total Message  : " & totalMsg)
+                sw.WriteLine("Total Point(s) : " & totalPoints)
+                ' The writer is closed before Notepad starts so the text is flushed to disk.
+                sw.Close()
+                fsReport.Close()
+                Shell("Notepad """ & strfilePath & """", AppWinStyle.MaximizedFocus)
+            Else
+                MessageBox.Show(strErr, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
+            dsData.Dispose()
         Finally
             sw.Close()
             fsReport.Close()

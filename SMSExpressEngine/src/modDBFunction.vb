@@ -317,40 +317,40 @@ Module modDBFunction
         ' earlier one is undone. For example, with three statements where the second updates 0
         ' rows, the first is rolled back and the third never runs.
         Try
-        sqlTrn = OleDBConn.BeginTransaction
+            sqlTrn = OleDBConn.BeginTransaction
 
-        objCommand = New OleDbCommand
-        With objCommand
-            .Transaction = sqlTrn
-            .Connection = OleDBConn
-        End With
-
-        ' An empty list never sets ExecSQLs, so the function returns False and rolls back the
-        ' empty transaction.
-        For Each s In arrSQL
+            objCommand = New OleDbCommand
             With objCommand
-                .CommandType = System.Data.CommandType.Text
-                .CommandText = s
-                Try
-                    no_of_record_affected = .ExecuteNonQuery
-                    If no_of_record_affected <= 0 Then
-                        ExecSQLs = False
-                        strErrMessage = "0 record effected with the following SQL statement." & vbCrLf & s
-                        Exit For
-                    Else
-                        ExecSQLs = True
-                    End If
-                Catch ex As Exception
-                    strErrMessage = ex.Message
-                    ExecSQLs = False
-                    Exit For
-                End Try
+                .Transaction = sqlTrn
+                .Connection = OleDBConn
             End With
-        Next
 
-        If Not ExecSQLs Then sqlTrn.Rollback() Else sqlTrn.Commit()
+            ' An empty list never sets ExecSQLs, so the function returns False and rolls back the
+            ' empty transaction.
+            For Each s In arrSQL
+                With objCommand
+                    .CommandType = System.Data.CommandType.Text
+                    .CommandText = s
+                    Try
+                        no_of_record_affected = .ExecuteNonQuery
+                        If no_of_record_affected <= 0 Then
+                            ExecSQLs = False
+                            strErrMessage = "0 record effected with the following SQL statement." & vbCrLf & s
+                            Exit For
+                        Else
+                            ExecSQLs = True
+                        End If
+                    Catch ex As Exception
+                        strErrMessage = ex.Message
+                        ExecSQLs = False
+                        Exit For
+                    End Try
+                End With
+            Next
 
-        objCommand.Dispose()
+            If Not ExecSQLs Then sqlTrn.Rollback() Else sqlTrn.Commit()
+
+            objCommand.Dispose()
 
         Finally
             mtx.ReleaseMutex()
