@@ -38,9 +38,10 @@ Public Class clsHTTPResponse
             m_ErrorDesc = laText(2)
             ' The message must contain the blank line (CRLF CRLF) that ends the headers.
             lnIdx = InStr(1, strMessage, NEWLINE & NEWLINE, CompareMethod.Text)
-            ' m_Fields keeps the status line too. getProperty passes over it because it holds no
-            ' ":".
+            ' m_Fields keeps only the header lines after the status line.
             m_Fields = strMessage.Substring(0, lnIdx - 1)
+            lnIdx = m_Fields.IndexOf(NEWLINE)
+            If lnIdx < 0 Then m_Fields = "" Else m_Fields = m_Fields.Substring(lnIdx + NEWLINE.Length)
 
             ' An absent header gives "0", which converts to a ContentLength of 0.
             m_ContentLength = Me.getProperty(PRTY_CONTENT_LENGTH, "0")
@@ -143,18 +144,9 @@ Public Class clsHTTPResponse
     Public ReadOnly Property Message() As String
         Get
             ' Status line, then the fields, then the blank line that ends the headers.
-            Return m_HTTPVersion & " " & m_ErrorNumber & " " & m_ErrorDesc & NEWLINE & fieldsWithoutStatusLine() & NEWLINE & NEWLINE
+            Return m_HTTPVersion & " " & m_ErrorNumber & " " & m_ErrorDesc & NEWLINE & m_Fields & NEWLINE & NEWLINE
         End Get
     End Property
-
-    Private Function fieldsWithoutStatusLine() As String
-        Dim lnIdx As Integer
-        If m_Fields = "" Then Return m_Fields
-        lnIdx = m_Fields.IndexOf(NEWLINE)
-        If lnIdx < 0 Then lnIdx = m_Fields.Length
-        If m_Fields.Substring(0, lnIdx).Contains(FIELD_VALUE_SEP) Then Return m_Fields
-        Return m_Fields.Substring(Math.Min(lnIdx + NEWLINE.Length, m_Fields.Length))
-    End Function
 
     Public ReadOnly Property ErrMessage() As String
         Get
