@@ -208,8 +208,7 @@ Public Class frmRulesMain
 
     ''' <summary>
     ''' Returns False for folder 0, for a folder that still holds rules, and when the rule lookup
-    ''' fails. Otherwise it returns
-    ''' True, and the caller rebuilds the tree.
+    ''' fails. Otherwise it returns True, and the caller rebuilds the tree.
     ''' </summary>
     Private Function removeFolder(ByVal FolderId As Long) As Boolean
         If FolderId = 0 Then Exit Function
