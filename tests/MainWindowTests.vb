@@ -15,6 +15,20 @@ Public Class MainWindowTests
                         Assert.Equal("Disconnected.", frm.m_lblConnectedGSM.Text)
                     End Sub)
         Assert.Equal(Application.StartupPath, CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\SMS Express").GetValue("StartupPath")))
+
+        ' The timer's refresh shows a newly queued message in the pending count, changing the label on the window's own thread.
+        Dim offThread As New List(Of Boolean)
+        Dim changed As EventHandler = Sub() offThread.Add(frm.InvokeRequired)
+        AddHandler frm.lblOutboxStatus.TextChanged, changed
+        Dim pending As Integer = CInt(TestApp.Query("SELECT COUNT(Id) FROM GSMOutbox WHERE folder = 2 AND deleted = 0")(0))
+        TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, folder, sender) VALUES (1, '0170000101', 'J01 pending', 3, 2, 'J01')")
+        Try
+            TestApp.WaitUntil(Function() frm.lblOutboxStatus.Text = (pending + 1) & " pending message")
+            Assert.DoesNotContain(True, offThread)
+        Finally
+            RemoveHandler frm.lblOutboxStatus.TextChanged, changed
+            TestApp.Exec("DELETE FROM GSMOutbox WHERE sender = 'J01'")
+        End Try
     End Sub
 
     ' The splash paints each progress line while the start goes on (its label is a window of its own).

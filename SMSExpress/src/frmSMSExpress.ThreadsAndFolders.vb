@@ -428,14 +428,15 @@ Partial Public Class frmSMSExpress
                 m_SecondsToNextCheck = m_CheckSMSInterval
 
                 Do
+                    ' The refreshes change the form's controls, so they run on the form's thread.
                     If (m_SecondsToNextCheck Mod 5) = 0 Then
-                        showOutboxStatus()
-                        refreshRecycleBinImage()
+                        Me.Invoke(New MethodInvoker(AddressOf showOutboxStatus))
+                        Me.Invoke(New MethodInvoker(AddressOf refreshRecycleBinImage))
                         Application.DoEvents()
                     End If
 
-                    refreshMessageView()
-                    refreshFailedNtfIcon()
+                    Me.Invoke(New MethodInvoker(AddressOf refreshMessageView))
+                    Me.Invoke(New MethodInvoker(AddressOf refreshFailedNtfIcon))
 
 
                     ' With an interval of zero or less, the loop exits after one pass without
