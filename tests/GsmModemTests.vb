@@ -86,12 +86,14 @@ Public Class GsmModemTests
 
     ' The outbox thread sends 7-bit, UCS2 and 8-bit-with-UDH rows as PDUs (SMSC field, septets, demo trailer), logs them
     ' and moves them to Sent Items; a long text goes in parts that fit, each with the trailer; the row whose PDU the modem
-    ' refuses (+CMS ERROR) becomes Failed with the fail tray icon.
+    ' refuses (+CMS ERROR) becomes Failed with the fail tray icon. Sent Items, on screen, lists the sent rows only; without
+    ' "shift to Sent Items" a sent row is deleted and not listed.
     <Fact>
     Public Sub Send()
         Dim frm As frmSMSExpress = TestApp.Main()
         ModemCOM7.EngineIdle()
-        TestApp.Run(Sub() frm.tvFolder.SelectedNode = frm.tvFolder.Nodes(0).Nodes(0))
+        TestApp.Run(Sub() frm.tvFolder.SelectedNode = frm.tvFolder.Nodes(0).Nodes(2))
+        Dim listed As Func(Of String()) = Function() TestApp.Run(Function() frm.lstOutbox.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray())
         Dim longText As String = String.Concat(Enumerable.Repeat("w7 long text ", 20)).Substring(0, 250)
         TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, folder, sender) VALUES (1, '+60123456789', 'hellohello w7 €', 3, 2, 'w7')," &
                      "(5, '+60123456780', '00480065006C006C006F0020004E00E5', 3, 2, 'w7'), (3, '+60123456781', '0605040B8423F0C0FFEE', 3, 2, 'w7'), (1, '6012x', 'w7 refused', 3, 2, 'w7'), (1, '+60123456782', '" & longText & "', 3, 2, 'w7')")
@@ -112,6 +114,20 @@ Public Class GsmModemTests
         Assert.Contains("07910621000010F511000B910621436587F00008AA1000480065006C006C006F0020004E00E5", sent)
         Assert.Contains("07910621000010F551000B910621436587F100F5AA0A0605040B8423F0C0FFEE", sent)
         TestApp.WaitUntil(Function() frm.ntfFail.Visible)
+        Assert.Contains("hellohello w7 €", listed())
+        Assert.DoesNotContain("w7 refused", listed())
+
+        modSMSExpress.globSaveSetting("Shift_To_Sent_Folder", "0")
+        TestApp.Run(Sub() frm.InitGlobSetting())
+        Try
+            TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, folder, sender) VALUES (1, '+60123456783', 'w7 not kept', 3, 2, 'w7')")
+            TestApp.WaitUntil(Function() TestApp.Query("SELECT Id FROM GSMOutbox WHERE userdata = 'w7 not kept'").Count = 0, 60)
+            Threading.Thread.Sleep(2000)
+            Assert.DoesNotContain("w7 not kept", listed())
+        Finally
+            modSMSExpress.globSaveSetting("Shift_To_Sent_Folder", "1")
+            TestApp.Run(Sub() frm.InitGlobSetting())
+        End Try
     End Sub
 
     ' Messages given to the modem are announced (+CMT:), listed (AT+CMGL=4), stored with sender, time and text (7-bit in

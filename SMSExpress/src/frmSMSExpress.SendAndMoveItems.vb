@@ -444,7 +444,7 @@ Partial Public Class frmSMSExpress
                     Case 3L
                         ' Current folder = Sent Items
                         ' Add this new item to Sent Items folder if is successful
-                        NewItemToListOutbox(CStr(MT.Id), MT.receiverno, MT.userdata, MT.sender, MT.sentTime, MT.Status_id, MT.content_id)
+                        If MT.folder = tableGSMOutbox.enum_Folder.SentItems Then NewItemToListOutbox(CStr(MT.Id), MT.receiverno, MT.userdata, MT.sender, MT.sentTime, MT.Status_id, MT.content_id)
                 End Select
             Else
                 MessageBox.Show(MT.ErrMessage, "SMS Express", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -465,7 +465,7 @@ Partial Public Class frmSMSExpress
                         Case 3L
                             ' Current folder = Sent Items
                             ' Add this new item to Sent Items folder if is successful
-                            NewItemToListOutbox(CStr(MT.Id), MT.receiverno, MT.userdata, MT.sender, MT.sentTime, MT.Status_id, MT.content_id)
+                            If MT.folder = tableGSMOutbox.enum_Folder.SentItems Then NewItemToListOutbox(CStr(MT.Id), MT.receiverno, MT.userdata, MT.sender, MT.sentTime, MT.Status_id, MT.content_id)
                     End Select
                 End If
             Else
