@@ -477,6 +477,7 @@ Partial Public Class frmSMSExpress
                                 msgRedError = "Client return error number " & objResponse.StatusCode & vbCrLf & "ErrMessage: " & objResponse.Headers("ErrMessage")
                                 blnError = True
                             End If
+                            objResponse.Close()
                         Catch ex As Exception
                             msgRedError = ex.Message
                             blnError = True
