@@ -33,5 +33,7 @@ Public Class SubmitTests
             client.ReceiveTimeout = 10000
             Assert.Equal(0, client.GetStream().Read(data, 0, data.Length))
         End Using
+        ' A reply read without the blank line that ends its headers still gives its fields.
+        Assert.Equal("1", New SMS_Express.clsHTTPResponse("HTTP/1.0 200 OK" & vbCrLf & "status:1").getProperty("status"))
     End Sub
 End Class

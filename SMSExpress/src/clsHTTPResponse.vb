@@ -36,10 +36,10 @@ Public Class clsHTTPResponse
             m_HTTPVersion = laText(0)
             m_ErrorNumber = laText(1)
             m_ErrorDesc = laText(2)
-            ' The message must contain the blank line (CRLF CRLF) that ends the headers.
+            ' The headers end at the blank line (CRLF CRLF), or at the end of a message that has none.
             lnIdx = InStr(1, strMessage, NEWLINE & NEWLINE, CompareMethod.Text)
             ' m_Fields keeps only the header lines after the status line.
-            m_Fields = strMessage.Substring(0, lnIdx - 1)
+            m_Fields = If(lnIdx = 0, strMessage, strMessage.Substring(0, lnIdx - 1))
             lnIdx = m_Fields.IndexOf(NEWLINE)
             If lnIdx < 0 Then m_Fields = "" Else m_Fields = m_Fields.Substring(lnIdx + NEWLINE.Length)
 
