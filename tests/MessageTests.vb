@@ -218,6 +218,20 @@ Public Class MessageTests
                         reply.Close()
                     End Sub)
         TestApp.WaitUntil(Function() Not frm.Visible)
+
+        ' In the Outbox, next, previous and delete mark the message moved to by its own status: a pending one stays pending.
+        TestApp.Exec("INSERT INTO GSMOutbox (content_id, receiverno, userdata, Status_id, sender, folder) VALUES (1, '0170001302', 'J13 failed', 7, '0120000000', 2), " &
+                     "(1, '0170001303', 'J13 pending', 3, '0120000000', 2), (1, '0170001304', 'J13 later', 3, '0120000000', 2)")
+        Show(1, "J13 failed")
+        TestApp.Start(Sub() Fire(main.lstOutbox, "OnDoubleClick", EventArgs.Empty))
+        frm = TestApp.WaitForm(Of frmReadSMS)()
+        TestApp.Run(Sub()
+                        Tool(frm, frm.tbNext)
+                        Tool(frm, frm.tbPrevious)
+                        Tool(frm, frm.tbDelete)
+                        frm.Close()
+                    End Sub)
+        Assert.Equal({"J13 failed|1|1", "J13 pending|4|0", "J13 later|3|0"}, TestApp.Query("SELECT userdata, Status_id, deleted FROM GSMOutbox WHERE folder = 2 AND userdata LIKE 'J13 %' ORDER BY Id"))
     End Sub
 
     Private Shared Function Node(ByVal name As String) As TreeNode

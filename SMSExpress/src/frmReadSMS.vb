@@ -331,7 +331,12 @@ Public Class frmReadSMS
                             Dim objIndex As Integer
                             objIndex = .SelectedItems(0).Index
                             If objIndex <> .Items.Count - 1 Then
-                                frmMain.setStatus(.Items(objIndex + 1), tableGSMOutbox.enum_status.Read)
+                                ' As for Next, the new item keeps its outbox status and is only marked read.
+                                If .Items(objIndex + 1).ImageIndex = 2 Then
+                                    frmMain.setStatus(.Items(objIndex + 1), tableGSMOutbox.enum_status.Failed_Read)
+                                ElseIf .Items(objIndex + 1).ImageIndex = 0 Then
+                                    frmMain.setStatus(.Items(objIndex + 1), tableGSMOutbox.enum_status.Pending_Read)
+                                End If
                                 If Not deleteItem(CType(.Items(objIndex).Tag, Long)) Then Exit Sub
                                 m_Id = CType(.Items(objIndex + 1).Tag, Long)
                                 .Items(objIndex).Selected = False
@@ -402,12 +407,12 @@ Public Class frmReadSMS
                             Dim objIndex As Integer
                             objIndex = .SelectedItems(0).Index
                             If objIndex <> .Items.Count - 1 Then
-                                ' The new item's status depends on the current item's icon. Icon 2
-                                ' gives Failed_Read, icon 0 gives Pending_Read, and any other icon
-                                ' leaves the status unchanged.
-                                If .SelectedItems(0).ImageIndex = 2 Then
+                                ' The new item's status depends on its own icon. Icon 2 gives
+                                ' Failed_Read, icon 0 gives Pending_Read, and any other icon leaves
+                                ' the status unchanged.
+                                If .Items(objIndex + 1).ImageIndex = 2 Then
                                     frmMain.setStatus(.Items(objIndex + 1), tableGSMOutbox.enum_status.Failed_Read)
-                                ElseIf .SelectedItems(0).ImageIndex = 0 Then
+                                ElseIf .Items(objIndex + 1).ImageIndex = 0 Then
                                     frmMain.setStatus(.Items(objIndex + 1), tableGSMOutbox.enum_status.Pending_Read)
                                 End If
                                 m_Id = CType(.Items(objIndex + 1).Tag, Long)
@@ -463,9 +468,9 @@ Public Class frmReadSMS
                             Dim objIndex As Integer
                             objIndex = .SelectedItems(0).Index
                             If objIndex <> 0 Then
-                                If .SelectedItems(0).ImageIndex = 2 Then
+                                If .Items(objIndex - 1).ImageIndex = 2 Then
                                     frmMain.setStatus(.Items(objIndex - 1), tableGSMOutbox.enum_status.Failed_Read)
-                                ElseIf .SelectedItems(0).ImageIndex = 0 Then
+                                ElseIf .Items(objIndex - 1).ImageIndex = 0 Then
                                     frmMain.setStatus(.Items(objIndex - 1), tableGSMOutbox.enum_status.Pending_Read)
                                 End If
                                 m_Id = CType(.Items(objIndex - 1).Tag, Long)
