@@ -204,7 +204,7 @@ Public Class tableServices : Implements IDisposable : Implements IDBClass
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
             ' Update the dataset according to the update statement
-            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count OrElse m_ds.Tables(strTableName).Rows(m_dsIndex)("Id") <> m_Id Then Return True
             Dim rowInLoading As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
             rowInLoading("timestamp") = m_timestamp
             rowInLoading("name") = m_name
@@ -586,7 +586,7 @@ Public Class tableRulesFolder : Implements IDisposable : Implements IDBClass
 
         If ExecSQL(strSQL, m_dbConn, m_ErrMessage, m_sqlTrn) = True Then
             ' Update the dataset according to the update statement
-            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count Then Return True
+            If Not m_ds.Tables.Contains(strTableName) OrElse m_dsIndex < 0 OrElse m_dsIndex >= m_ds.Tables(strTableName).Rows.Count OrElse m_ds.Tables(strTableName).Rows(m_dsIndex)("Id") <> m_Id Then Return True
             Dim rowInLoading As DataRow = m_ds.Tables(strTableName).Rows(m_dsIndex)
             rowInLoading("timestamp") = m_timestamp
             rowInLoading("foldername") = m_foldername
