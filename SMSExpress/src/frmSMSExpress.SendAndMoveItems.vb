@@ -464,7 +464,7 @@ Partial Public Class frmSMSExpress
                             Next
                         Case 3L
                             ' Current folder = Sent Items
-                            ' Add this new item to Sent Items folder if is successful
+                            ' Only a record in Sent Items is listed, and this one has been deleted
                             If MT.folder = tableGSMOutbox.enum_Folder.SentItems Then NewItemToListOutbox(CStr(MT.Id), MT.receiverno, MT.userdata, MT.sender, MT.sentTime, MT.Status_id, MT.content_id)
                     End Select
                 End If
